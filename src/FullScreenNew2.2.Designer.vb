@@ -1,0 +1,57 @@
+Partial Class FullScreenNew2
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lbPlaylist As System.Windows.Forms.ListBox
+    Friend WithEvents rtbNotes As RichTextBoxPrintCtrl
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents lblFocus As System.Windows.Forms.Label
+    Friend WithEvents pnlNavBar As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents msOnScreen As System.Windows.Forms.MenuStrip
+    Friend WithEvents tsmplus As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmminus As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmPlaylist As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmOSK As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmNotes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmAudio As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmTempo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmBlack As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmWhite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmCloseMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmEscape As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pnlProps As System.Windows.Forms.Panel
+    Friend WithEvents btnMove2 As System.Windows.Forms.Panel
+    Friend WithEvents lblType As System.Windows.Forms.Label
+    Friend WithEvents TabControl2 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents FlowLayoutPanel2 As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents pnlRotate As System.Windows.Forms.Panel
+    Friend WithEvents chkRotate As System.Windows.Forms.CheckBox
+    Friend WithEvents pnlLWidth As System.Windows.Forms.Panel
+    Friend WithEvents nupLineWidth As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents pnlPenColour As System.Windows.Forms.Panel
+    Friend WithEvents btnPColour As System.Windows.Forms.Button
+    Friend WithEvents btStrokingColor As System.Windows.Forms.Button
+    Friend WithEvents lblPen As System.Windows.Forms.Label
+    Friend WithEvents pnlFillColour As System.Windows.Forms.Panel
+    Friend WithEvents btnTrans As System.Windows.Forms.Button
+    Friend WithEvents btnFColour As System.Windows.Forms.Button
+    Friend WithEvents btFillingColor As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents pnlFont As System.Windows.Forms.Panel
+    Friend WithEvents lblFont As System.Windows.Forms.Label
+    Friend WithEvents btnText As System.Windows.Forms.Button
+    Friend WithEvents pnlLink As System.Windows.Forms.Panel
+    Friend WithEvents btnBrowse As System.Windows.Forms.Button
+    Friend WithEvents tbLink As System.Windows.Forms.TextBox
+    Friend WithEvents tbLinkText As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents pnlOpacity As System.Windows.Forms.Panel
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents tbOpacity As System.Windows.Forms.TrackBar
+    Friend WithEvents lblOpacity As System.Windows.Forms.Label
+End Class

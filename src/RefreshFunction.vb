@@ -1,0 +1,23 @@
+Module RefreshFunction
+    Declare Function PeekMessage Lib "user32" _
+  Alias "PeekMessageA" ( _
+  ByRef IpMsg As MSG, _
+  ByVal hwnd As IntPtr, _
+  ByVal wMsgFilterMin As Int32, _
+  ByVal wMsgFilterMax As Int32, _
+  ByVal wRemoveMsg As Int32) _
+  As Boolean
+
+    ''' <summary>
+    ''' Field order and sizes must match the Win32 MSG structure, because it is passed by reference
+    ''' to PeekMessage.
+    ''' </summary>
+    Public Structure MSG
+        Dim hwnd As IntPtr
+        Dim message As Int32
+        Dim wParam As IntPtr
+        Dim IParam As IntPtr
+        Dim time As Int32
+        Dim point As Point
+    End Structure
+End Module
