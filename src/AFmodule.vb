@@ -252,7 +252,7 @@ Module AFmodule
                     If rtbctl.SelectionFont Is Nothing Then
                         rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     ElseIf rtbctl.SelectionFont.Italic Then
-                        rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle + FontStyle.Italic)
+                        rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle Or FontStyle.Italic)
                     Else
                         rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     End If
@@ -588,7 +588,7 @@ Module AFmodule
                     If rtbctl.SelectionFont Is Nothing Then
                         rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     ElseIf rtbctl.SelectionFont.Italic Then
-                        rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle + FontStyle.Italic)
+                        rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle Or FontStyle.Italic)
                     Else
                         rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     End If
@@ -2114,7 +2114,7 @@ Module AFmodule
                     If rtbctl.SelectionFont Is Nothing Then
                         rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     ElseIf rtbctl.SelectionFont.Italic Then
-                        rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle + FontStyle.Italic)
+                        rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle Or FontStyle.Italic)
                     Else
                         rtbctl.SelectionFont = New Font(ff, fsize, CurrentUser.fstyle)
                     End If
@@ -2207,7 +2207,7 @@ Module AFmodule
         tlp.BackColor = CurrentUser.mainBackColour
 
         For Each ctl As Control In tlp.Controls
-            ctl.Font = New Font(My.Settings.fontctl.FontFamily, CurrentUser.ctlFontsize * dblMult, FontStyle.Regular)
+            ctl.Font = New Font(My.Settings.fontctl.FontFamily, CSng(CurrentUser.ctlFontsize * dblMult), FontStyle.Regular)
             ctl.ForeColor = CurrentUser.controlForeColour
             If TypeOf ctl Is Button Or TypeOf ctl Is ListBox Or TypeOf ctl Is RichTextBox Or TypeOf ctl Is TextBox Or TypeOf ctl Is RichTextBoxPrintCtrl Or TypeOf ctl Is ComboBox Then ctl.BackColor = CurrentUser.controlBackColour
         Next
@@ -2464,7 +2464,7 @@ Public Function SplitEditorLines(rtbctl As System.Windows.Forms.RichTextBox, int
                 If .SelectionFont Is Nothing Then
                     .SelectionFont = New Font(ff, thisfsize, CurrentUser.fstyle)
                 ElseIf newlines(i).IsItalic Then
-                    .SelectionFont = New Font(ff, thisfsize, CurrentUser.fstyle + FontStyle.Italic)
+                    .SelectionFont = New Font(ff, thisfsize, CurrentUser.fstyle Or FontStyle.Italic)
                 Else
                     .SelectionFont = New Font(ff, thisfsize, CurrentUser.fstyle)
                 End If

@@ -45,9 +45,9 @@ Public Class AllSongs
     Private intIndex As Integer = 0
     Public fScreenLoaded As Boolean = False
     Dim maintSong As Song
-    Dim pTopics As Song.SongTopics = New Song.SongTopics
+    Dim pTopics As Song.SongTopics = New Song.SongTopics(0)
     Dim pAuthors As Authors = New Authors
-    Dim pBiblerefs As Song.SongBiblerefs = New Song.SongBiblerefs
+    Dim pBiblerefs As Song.SongBiblerefs = New Song.SongBiblerefs(0)
     Dim strNotes As String = ""
     Dim pTempo, pMeasure As Integer
     Dim pAudioPath As String = ""

@@ -935,7 +935,7 @@ Public Class EditChords2
                         ' throws and the catch falls back to the plain style. Every line is reset
                         ' to the song size either way.
                         If .SelectionFont.Italic Then
-                            .SelectionFont = New Drawing.Font(ff, fsize, CurrentUser.fstyle + FontStyle.Italic)
+                            .SelectionFont = New Drawing.Font(ff, fsize, CurrentUser.fstyle Or FontStyle.Italic)
                         Else
                             .SelectionFont = New Drawing.Font(ff, fsize, CurrentUser.fstyle)
                         End If
@@ -990,7 +990,7 @@ Public Class EditChords2
                     .SelectionLength = .Lines(chk).Length
                     Try
                         If .SelectionFont.Italic Then
-                            .SelectionFont = New Drawing.Font(ff, fsize, CurrentUser.fstyle + FontStyle.Italic)
+                            .SelectionFont = New Drawing.Font(ff, fsize, CurrentUser.fstyle Or FontStyle.Italic)
                         Else
                             .SelectionFont = New Drawing.Font(ff, fsize, CurrentUser.fstyle)
                         End If
@@ -1483,10 +1483,10 @@ Public Class EditChords2
                 If .SelectionFont.Italic Then
                     .SelectionFont = New Drawing.Font(ff, mySong.fSize, CurrentUser.fstyle)
                 Else
-                    .SelectionFont = New Drawing.Font(ff, mySong.fSize, CurrentUser.fstyle + FontStyle.Italic)
+                    .SelectionFont = New Drawing.Font(ff, mySong.fSize, CurrentUser.fstyle Or FontStyle.Italic)
                 End If
             Else
-                .SelectionFont = New Drawing.Font(ff, mySong.fSize, CurrentUser.fstyle + FontStyle.Italic)
+                .SelectionFont = New Drawing.Font(ff, mySong.fSize, CurrentUser.fstyle Or FontStyle.Italic)
             End If
         End With
     End Sub
@@ -1751,7 +1751,7 @@ Public Class EditChords2
                 If rtbSong.SelectionFont.Italic = False Then
                     rtbSong.SelectionFont = New Drawing.Font(ff, mySong.fSize, CurrentUser.fstyle)
                 Else
-                    rtbSong.SelectionFont = New Drawing.Font(ff, mySong.fSize, CurrentUser.fstyle + FontStyle.Italic)
+                    rtbSong.SelectionFont = New Drawing.Font(ff, mySong.fSize, CurrentUser.fstyle Or FontStyle.Italic)
                 End If
             End If
         Catch

@@ -34,13 +34,13 @@ Partial Public Class FullScreenNew2
     ''' <summary>
     ''' Key releases are passed to the key-down handler except while notes are being edited.
     ''' </summary>
-    Private Sub FullScreen_KeyUp(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub FullScreen_KeyUp(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
         If Not mbEditNotes Then
             FullScreen_KeyDown(sender, e)
         End If
     End Sub
 
-    Private Sub FullScreenNew_Load(sender As Object, e As EventArgs)
+    Private Sub FullScreenNew_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The maximum is set to zero before AutoScroll is turned off, so the panel has no vertical
         ' scroll range.
         pnlNavBar.VerticalScroll.Maximum = 0
@@ -139,7 +139,7 @@ Partial Public Class FullScreenNew2
         End With
     End Sub
 
-    Private Sub FullScreenNew_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub FullScreenNew_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         closeAudio()
     End Sub
@@ -147,7 +147,7 @@ Partial Public Class FullScreenNew2
     ''' <summary>
     ''' This flag is set first so that mouse-up events arriving after closing are ignored.
     ''' </summary>
-    Private Sub FullScreen_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub FullScreen_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         m_closed = True
         ' Each step has its own Try, so a failure while recording stats does not stop the image
         ' cleanup.
@@ -174,7 +174,7 @@ Partial Public Class FullScreenNew2
         mbEscaping = False
     End Sub
 
-    Private Sub FullScreen_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub FullScreen_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         ' The cursor is left alone while an annotation is being edited.
         If Not picviewer.AnnoteEditing Then
 
@@ -182,7 +182,7 @@ Partial Public Class FullScreenNew2
         End If
     End Sub
 
-    Private Sub FullScreen_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub FullScreen_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
         ' Clicks are ignored after closing, while editing annotations, and while escaping.
         If Not m_closed Then
             If Not (picviewer.AnnoteEditing) And Not mbEscaping Then

@@ -757,7 +757,7 @@ Partial Public Class FullScreenNew2
         ShowPerfNotes()
     End Sub
 
-    Private Sub FullScreenNew_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FullScreenNew_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Set before the redisplay so the resize path reruns the navigation selection and speed
         ' settings.
         mbTabletMode = True

@@ -672,7 +672,7 @@ Public Class SongKey
         End Select
 
     End Sub
-    Public Sub getTransVal()
+    Public Function getTransVal() As Short
 
         Dim pos1 As Integer
         Dim pos2 As Integer
@@ -696,7 +696,8 @@ Public Class SongKey
             Case Is > 6
                 pTransValue -= 12
         End Select
-    End Sub
+        Return pTransValue
+    End Function
 
     Private Function getPosn(ByVal Chord As String) As Integer
 

@@ -5,6 +5,7 @@ Module checkOtherVersions
     Private SHreg As String = "HKEY_CURRENT_USER\Software\QuadeLix Digi-Songbook"
     Private PMLreg As String = "HKEY_CURRENT_USER\SOFTWARE\VeldaRa Lite"
     Public PMLiteExists As Boolean = False
+    Public gOtherDBPath As String = ""
     ''' <summary>
     ''' Checks run in a fixed order and stop at the first edition found. Only the first check sets
     ''' PMLiteExists.
@@ -51,7 +52,25 @@ Module checkOtherVersions
         End If
         If My.Computer.FileSystem.FileExists(V4Path) Then
             tmpdBase = My.Computer.FileSystem.GetFileInfo(V4Path).DirectoryName
-            If My.Computer.FileSystem.DirectoryExists(tmpdBase & "\Pics") Then gbOtherExists = True
+            If My.Computer.FileSystem.DirectoryExists(tmpdBase & "\Pics") Then
+                gbOtherExists = True
+                gOtherDBPath = V4Path
+            End If
         End If
     End Sub
+    ''' <summary>
+    ''' Opens the older edition's database as importcon and prepares the import of all its songs.
+    ''' </summary>
+    Public Function oldEditionImport() As ProcessImport
+        importcon = New dbConClass
+        importcon.curDBase = gOtherDBPath
+        Dim frm As New ProcessImport
+        frm.dsI = New DataSet
+        frm.frmCaller = "OldEdition"
+        Using con As New VistaDB.Provider.VistaDBConnection(importcon.curConString)
+            Dim da As New VistaDB.Provider.VistaDBDataAdapter("Select SongID, DefaultTitle, MaintDate, CreateDate, songGUID from Songs order by DefaultTitle", con)
+            da.Fill(frm.dsI, "Songs")
+        End Using
+        Return frm
+    End Function
 End Module

@@ -24,7 +24,7 @@ Public Class pnlColorSettings
     '------------------------------------------------------------------------------------------
     'SET USERS FONT'--------------------------------------------------------------------------
 
-    Private Sub cbFont_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cbFont_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbFont.SelectedIndexChanged
 
         If cbFont.SelectedIndex >= 0 Then
             intFF = cbFont.SelectedIndex
