@@ -13,8 +13,7 @@ Public Class frmHome
             pfc.AddFontFile(fontFile)
         Next
         ff = pfc.Families(CurrentUser.FontIndex)
-        ' IsChordLn compares from the second item on; "maj" is handled before the lookup.
-        subChords = New Collection From {"maj", "sus", "add", "dim", "aug"}
+        setSubChords()
         initialisedb()
         If gDBnotfound Then
             Close()
@@ -32,6 +31,14 @@ Public Class frmHome
         Next
         settablelayout(tlpMain, 1.5)
         settoolstrip(tsMain)
+    End Sub
+
+    ''' <summary>
+    ''' The chord suffixes that IsChordLn and the chord builder read. IsChordLn compares from
+    ''' the second item on, and "maj" is handled before its lookup.
+    ''' </summary>
+    Public Shared Sub setSubChords()
+        subChords = New Collection From {"maj", "sus", "add", "dim", "aug"}
     End Sub
 
     ''' <summary>

@@ -7,4 +7,8 @@ Public Class frmInputBox
     InitializeComponent()
 
   End Sub
+
+  Private Sub cmdOKBtn_Click(sender As Object, e As EventArgs) Handles cmdOKBtn.Click
+    Me.DialogResult = System.Windows.Forms.DialogResult.OK
+  End Sub
 End Class

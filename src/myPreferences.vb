@@ -30,7 +30,7 @@ Public Class myPreferences
         End If
         ' A node name not listed here leaves selectedTab as Nothing, and the current panel stays
         ' in place.
-        Select Case e.Node.Name
+        Select Case If(e.Node.Name <> "", e.Node.Name, CStr(e.Node.Tag))
             Case "NodeDisplay"
                 selectedTab = EditDisplaySettings
                 Me.tslDesc.Text = "Settings: Display"
