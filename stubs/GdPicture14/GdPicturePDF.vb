@@ -51,12 +51,6 @@ Namespace GdPicture14
             Return GdPictureStatus.OK
         End Function
 
-        Friend ReadOnly Property SelectedPage As Integer
-            Get
-                Return mPage
-            End Get
-        End Property
-
         ''' <summary>Page size in points (1/72 inch).</summary>
         Friend Function PageSize(ByVal page As Integer) As SizeF
             If page < 1 OrElse page > mPageSizes.Count Then Return SizeF.Empty

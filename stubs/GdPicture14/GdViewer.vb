@@ -189,7 +189,7 @@ Namespace GdPicture14
             If pdf Is Nothing OrElse pdf.GetPageCount() = 0 Then mStat = GdPictureStatus.InvalidParameter : Return mStat
             ResetDocument()
             mPdf = pdf : mPageCount = pdf.GetPageCount()
-            Return ShowPdfPage(If(pdf.SelectedPage > 0, pdf.SelectedPage, 1))
+            Return ShowPdfPage(1)
         End Function
 
         Private Function ShowPdfPage(ByVal page As Integer) As GdPictureStatus
