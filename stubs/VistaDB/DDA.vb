@@ -222,7 +222,7 @@ Namespace VistaDB.DDA
             Dim seed As DdaColumn = Nothing
             For Each c As DdaColumn In mSchema.Columns
                 If c.Identity Then
-                    defs.Add("[" & c.Name & "] INTEGER PRIMARY KEY AUTOINCREMENT")
+                    defs.Add("[" & c.Name & "] INTEGER PRIMARY KEY" & If(c.Seed = 1, " AUTOINCREMENT", ""))
                     seed = c
                 Else
                     defs.Add("[" & c.Name & "] " & SqlType(c) & If(c.AllowNull, "", " NOT NULL") &
@@ -231,18 +231,22 @@ Namespace VistaDB.DDA
             Next
             Dim sql As New List(Of String) From {"CREATE TABLE [" & mSchema.Name & "] (" & String.Join(", ", defs) & ")"}
             sql.AddRange(mIndexes)
-            Using cmd As VistaDBCommand = mConn.CreateCommand()
+            ' an identity seed other than 1: the first row takes the seed, and numbering goes on from
+            ' the largest value (no AUTOINCREMENT, whose counter would ignore the change)
+            If seed IsNot Nothing AndAlso seed.Seed <> 1 Then
+                sql.Add("CREATE TRIGGER [" & mSchema.Name & "_seed] AFTER INSERT ON [" & mSchema.Name & "] WHEN new.[" & seed.Name &
+                        "] = 1 AND (SELECT count(*) FROM [" & mSchema.Name & "]) = 1 BEGIN UPDATE [" & mSchema.Name & "] SET [" & seed.Name &
+                        "] = " & seed.Seed & " WHERE [" & seed.Name & "] = 1; END")
+            End If
+            Using cmd As SqliteCommand = mConn.Inner.CreateCommand()
                 For Each s As String In sql
                     cmd.CommandText = s
-                    cmd.ExecuteNonQuery()
+                    Try
+                        cmd.ExecuteNonQuery()
+                    Catch ex As SqliteException
+                        Throw TSql.Wrap(ex)
+                    End Try
                 Next
-                ' a seed other than 1: the next identity value is the seed
-                If seed IsNot Nothing AndAlso seed.Seed <> 1 Then
-                    cmd.CommandText = "INSERT INTO sqlite_sequence(name, seq) VALUES(@name, @seq)"
-                    cmd.Parameters.Add("@name", VistaDBType.NVarChar).Value = mSchema.Name
-                    cmd.Parameters.Add("@seq", VistaDBType.BigInt).Value = seed.Seed - 1
-                    cmd.ExecuteNonQuery()
-                End If
             End Using
         End Sub
     End Class

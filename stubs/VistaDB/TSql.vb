@@ -227,7 +227,7 @@ Namespace VistaDB.Provider
                             If caseDepth > 0 AndAlso t.IsWord("END") Then
                                 caseDepth -= 1
                             ElseIf caseDepth > 0 AndAlso t.IsWord("ELSE") Then
-                            ElseIf t.IsWord("SELECT") AndAlso (first = "INSERT" OrElse {"UNION", "ALL", "EXCEPT", "INTERSECT"}.Contains(prev)) Then
+                            ElseIf t.IsWord("SELECT") AndAlso (first = "INSERT" OrElse {"UNION", "ALL", "EXCEPT", "INTERSECT", "AS"}.Contains(prev)) Then
                             ElseIf t.IsWord("SET") AndAlso first = "UPDATE" AndAlso Not setSeen Then
                                 setSeen = True
                             ElseIf t.IsWord("IF") AndAlso {"INDEX", "TABLE", "VIEW"}.Contains(prev) Then

@@ -20,8 +20,8 @@ Public Class ChordLineTests
 
     <Fact>
     Public Sub ChordLineIsTransposedUpAWholeTone()
-        Dim key As New SongKey With {.CurrentKey = "C"}
-        key.setKeyCol("C")
+        Dim key As New SongKey(0) With {.CurrentKey = "C"}
+        key.chgFlat("C")
         key.setTransposeKey(2)
         key.TransValue = 2
         Assert.Equal("D   A/C#  Bm7   Gmaj7", TransposedChordLine("C   G/B   Am7   Fmaj7", key, 0))
