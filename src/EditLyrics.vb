@@ -431,4 +431,12 @@ Public Class EditLyrics : Inherits UserControl : Implements iSongEditorPanel
 
     Public Delegate Sub TagChangedEventHandler(ByVal sender As Object, ByVal e As TagEventArgs)
 
+    Private Sub cmFind_Click(sender As Object, e As EventArgs) Handles cmFind.Click
+        Dim frm As New frmFind With {.activeParent = Me.FindForm()}
+        frm.Show()
+    End Sub
+    Private Sub cmFindReplace_Click(sender As Object, e As EventArgs) Handles cmFindReplace.Click
+        Dim frm As New frmReplace With {.activeParent = Me.FindForm()}
+        frm.Show()
+    End Sub
 End Class
