@@ -1,14 +1,94 @@
+Imports System.Runtime.ExceptionServices
+Imports System.Threading
+Imports System.Windows.Forms
 Imports MibeVel
+Imports Xunit
+
+' The program has one UI thread and shared module state, so the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' What the program's start-up sets before a job runs, done through its own classes.
+''' What the program's start-up sets before a job runs, done through its own classes, and the one
+''' thread that owns every form, as the program's own UI thread does.
 ''' </summary>
 Public Module TestStart
+    Private uiThread As Thread
+    Private loadError As ExceptionDispatchInfo
+    Private ReadOnly work As New System.Collections.Concurrent.BlockingCollection(Of Action)
+
+    ''' <summary>
+    ''' Runs the action on the UI thread and waits for it; an exception is thrown again here.
+    ''' </summary>
+    Public Sub OnUI(action As Action)
+        If uiThread Is Nothing Then
+            ' The program's files lie beside MibeVel.exe, whose folder name ends with a separator.
+            If Not AppDomain.CurrentDomain.BaseDirectory.EndsWith("/") Then
+                Dim setup = CType(GetType(AppDomain).GetMethod("getSetup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(AppDomain.CurrentDomain, Nothing), AppDomainSetup)
+                setup.ApplicationBase &= "/"
+            End If
+            fontFolder = AppDomain.CurrentDomain.BaseDirectory & "Fonts"
+            curPath = AppDomain.CurrentDomain.BaseDirectory
+            uiThread = New Thread(Sub()
+                                      ' Mono hands an exception thrown in a form's Load to ThreadException.
+                                      AddHandler Application.ThreadException, Sub(s, e) loadError = ExceptionDispatchInfo.Capture(e.Exception)
+                                      For Each a In work.GetConsumingEnumerable()
+                                          a()
+                                      Next
+                                  End Sub) With {.IsBackground = True}
+            uiThread.SetApartmentState(ApartmentState.STA)
+            uiThread.Start()
+        End If
+        Dim err As ExceptionDispatchInfo = Nothing
+        Dim done As New ManualResetEventSlim
+        work.Add(Sub()
+                     Try
+                         loadError = Nothing
+                         action()
+                         err = loadError
+                     Catch ex As Exception
+                         err = ExceptionDispatchInfo.Capture(ex)
+                     End Try
+                     done.Set()
+                 End Sub)
+        If Not done.Wait(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("The UI thread is still busy: a dialog may be waiting for an answer.")
+        If err IsNot Nothing Then err.Throw()
+    End Sub
+
     ''' <summary>
     ''' The user and the chord suffixes, as start-up and the home form set them.
     ''' </summary>
     Public Sub Chords()
         If CurrentUser Is Nothing Then CurrentUser = New UserDetails
         frmHome.setSubChords()
+    End Sub
+
+    ''' <summary>
+    ''' Start-up behind the licence gate: the user and its language, then the home form, whose
+    ''' Load loads the fonts and the chord suffixes and opens the database in the data folder.
+    ''' </summary>
+    Public Sub Started()
+        OnUI(Sub()
+                 If dbConnections IsNot Nothing Then Exit Sub
+                 CurrentUser = New UserDetails
+                 CurrentUser.setuserLang()
+                 MibeVel.My.MyProject.Forms.frmHome.Show()
+                 Application.DoEvents()
+             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' On the UI thread: answers the next shown form of type T (a dialog shown modally by the
+    ''' code under test) from inside its modal loop.
+    ''' </summary>
+    Public Sub WhenShown(Of T As Form)(answer As Action(Of T))
+        Dim tmr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 Dim frm = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                                 If frm Is Nothing Then Exit Sub
+                                 tmr.Stop()
+                                 tmr.Dispose()
+                                 answer(frm)
+                             End Sub
+        tmr.Start()
     End Sub
 End Module

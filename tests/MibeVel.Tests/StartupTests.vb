@@ -1,0 +1,40 @@
+Imports System.IO
+Imports Microsoft.VisualBasic.ApplicationServices
+Imports System.Windows.Forms
+Imports MibeVel
+Imports Xunit
+
+''' <summary>
+''' Start-up: the licence gate, then the home form's set-up behind it.
+''' </summary>
+Public Class StartupTests
+
+    <Fact>
+    Public Sub StartBehindTheGateOpensTheDatabaseInTheDataFolder()
+        Started()
+        OnUI(Sub()
+                 Assert.NotNull(CurrentUser)
+                 Assert.True(File.Exists(Path.Combine(dbConnections.curDataPath.Replace("\", "/"), "PM5jubaldb.vdb5")))
+                 Assert.False(gDBnotfound)
+                 Assert.NotNull(colLibraries)
+                 Assert.True(pfc.Families.Length > 4)
+                 Assert.True(CurrentUser.userID > 0)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnregisteredStartIsRefusedWhenActivationAnswersCancel()
+        Dim started As Boolean = True
+        OnUI(Sub()
+                 WhenShown(Of Activation)(Sub(frm)
+                                              frm.btnNext.PerformClick()
+                                              frm.Cancel_Button.PerformClick()
+                                          End Sub)
+                 Dim app As New Global.MibeVel.My.MyApplication
+                 Dim onStartup = GetType(WindowsFormsApplicationBase).GetMethod("OnStartup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                 started = CBool(onStartup.Invoke(app, {New StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)(New List(Of String)))}))
+             End Sub)
+        Assert.False(UserReg.IsRegistered)
+        Assert.False(started)
+    End Sub
+End Class
