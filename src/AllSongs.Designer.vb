@@ -179,26 +179,28 @@ Partial Class AllSongs
         '
         'tlpbtns
         '
-        Me.tlpbtns.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
-            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.tlpbtns.Dock = System.Windows.Forms.DockStyle.Top
         Me.tlpbtns.AutoSize = True
         Me.tlpbtns.ColumnCount = 2
         Me.tlpbtns.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
         Me.tlpbtns.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
         Me.tlpbtns.Controls.Add(Me.btnDetails, 0, 0)
         Me.tlpbtns.Controls.Add(Me.btnPrint, 1, 0)
-        Me.tlpbtns.Controls.Add(Me.btnAddToPL, 0, 1)
         Me.tlpbtns.Controls.Add(Me.btnSavePL, 1, 1)
-        Me.tlpbtns.Controls.Add(Me.btnEdit, 0, 2)
+        Me.tlpbtns.Controls.Add(Me.btnAddToPL, 0, 1)
         Me.tlpbtns.Controls.Add(Me.btnClearPL, 1, 2)
-        Me.tlpbtns.Controls.Add(Me.btnDuplicate, 0, 3)
+        Me.tlpbtns.Controls.Add(Me.btnEdit, 0, 2)
         Me.tlpbtns.Controls.Add(Me.btnUp, 1, 3)
-        Me.tlpbtns.Controls.Add(Me.btnDeleteSong, 0, 4)
+        Me.tlpbtns.Controls.Add(Me.btnDuplicate, 0, 3)
         Me.tlpbtns.Controls.Add(Me.btnDown, 1, 4)
+        Me.tlpbtns.Controls.Add(Me.btnDeleteSong, 0, 4)
         Me.tlpbtns.Controls.Add(Me.btnDeletePL, 1, 5)
         Me.tlpbtns.Location = New System.Drawing.Point(3, 3)
         Me.tlpbtns.Name = "tlpbtns"
-        Me.tlpbtns.RowCount = 6
+        Me.tlpbtns.RowCount = 9
+        Me.tlpbtns.RowStyles.Add(New System.Windows.Forms.RowStyle())
+        Me.tlpbtns.RowStyles.Add(New System.Windows.Forms.RowStyle())
+        Me.tlpbtns.RowStyles.Add(New System.Windows.Forms.RowStyle())
         Me.tlpbtns.RowStyles.Add(New System.Windows.Forms.RowStyle())
         Me.tlpbtns.RowStyles.Add(New System.Windows.Forms.RowStyle())
         Me.tlpbtns.RowStyles.Add(New System.Windows.Forms.RowStyle())

@@ -1986,13 +1986,13 @@ Public Class EditChords2
         'trim all the lines right
         Dim strnew As String = ""
         With rtbSong
-            ' The lines are joined with vbCr. Setting Text drops formatting, so doParse recolours;
+            ' The lines are joined with vbLf. Setting Text drops formatting, so doParse recolours;
             ' it runs only when there is at least one line.
             For i As Integer = 0 To .Lines.Length - 1
                 If i = 0 Then
                     strnew = RTrim(.Lines(i))
                 Else
-                    strnew = strnew & vbCr + RTrim(.Lines(i))
+                    strnew = strnew & vbLf + RTrim(.Lines(i))
                 End If
             Next
             .Text = strnew

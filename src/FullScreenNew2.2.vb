@@ -11,7 +11,7 @@ Partial Public Class FullScreenNew2
 
     Public WithEvents pb As GdPicture14.GdViewer
 
-    Private WithEvents picviewer As imagectl
+    Private WithEvents picviewer As New imagectl
     Private WithEvents thispicviewer As GdViewer
 
     ''' <summary>

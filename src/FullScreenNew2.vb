@@ -61,7 +61,7 @@ Partial Public Class FullScreenNew2
     Private dFSize As Single
     Private pPlaylist As Boolean
     Public listType As Integer
-    Private frmNotes As SongNotes
+    Private frmNotes As New SongNotes
     Private frmTempo As Tempo
     Private mbDoFirst As Boolean
     ''' <summary>

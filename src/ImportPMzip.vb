@@ -53,9 +53,8 @@ Public Class ImportPMzip
         'set temp folder name e.g. pm5import15_05_2010 10_50_19
         importXML.backupFolder = System.IO.Path.GetTempPath + "PM5Import" _
             & Format(Today, "dd_MM_yyyy") & " " & Replace(TimeString, ":", "_")
-        ' Creating \data here means the Data folder check in ValidImportFolder passes after any
-        ' extraction, because Windows paths ignore case. The Songs.xml check is what rejects a bad
-        ' archive.
+        ' Creating \data here means the data folder check in ValidImportFolder passes after any
+        ' extraction. The Songs.xml check is what rejects a bad archive.
         My.Computer.FileSystem.CreateDirectory(importXML.backupFolder & "\data")
         My.Computer.FileSystem.CreateDirectory(importXML.backupFolder & "\Pics")
 
@@ -159,11 +158,11 @@ Public Class ImportPMzip
 
             ' Songs - pm4 pm5
 
-            If My.Computer.FileSystem.FileExists(.backupFolder & "\Data\Songs.xml") Then
-                .SongXMLfile = .backupFolder & "\Data\Songs.xml"
+            If My.Computer.FileSystem.FileExists(.backupFolder & "\data\Songs.xml") Then
+                .SongXMLfile = .backupFolder & "\data\Songs.xml"
             Else
                 ShowMessageBox(LanguageStrings.getLangMessage("The song file to import is not in this folder.") & vbNewLine _
-                        & LanguageStrings.getLangMessage("Cannot find ") & .backupFolder & "\Data\Songs.xml", LanguageStrings.getLangMessage("Invalid backup folder"), "OK", "")
+                        & LanguageStrings.getLangMessage("Cannot find ") & .backupFolder & "\data\Songs.xml", LanguageStrings.getLangMessage("Invalid backup folder"), "OK", "")
                 Exit Sub
             End If
 
@@ -652,7 +651,7 @@ Public Class ImportPMzip
             dsImport.Tables.Add(dt)
 
             '2
-            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\Data\SongImages.xml") Then
+            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\data\SongImages.xml") Then
                 dt = New DataTable
                 dv = New DataView
                 dt = .XMLSongImagesdt.DefaultView.ToTable
@@ -661,7 +660,7 @@ Public Class ImportPMzip
             End If
 
             '3
-            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\Data\chordAnnotations.xml") Then
+            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\data\chordAnnotations.xml") Then
                 dt = New DataTable
                 dv = New DataView
                 dt = .XMLSongAnnotsdt.DefaultView.ToTable
@@ -670,7 +669,7 @@ Public Class ImportPMzip
             End If
 
             '4
-            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\Data\SongTopics.xml") Then
+            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\data\SongTopics.xml") Then
                 dt = New DataTable
                 dv = New DataView
                 dt = .XMLSongTopicsdt.DefaultView.ToTable
@@ -679,7 +678,7 @@ Public Class ImportPMzip
             End If
 
             '5
-            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\Data\SongAuthors.xml") Then
+            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\data\SongAuthors.xml") Then
                 dt = New DataTable
                 dv = New DataView
                 dt = .XMLSongAuthors.DefaultView.ToTable
@@ -688,7 +687,7 @@ Public Class ImportPMzip
             End If
 
             '6
-            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\Data\BibleRefs.xml") Then
+            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\data\BibleRefs.xml") Then
                 dt = New DataTable
                 dv = New DataView
                 dt = .XMLSongBibleRefsdt.DefaultView.ToTable
@@ -697,7 +696,7 @@ Public Class ImportPMzip
             End If
 
             '7 song libraries
-            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\Data\SongLibs.xml") Then
+            If .SaveValid = True AndAlso My.Computer.FileSystem.FileExists(.backupFolder & "\data\SongLibs.xml") Then
                 dt = New DataTable
                 dv = New DataView
                 dt = .XMLSongLibrariesdt.DefaultView.ToTable
@@ -779,14 +778,14 @@ Public Class ImportPMzip
         End If
 
         'check if the data is in backup zip data folder
-        If My.Computer.FileSystem.DirectoryExists(strFolder & "/Data") = False Then
+        If My.Computer.FileSystem.DirectoryExists(strFolder & "/data") = False Then
             ShowMessageBox("Error extracting VeldaRa data.", "Invalid folder", "OK", "")
             ValidImportFolder = False
             Exit Function
         End If
 
         'check if the data is in data folder in selected backup folder
-        strF1 = strFolder & "/Data/Songs.xml"
+        strF1 = strFolder & "/data/Songs.xml"
 
         If My.Computer.FileSystem.FileExists(strF1) = False Then
             ShowMessageBox("This is not a valid VeldaRa file.", "Invalid VeldaRa file", "OK", "")

@@ -123,6 +123,7 @@ Partial Class Management
         '
         'tsMain
         '
+        Me.tsMain.Font = New System.Drawing.Font("Microsoft Sans Serif", 36.0!)
         Me.tsMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbStart})
         Me.tsMain.Name = "tsMain"
         '
@@ -133,7 +134,7 @@ Partial Class Management
         '
         'Management
         '
-        Me.ClientSize = New System.Drawing.Size(700, 500)
+        Me.ClientSize = New System.Drawing.Size(1000, 800)
         Me.Controls.Add(Me.tlpMain)
         Me.Controls.Add(Me.tsMain)
         Me.Name = "Management"

@@ -31,6 +31,7 @@ Public Class ProcessImport
     Private visibleRows As Integer = 0
 
     Private strMessage As String = ""           'Text to be added/inserted in the rtb box
+    Private ReadOnly msgLock As New Object
     Private dblPerc As Double = 0
     Private strPLSongs As String
     Private mbConnectionError As Boolean = False
@@ -996,11 +997,14 @@ Public Class ProcessImport
     ''' empty strRTBmessage adds a blank separator line.
     ''' </summary>
     Private Sub AddtoMessage()
-        If Me.strMessage = "" Then
-            strMessage = strRTBmessage
-        Else
-            strMessage &= vbNewLine & strRTBmessage
-        End If
+        ' The worker adds lines while ProgressChanged takes them on the UI thread.
+        SyncLock msgLock
+            If Me.strMessage = "" Then
+                strMessage = strRTBmessage
+            Else
+                strMessage &= vbNewLine & strRTBmessage
+            End If
+        End SyncLock
     End Sub
 
     Private Function DownloadFile(ByVal strPath As String, ByVal strimpPath As String) As Boolean
@@ -1138,8 +1142,10 @@ Public Class ProcessImport
         ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
         ' This runs on the UI thread. It flushes the text that the worker has gathered since the
         ' last report.
-        updateRTFbox(rtbPM4, strMessage)
-        strMessage = ""
+        SyncLock msgLock
+            updateRTFbox(rtbPM4, strMessage)
+            strMessage = ""
+        End SyncLock
         pbProcess.Value = e.ProgressPercentage
 
         If Me.BackgroundWorker1.CancellationPending = True Then

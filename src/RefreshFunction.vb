@@ -1,13 +1,4 @@
-Module RefreshFunction
-    Declare Function PeekMessage Lib "user32" _
-  Alias "PeekMessageA" ( _
-  ByRef IpMsg As MSG, _
-  ByVal hwnd As IntPtr, _
-  ByVal wMsgFilterMin As Int32, _
-  ByVal wMsgFilterMax As Int32, _
-  ByVal wRemoveMsg As Int32) _
-  As Boolean
-
+Partial Module RefreshFunction
     ''' <summary>
     ''' Field order and sizes must match the Win32 MSG structure, because it is passed by reference
     ''' to PeekMessage.

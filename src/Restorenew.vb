@@ -55,9 +55,8 @@ Public Class Restorenew
                     ' The date goes into the folder name as day_month_year and the time as
                     ' hh_mm_ss. Colons are not allowed in Windows file names.
                     Dim BackupPath As String = strbackup & "\PM5Backup" & Format(Date.Today, "dd_MM_yyyy") & " " & Replace(TimeString, ":", "_")
-                    ' AllDialogs shows the copy progress and any error dialogs. Cancelling raises
-                    ' an exception, which is handled below.
-                    My.Computer.FileSystem.CopyFile(dbConnections.curDBase, BackupPath & "\PM5jubaldb.vdb5", FileIO.UIOption.AllDialogs)
+                    ' A failed copy raises an exception, which is handled below.
+                    My.Computer.FileSystem.CopyFile(dbConnections.curDBase, BackupPath & "\PM5jubaldb.vdb5")
                 Catch ex As Exception
                     setStatusStrip()
                     ' If the user answers Yes, the restore goes ahead with no copy of the current

@@ -27,6 +27,7 @@ Partial Class SavedPLs
         Me.tsbOpenSelPL = New System.Windows.Forms.ToolStripButton()
         Me.tsbPreviewPL = New System.Windows.Forms.ToolStripButton()
         Me.tsbDeleteSelPL = New System.Windows.Forms.ToolStripButton()
+        Me.tsbExportPL = New System.Windows.Forms.ToolStripButton()
         Me.lbPL = New System.Windows.Forms.ListBox()
         Me.tsPL.SuspendLayout()
         Me.SuspendLayout()
@@ -37,7 +38,7 @@ Partial Class SavedPLs
         Me.tsPL.Font = New System.Drawing.Font("Microsoft Sans Serif", 36.0!)
         Me.tsPL.ForeColor = System.Drawing.Color.Black
         Me.tsPL.ImageScalingSize = New System.Drawing.Size(32, 32)
-        Me.tsPL.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbOpenSelPL, Me.tsbPreviewPL, Me.tsbDeleteSelPL})
+        Me.tsPL.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbOpenSelPL, Me.tsbPreviewPL, Me.tsbDeleteSelPL, Me.tsbExportPL})
         Me.tsPL.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.tsPL.Location = New System.Drawing.Point(0, 0)
         Me.tsPL.Name = "tsPL"
@@ -81,6 +82,14 @@ Partial Class SavedPLs
         Me.tsbDeleteSelPL.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.tsbDeleteSelPL.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
+        'tsbExportPL
+        '
+        Me.tsbExportPL.AutoToolTip = False
+        Me.tsbExportPL.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tsbExportPL.Name = "tsbExportPL"
+        Me.tsbExportPL.Size = New System.Drawing.Size(167, 59)
+        Me.tsbExportPL.Text = "Export"
+        '
         'lbPL
         '
         Me.lbPL.BackColor = My.MySettings.Default.Backcolour
@@ -115,5 +124,6 @@ Partial Class SavedPLs
     Friend WithEvents tsbOpenSelPL As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsbPreviewPL As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsbDeleteSelPL As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbExportPL As System.Windows.Forms.ToolStripButton
     Friend WithEvents lbPL As System.Windows.Forms.ListBox
 End Class

@@ -3,7 +3,8 @@ Imports VistaDB
 Imports VistaDB.Provider
 
 ''' <summary>
-''' Lists saved playlists newest first and lets the user open, preview or delete the selected one.
+''' Lists saved playlists newest first and lets the user open, preview, delete or export the
+''' selected one.
 ''' </summary>
 Public Class SavedPLs
     Dim dsPL As DataSet
@@ -122,6 +123,32 @@ Public Class SavedPLs
                 ' The list reloads only after a row was removed.
                 If retval > 0 Then fillPLs()
             End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Exports the selected playlist's songs to a .pmz5 file in a chosen folder, set up as Export
+    ''' sets up its own: a working folder under the temp path, the archive named after the date
+    ''' and time.
+    ''' </summary>
+    Private Sub tsbExportPL_Click(sender As Object, e As EventArgs) Handles tsbExportPL.Click
+        If lbPL.SelectedIndex < 0 Then Exit Sub
+        Dim fD As New FolderBrowserDialog
+        fD.Description = "Destination Folder"
+        If fD.ShowDialog = DialogResult.OK Then
+            Dim strName As String = "PMzip_Export" & Format(Date.Today, "dd_MM_yyyy") & " " & Replace(TimeString, ":", "_")
+            Dim frmExport As New ExportPLsongs
+            frmExport.PLID = CInt(lbPL.SelectedValue)
+            frmExport.backupXML = New xmlIO
+            With frmExport.backupXML
+                .backupFolder = IO.Path.GetTempPath & strName
+                If My.Computer.FileSystem.DirectoryExists(.backupFolder) Then
+                    My.Computer.FileSystem.DeleteDirectory(.backupFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                End If
+                .backupZipFolder = fD.SelectedPath & "\" & strName & ".pmz5"
+                zipFunctions.curZipFile = .backupZipFolder
+            End With
+            frmExport.ShowDialog()
         End If
     End Sub
 End Class

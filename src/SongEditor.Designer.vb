@@ -39,6 +39,8 @@ Partial Class SongEditor
         Me.btnCat = New System.Windows.Forms.Button()
         Me.btnLib = New System.Windows.Forms.Button()
         Me.btnDetails = New System.Windows.Forms.Button()
+        Me.btnBible = New System.Windows.Forms.Button()
+        Me.btnLinks = New System.Windows.Forms.Button()
         Me.tsEditor.SuspendLayout()
         Me.pnlSelectEdit.SuspendLayout()
         Me.TableLayoutPanel1.SuspendLayout()
@@ -124,11 +126,14 @@ Partial Class SongEditor
         Me.TableLayoutPanel1.Controls.Add(Me.btnCat, 2, 1)
         Me.TableLayoutPanel1.Controls.Add(Me.btnLib, 0, 2)
         Me.TableLayoutPanel1.Controls.Add(Me.btnDetails, 1, 2)
+        Me.TableLayoutPanel1.Controls.Add(Me.btnBible, 0, 3)
+        Me.TableLayoutPanel1.Controls.Add(Me.btnLinks, 1, 3)
         Me.TableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel1.Font = New System.Drawing.Font("Microsoft Sans Serif", 36.0!)
         Me.TableLayoutPanel1.Location = New System.Drawing.Point(0, 0)
         Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
-        Me.TableLayoutPanel1.RowCount = 3
+        Me.TableLayoutPanel1.RowCount = 4
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
         Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
@@ -216,6 +221,23 @@ Partial Class SongEditor
         Me.btnDetails.Text = "Other details"
         Me.btnDetails.UseVisualStyleBackColor = True
         '
+        'btnBible
+        '
+        Me.btnBible.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.btnBible.Name = "btnBible"
+        Me.btnBible.TabIndex = 8
+        Me.btnBible.Text = "Bible references"
+        Me.btnBible.UseVisualStyleBackColor = True
+        '
+        'btnLinks
+        '
+        Me.TableLayoutPanel1.SetColumnSpan(Me.btnLinks, 2)
+        Me.btnLinks.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.btnLinks.Name = "btnLinks"
+        Me.btnLinks.TabIndex = 9
+        Me.btnLinks.Text = "Links"
+        Me.btnLinks.UseVisualStyleBackColor = True
+        '
         'SongEditor
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -251,5 +273,7 @@ Partial Class SongEditor
     Friend WithEvents btnCat As Button
     Friend WithEvents btnLib As Button
     Friend WithEvents btnDetails As Button
+    Friend WithEvents btnBible As Button
+    Friend WithEvents btnLinks As Button
     Friend WithEvents tsbReturn As ToolStripButton
 End Class

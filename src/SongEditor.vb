@@ -292,9 +292,20 @@ Public Class SongEditor
         intCurrentIndex = 8
         setpanels()
     End Sub
+
+    Private Sub btnBible_Click(sender As Object, e As EventArgs) Handles btnBible.Click
+        intCurrentIndex = 9
+        setpanels()
+    End Sub
+
+    Private Sub btnLinks_Click(sender As Object, e As EventArgs) Handles btnLinks.Click
+        intCurrentIndex = 10
+        setpanels()
+    End Sub
     ''' <summary>
     ''' intCurrentIndex selects the view: 0 is the section grid, 1 to 7 are chords, music, lyrics,
-    ''' titles, authors, categories and libraries, and any other value shows details.
+    ''' titles, authors, categories and libraries, 9 and 10 are Bible references and links, and any
+    ''' other value shows details.
     ''' </summary>
     Private Sub setpanels()
         Dim drawPanel As UserControl = Nothing
@@ -395,6 +406,27 @@ Public Class SongEditor
                     End If
                     drawPanel = pnlLibraries
                     tslDesc.Text = "Libraries"
+                Case 9
+                    If pnlBible Is Nothing Then
+                        pnlBible = New EditBibleRefs(mbEdit, maintSong)
+                        AddHandler pnlBible.Ontagchanged, AddressOf EnableSave
+                        pnlBible.LoadSettings()
+                    End If
+                    drawPanel = pnlBible
+                    tslDesc.Text = "Bible references"
+                Case 10
+                    If pnlLinks Is Nothing Then
+                        pnlLinks = New EditLinks(mbEdit, maintSong)
+                        AddHandler pnlLinks.Ontagchanged, AddressOf EnableSave
+                        Try
+                            pnlLinks.LoadSettings()
+                        Catch ex As Exception
+                            ShowMessageBox("Error loading song links", getLangMessage("Error"), "OK", "")
+                            Exit Sub
+                        End Try
+                    End If
+                    drawPanel = pnlLinks
+                    tslDesc.Text = "Links"
                 Case Else
                     If pnlDetails Is Nothing Then
 

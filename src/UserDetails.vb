@@ -1480,11 +1480,11 @@ Public Class UserDetails
     End Sub
     Sub saveDefaultDisplay()
 
-        If Registry.GetValue(userAppSetting, "DisplayMode", "0") Is Nothing Then
-            Registry.CurrentUser.CreateSubKey("DisplayMode")
+        If Registry.GetValue(userAppSetting, "displaymode", "0") Is Nothing Then
+            Registry.CurrentUser.CreateSubKey("displaymode")
 
         End If
-        Registry.SetValue(userAppSetting, "DisplayMode", pDisplayMode)
+        Registry.SetValue(userAppSetting, "displaymode", pDisplayMode)
     End Sub
     Sub saveAudioVolume()
         If Registry.GetValue(userAppSetting, "AudioVol", "50") Is Nothing Then

@@ -108,7 +108,7 @@ Module VistaDBConn
             ' names.
             strBackup = backupfolder & "\PM5Backup" & Format(Date.Today, "dd_MM_yyyy") & " " & Replace(TimeString(), ":", "_")
             ' The copy is made before the pack, so a backup exists before the file is rewritten.
-            My.Computer.FileSystem.CopyFile(dbConnections.curDataPath & "\PM5jubaldb.vdb5", strBackup & "\PM5jubaldb.vdb5", FileIO.UIOption.AllDialogs)
+            My.Computer.FileSystem.CopyFile(dbConnections.curDataPath & "\PM5jubaldb.vdb5", strBackup & "\PM5jubaldb.vdb5")
             Try
                 VistaDBEngine.Connections.OpenDDA.PackDatabase(dbpath, Nothing, False, AddressOf OnPackInfo)
                 ' setLastPackDate stamps LastBackup too, because the copy above was made in the

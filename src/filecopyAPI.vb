@@ -1,19 +1,14 @@
 Imports System.Runtime.InteropServices
 
-Module filecopyAPI
+Partial Module filecopyAPI
     Private Delegate Function CopyProgressRoutine(ByVal totalFileSize As Long,
                                                 ByVal totalBytesTransferred As Long, ByVal streamSize As Long,
                                                 ByVal streamBytesTransferred As Long, ByVal dwStreamNumber As Integer,
                                                 ByVal dwCallbackReason As Integer, ByVal ByValhSourceFile As Integer,
                                                 ByVal hDestinationFile As Integer, ByVal lpData As Integer) As Integer
 
-    Private Declare Auto Function CopyFileEx Lib "kernel32.dll" (ByVal lpExistingFileName As String, ByVal ByVallpNewFileName As String,
-                                                                     ByVal lpProgressRoutine As CopyProgressRoutine,
-                                                                     ByVal ByVallpData As Integer, ByVal lpBool As Integer,
-                                                                     ByVal dwCopyFlags As Integer) As Integer
-
     ''' <summary>
-    ''' Kept in a module field so the delegate stays reachable while kernel32 calls back into it
+    ''' Kept in a module field so the delegate stays reachable while CopyFileEx calls back into it
     ''' during each copy.
     ''' </summary>
     Private _copyProgressRoutine As CopyProgressRoutine
@@ -63,7 +58,7 @@ Module filecopyAPI
         Next
 
         For Each subFolder In folder.GetDirectories()
-            CopyFiles(subFolder, subFolder.FullName.Replace(ROOTFOLDER, destinationFolder))
+            CopyFiles(subFolder, destinationFolder & "\" & subFolder.Name)
         Next
     End Sub
 

@@ -96,6 +96,7 @@ Partial Class frmHome
         '
         'tsMain
         '
+        Me.tsMain.Font = New System.Drawing.Font("Microsoft Sans Serif", 36.0!)
         Me.tsMain.ImageScalingSize = New System.Drawing.Size(16, 16)
         Me.tsMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbHelp, Me.tsbExit})
         Me.tsMain.Name = "tsMain"
@@ -113,7 +114,7 @@ Partial Class frmHome
         '
         'frmHome
         '
-        Me.ClientSize = New System.Drawing.Size(800, 500)
+        Me.ClientSize = New System.Drawing.Size(1100, 640)
         Me.Controls.Add(Me.tlpMain)
         Me.Controls.Add(Me.tsMain)
         Me.Name = "frmHome"

@@ -13,6 +13,13 @@ Public Class frmHome
             pfc.AddFontFile(fontFile)
         Next
         ff = pfc.Families(CurrentUser.FontIndex)
+        Try
+            Dim h As Integer = New Font(ff, 12).Height
+        Catch ex As ArgumentException
+            ' Mono's GDI+ gives a private font no metrics (Font.Height fails in every label and
+            ' text box); the installed family of the same name has them.
+            ff = New FontFamily(ff.Name)
+        End Try
         setSubChords()
         initialisedb()
         If gDBnotfound Then
@@ -29,7 +36,7 @@ Public Class frmHome
         For Each item As ToolStripItem In tsMain.Items
             item.Text = getLangString(item.Text)
         Next
-        settablelayout(tlpMain, 1.5)
+        settablelayout(tlpMain, 1)
         settoolstrip(tsMain)
     End Sub
 

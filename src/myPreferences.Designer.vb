@@ -23,6 +23,14 @@ Partial Class myPreferences
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(myPreferences))
+        Dim TreeNode1 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("Display")
+        Dim TreeNode2 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("Chord sheets")
+        Dim TreeNode3 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("Colours")
+        Dim TreeNode4 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("Annotations")
+        Dim TreeNode5 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("Tempo")
+        Dim TreeNode6 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("Page turning")
+        Dim TreeNode7 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("Worship music")
+        Dim TreeNode8 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("Playlist", New System.Windows.Forms.TreeNode() {TreeNode7})
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.tvPref = New System.Windows.Forms.TreeView()
@@ -71,7 +79,15 @@ Partial Class myPreferences
         Me.tvPref.HideSelection = False
         Me.tvPref.ItemHeight = 78
         Me.tvPref.Name = "tvPref"
-        Me.tvPref.Nodes.AddRange(New System.Windows.Forms.TreeNode() {CType(resources.GetObject("tvPref.Nodes"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tvPref.Nodes1"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tvPref.Nodes2"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tvPref.Nodes3"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tvPref.Nodes4"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tvPref.Nodes5"), System.Windows.Forms.TreeNode), CType(resources.GetObject("tvPref.Nodes6"), System.Windows.Forms.TreeNode)})
+        TreeNode1.Name = "NodeDisplay"
+        TreeNode2.Name = "NodeColours"
+        TreeNode3.Name = "NodeProgcol"
+        TreeNode4.Name = "NodeAnnots"
+        TreeNode5.Name = "NodeTempo"
+        TreeNode6.Name = "NodePaging"
+        TreeNode7.Name = "NodeBible"
+        TreeNode8.Name = "NodePL"
+        Me.tvPref.Nodes.AddRange(New System.Windows.Forms.TreeNode() {TreeNode1, TreeNode2, TreeNode3, TreeNode4, TreeNode5, TreeNode6, TreeNode8})
         Me.tvPref.ShowLines = False
         '
         'tsMain

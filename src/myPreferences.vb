@@ -30,7 +30,7 @@ Public Class myPreferences
         End If
         ' A node name not listed here leaves selectedTab as Nothing, and the current panel stays
         ' in place.
-        Select Case If(e.Node.Name <> "", e.Node.Name, CStr(e.Node.Tag))
+        Select Case e.Node.Name
             Case "NodeDisplay"
                 selectedTab = EditDisplaySettings
                 Me.tslDesc.Text = "Settings: Display"
@@ -134,5 +134,10 @@ Public Class myPreferences
             Management.BringToFront()
         End If
         Me.Close()
+    End Sub
+
+    Private Sub myPreferences_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' Mono leaves an owned window open when its owner closes: the tempo test goes with this screen.
+        EditTempo.HidePopupWindows()
     End Sub
 End Class

@@ -28,18 +28,31 @@ Public Class pnlColorSettings
 
         If cbFont.SelectedIndex >= 0 Then
             intFF = cbFont.SelectedIndex
-            pFF = pfc.Families(intFF)
+            pFF = fontFamilyAt(intFF)
             If mbfirst = False Then
                 gChgFont = True
                 CurrentUser.fstyle = fstyle
                 CurrentUser.FontIndex = intFF
                 CurrentUser.saveFontFamily()
-                ff = pfc.Families(intFF)
+                ff = fontFamilyAt(intFF)
                 changetextstyle()
             End If
         End If
     End Sub
 
+
+    ''' <summary>
+    ''' The family of a font-list entry. Mono's GDI+ gives a private font no metrics, so there the
+    ''' installed family of the same name is used, as frmHome does for the start-up font.
+    ''' </summary>
+    Private Function fontFamilyAt(i As Integer) As FontFamily
+        Try
+            Dim h As Integer = New Font(pfc.Families(i), 12).Height
+            Return pfc.Families(i)
+        Catch ex As ArgumentException
+            Return New FontFamily(pfc.Families(i).Name)
+        End Try
+    End Function
 
     Private Sub changetextstyle()
 
@@ -161,7 +174,7 @@ Public Class pnlColorSettings
         fstyle = CurrentUser.fstyle
 
         ' FontIndex must lie within pfc.Families or the lookup throws.
-        pFF = pfc.Families(intFF)
+        pFF = fontFamilyAt(intFF)
 
         setChgColour()
 
@@ -193,7 +206,7 @@ Public Class pnlColorSettings
 
         CurrentUser.FontIndex = intFF
         CurrentUser.saveFontFamily()
-        ff = pfc.Families(intFF)
+        ff = fontFamilyAt(intFF)
 
     End Sub
 

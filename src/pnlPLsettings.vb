@@ -24,4 +24,8 @@ Public Class pnlPLsettings
             CurrentUser.saveAutoPL()
         End If
     End Sub
+
+    Private Sub chkPLDisplay_CheckedChanged(sender As Object, e As EventArgs) Handles chkPLDisplay.CheckedChanged
+        Save()
+    End Sub
 End Class

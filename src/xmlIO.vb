@@ -859,32 +859,32 @@ Public Class xmlIO
                 Call getXMLSongTitles(strfilter)
             End If
             If pSaveValid Then
-                If My.Computer.FileSystem.FileExists(backupFolder & "\Data\SongImages.xml") Then
+                If My.Computer.FileSystem.FileExists(backupFolder & "\data\SongImages.xml") Then
                     Call getXMLSongImages(strfilter)
                 End If
             End If
             If pSaveValid Then
-                If My.Computer.FileSystem.FileExists(backupFolder & "\Data\SongAuthors.xml") Then
+                If My.Computer.FileSystem.FileExists(backupFolder & "\data\SongAuthors.xml") Then
                     Call getXMLSongAuthors(strfilter)
                 End If
             End If
             If pSaveValid Then
-                If My.Computer.FileSystem.FileExists(backupFolder & "\Data\SongTopics.xml") Then
+                If My.Computer.FileSystem.FileExists(backupFolder & "\data\SongTopics.xml") Then
                     Call getXMLSongTopics(strfilter)
                 End If
             End If
             If pSaveValid Then
-                If My.Computer.FileSystem.FileExists(backupFolder & "\Data\chordAnnotations.xml") Then
+                If My.Computer.FileSystem.FileExists(backupFolder & "\data\chordAnnotations.xml") Then
                     Call getXMLSongAnnots(strfilter)
                 End If
             End If
             If pSaveValid Then
-                If My.Computer.FileSystem.FileExists(backupFolder & "\Data\BibleRefs.xml") Then
+                If My.Computer.FileSystem.FileExists(backupFolder & "\data\BibleRefs.xml") Then
                     Call getXMLSongBibleRefs(strfilter)
                 End If
             End If
             If pSaveValid Then
-                If My.Computer.FileSystem.FileExists(backupFolder & "\Data\ChordLines.xml") Then
+                If My.Computer.FileSystem.FileExists(backupFolder & "\data\ChordLines.xml") Then
                     Call getXMLChordLines(strfilter)
                 End If
             End If
@@ -914,7 +914,7 @@ Public Class xmlIO
             Call createSongCols(xdtSong)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\Songs.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\Songs.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = False
@@ -1055,7 +1055,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolmusicKey)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongImages.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongImages.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = True
@@ -1144,7 +1144,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolTitle)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongTitles.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongTitles.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = False
@@ -1228,7 +1228,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolForename)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongAuthors.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongAuthors.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = True
@@ -1310,7 +1310,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolSurname)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongTopics.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongTopics.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = True
@@ -1401,7 +1401,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolCanEdit)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongLinks.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongLinks.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = True
@@ -1512,7 +1512,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolCanAssign)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\LinkIcons.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\LinkIcons.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = True
@@ -1596,7 +1596,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolLineText)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\ChordLines.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\ChordLines.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = True
@@ -1698,7 +1698,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolBookName)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongLibs.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongLibs.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = True
@@ -1944,7 +1944,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolpageAnnotation)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\ChordAnnotations.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\chordAnnotations.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = True
@@ -2035,7 +2035,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolTo)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\BibleRefs.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\BibleRefs.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = True
@@ -2192,7 +2192,7 @@ Public Class xmlIO
     Public Sub ImportLibraries(ByVal strFilter As Collection, ByVal strIDs As String)
         'Imports song libraies too
         If pSaveValid Then
-            If My.Computer.FileSystem.FileExists(backupFolder & "\Data\SongLibs.xml") Then
+            If My.Computer.FileSystem.FileExists(backupFolder & "\data\SongLibs.xml") Then
                 Call getXMLSongLibraries(strFilter, strIDs)
             End If
         End If
@@ -2711,7 +2711,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolSongID)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongTitles.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongTitles.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count = 0 Then
                 pSaveValid = False
@@ -2760,7 +2760,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolPartName)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongImages.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongImages.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count > 0 Then
                 xdtSong = xDataSet.Tables(0)
@@ -2786,7 +2786,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolpageAnnotation)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\ChordAnnotations.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\chordAnnotations.xml", System.Data.XmlReadMode.InferSchema)
 
             If xDataSet.Tables.Count > 0 Then
                 xdtSong = xDataSet.Tables(0)
@@ -2816,7 +2816,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolForename)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongAuthors.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongAuthors.xml", System.Data.XmlReadMode.InferSchema)
 
             For Each dt As DataTable In xDataSet.Tables
                 dt.EndLoadData()
@@ -2847,7 +2847,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolSurname)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongTopics.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongTopics.xml", System.Data.XmlReadMode.InferSchema)
 
             For Each dt As DataTable In xDataSet.Tables
                 dt.EndLoadData()
@@ -2885,7 +2885,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolTo)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\BibleRefs.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\BibleRefs.xml", System.Data.XmlReadMode.InferSchema)
 
             For Each dt As DataTable In xDataSet.Tables
                 dt.EndLoadData()
@@ -2917,7 +2917,7 @@ Public Class xmlIO
             xdtSong.Columns.Add(xcolBookName)
 
             'get the import data
-            xDataSet.ReadXml(backupFolder & "\Data\SongLibs.xml", System.Data.XmlReadMode.InferSchema)
+            xDataSet.ReadXml(backupFolder & "\data\SongLibs.xml", System.Data.XmlReadMode.InferSchema)
 
             For Each dt As DataTable In xDataSet.Tables
                 dt.EndLoadData()

@@ -21,8 +21,8 @@ CREATE TABLE Songs (
   SongID            INTEGER PRIMARY KEY AUTOINCREMENT,   -- dbConClass.vb:284 (@@IDENTITY after insert in AddSong)
   Melody            NVARCHAR(50)  COLLATE NOCASE,        -- dbConClass.vb:170 (param VistaDBType.Char; xmlIO.vb:957 size 10; value Trim()-ed VistaDBConn.vb:926)
   SongKey           NVARCHAR(50)  COLLATE NOCASE,        -- xmlIO.vb:958
-  Minor             BIT     DEFAULT 0,                   -- dbConClass.vb:172 (CType(row("Minor"),Boolean) VistaDBConn.vb:837: no DBNull check)
-  UseImage          BIT     DEFAULT 0,                   -- dbConClass.vb:173
+  Minor             BIT     NOT NULL ON CONFLICT REPLACE DEFAULT 0,  -- dbConClass.vb:172 (CType(row("Minor"),Boolean) VistaDBConn.vb:837: no DBNull check; a new song leaves @Minor unset, SongEditor.vb:1097)
+  UseImage          BIT     NOT NULL ON CONFLICT REPLACE DEFAULT 0,  -- dbConClass.vb:173 (unset for a new song too; a NULL takes the default)
   SongFile          NTEXT   COLLATE NOCASE,              -- dbConClass.vb:174 (RTF of chord sheet)
   AudioPath         NVARCHAR(500) COLLATE NOCASE,        -- xmlIO.vb:963
   Notes             NVARCHAR(500) COLLATE NOCASE,        -- xmlIO.vb:964 (editDetails.vb:168 cuts to 500)

@@ -16,6 +16,10 @@ Namespace VistaDB.Provider
         Private mConnString As String = ""
         Friend Inner As SqliteConnection
         Friend CurrentTransaction As VistaDBTransaction
+        ' SQLite locks the whole file for a write transaction, where VistaDB locks rows: a connection
+        ' opened on the same file while another holds a transaction works inside that transaction.
+        Friend Shared ReadOnly Writing As New Dictionary(Of String, VistaDBConnection)
+        Private mBorrowed As Boolean
 
         Public Sub New()
         End Sub
@@ -84,6 +88,15 @@ Namespace VistaDB.Provider
 
         Public Overrides Sub Open()
             If State = ConnectionState.Open Then Return
+            Dim owner As VistaDBConnection = Nothing
+            SyncLock Writing
+                Writing.TryGetValue(DataSource, owner)
+            End SyncLock
+            If owner IsNot Nothing AndAlso owner.Inner IsNot Nothing Then
+                Inner = owner.Inner
+                mBorrowed = True
+                Return
+            End If
             Dim cs As String = "Data Source=" & DataSource & ";FailIfMissing=True"
             If ConnValue("open mode").ToLowerInvariant().Contains("readonly") Then cs &= ";Read Only=True"
             Try
@@ -101,7 +114,10 @@ Namespace VistaDB.Provider
 
         Public Overrides Sub Close()
             If CurrentTransaction IsNot Nothing Then CurrentTransaction.Finish()
-            If Inner IsNot Nothing Then
+            If mBorrowed Then
+                Inner = Nothing
+                mBorrowed = False
+            ElseIf Inner IsNot Nothing Then
                 Inner.Dispose()
                 Inner = Nothing
             End If
@@ -130,6 +146,9 @@ Namespace VistaDB.Provider
 
         Protected Overrides Function BeginDbTransaction(isolationLevel As IsolationLevel) As DbTransaction
             CurrentTransaction = New VistaDBTransaction(Me, Inner.BeginTransaction())
+            SyncLock Writing
+                Writing(DataSource) = Me
+            End SyncLock
             Return CurrentTransaction
         End Function
 
@@ -183,6 +202,9 @@ Namespace VistaDB.Provider
 
         Friend Sub Finish()
             If mConn.CurrentTransaction Is Me Then mConn.CurrentTransaction = Nothing
+            SyncLock VistaDBConnection.Writing
+                If VistaDBConnection.Writing.ContainsKey(mConn.DataSource) AndAlso VistaDBConnection.Writing(mConn.DataSource) Is mConn Then VistaDBConnection.Writing.Remove(mConn.DataSource)
+            End SyncLock
         End Sub
     End Class
 

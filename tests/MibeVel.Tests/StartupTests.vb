@@ -25,6 +25,7 @@ Public Class StartupTests
     <Fact>
     Public Sub UnregisteredStartIsRefusedWhenActivationAnswersCancel()
         Dim started As Boolean = True
+        Dim userBefore = CurrentUser
         OnUI(Sub()
                  WhenShown(Of Activation)(Sub(frm)
                                               frm.btnNext.PerformClick()
@@ -34,6 +35,8 @@ Public Class StartupTests
                  Dim onStartup = GetType(WindowsFormsApplicationBase).GetMethod("OnStartup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                  started = CBool(onStartup.Invoke(app, {New StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)(New List(Of String)))}))
              End Sub)
+        ' The start-up made a new user; the other tests go on with the started one.
+        If userBefore IsNot Nothing Then CurrentUser = userBefore
         Assert.False(UserReg.IsRegistered)
         Assert.False(started)
     End Sub

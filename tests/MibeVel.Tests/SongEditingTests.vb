@@ -1,0 +1,400 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Windows.Forms
+Imports MibeVel
+Imports Xunit
+
+''' <summary>
+''' Adding and editing songs from AllSongs through SongEditor and its panels; what was saved is
+''' read back from the database through the program's own song loading.
+''' </summary>
+Public Class SongEditingTests
+    Implements IDisposable
+
+    Private Const Sheet As String = "C       G" & vbLf & "Amazing grace"
+
+    Public Sub New()
+        Started()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        OnUI(Sub() MibeVel.My.MyProject.Forms.AllSongs.Close())
+    End Sub
+
+    <Fact>
+    Public Sub AddedSongIsSavedWithItsTitleAndChordSheet()
+        Dim title = Unique("Add")
+        Dim s = Stored(NewSong(title))
+        Assert.Equal(title, s.Titles(1).ToString)
+        Assert.Contains("Amazing grace", ConvertRtfToText(s.SongFile))
+        Assert.Contains("Amazing grace", s.Lyrics)
+    End Sub
+
+    <Fact>
+    Public Sub SongWithNoTitleIsRefused()
+        Dim asked As String = ""
+        OnUI(Sub()
+            WhenShown(Of SongEditor)(Sub(ed)
+                ed.btnChords.PerformClick()
+                ed.pnlChords.rtbSong.Text = Sheet
+                ed.tsbReturn.PerformClick()
+                WhenShown(Of frmMessageBox)(Sub(m)
+                    asked = m.tbMessage.Text
+                    WhenShown(Of frmInputBox)(Sub(f) f.cmdCnclBtn.PerformClick())
+                    m.OK_Button.PerformClick()
+                End Sub)
+                ed.tsbSave.PerformClick()
+                ' Still open, on the titles section, and nothing saved.
+                Assert.True(ed.Visible)
+                Assert.Same(ed.pnlTitles, ed.Controls.OfType(Of EditTitles).Single())
+                Assert.Equal(0, ed.maintSong.SongID)
+                ed.mbSaved = True
+                ed.Close()
+            End Sub)
+            Songs().btnAddsong.PerformClick()
+        End Sub)
+        Assert.Equal("Please add at least one title", asked)
+    End Sub
+
+    <Fact>
+    Public Sub TitlesCopyrightAndCCLINumberAreSaved()
+        Dim title = Unique("Titles")
+        Dim second = Unique("Second")
+        Dim id = NewSong(title)
+        EditSong(title, Sub(ed)
+            AddTitle(ed, second)
+            ed.btnTitles.PerformClick()
+            ed.pnlTitles.tbcopyright.Text = "(c) Test"
+            ed.pnlTitles.tbccli.Text = "1234567"
+            ed.tsbReturn.PerformClick()
+        End Sub)
+        Dim s = Stored(id)
+        Assert.Equal({title, second}, s.Titles.Cast(Of Object).Select(Function(t) t.ToString).OrderBy(Function(t) t <> title))
+        Assert.Equal("(c) Test", s.CopyInfo)
+        Assert.Equal("1234567", s.CCLINumber)
+    End Sub
+
+    <Fact>
+    Public Sub ChordSheetKeyTransposePageBreakAndReplaceAreSaved()
+        Dim title = Unique("Chords")
+        Dim id = NewSong(title)
+        EditSong(title, Sub(ed)
+            ed.btnChords.PerformClick()
+            With ed.pnlChords
+                .chgKey.SelectedIndex = 4                  ' +2: C -> D
+                .rtbSong.Select(.rtbSong.TextLength, 0)
+                .InsertPageBreakToolStripMenuItem.PerformClick()
+                .tsbReplace.PerformClick()
+                Dim r = Application.OpenForms.OfType(Of frmReplace).Single()
+                r.tbFind.Text = "grace"
+                r.tbReplace.Text = "love"
+                WhenShown(Of frmMessageBox)(Sub(m) m.OK_Button.PerformClick())
+                r.btnReplaceAll.PerformClick()
+                r.Close()
+            End With
+            ed.tsbReturn.PerformClick()
+        End Sub)
+        Dim s = Stored(id)
+        Dim text = ConvertRtfToText(s.SongFile)
+        Assert.Equal("D", s.SongKey.CurrentKey)
+        Assert.StartsWith("D       A" & vbLf & "Amazing love", text)
+        Assert.Contains("<page break>", text)
+    End Sub
+
+    <Fact>
+    Public Sub CapoChordsShowTheShapeToPlayBesideEachChord()
+        Dim s As New Song With {.sLanguage = 0, .fSize = 12}
+        Dim key As New SongKey(0) With {.CurrentKey = "G", .TransposeKey = "F"}
+        Dim txt As String = ""
+        OnUI(Sub()
+            ' As the full-screen display prepares the capo key before drawing the sheet.
+            key.setKeyCol(key.TransposeKey)
+            Dim rtb As New RichTextBoxPrintCtrl With {.WordWrap = False, .Text = "G       D" & vbLf & "Amazing grace"}
+            CreateCapoChords(rtb, s, key)
+            txt = rtb.Text
+        End Sub)
+        Assert.StartsWith("G(F)", txt)
+        Assert.Contains("D(C)", txt)
+        Assert.EndsWith("Amazing grace", txt)
+    End Sub
+
+    <Fact>
+    Public Sub LyricsBoldFromChordSheetAndFindAreSaved()
+        Dim id = NewSong(Unique("Lyrics"), Sub(ed)
+            ed.btnLyrics.PerformClick()
+            With ed.pnlLyrics
+                .tsbChords.PerformClick()
+                .rtbLyrics.SelectAll()
+                .tbrBold.PerformClick()
+                .rtbLyrics.Select(0, 0)
+                .cmFind.PerformClick()
+                Dim f = Application.OpenForms.OfType(Of frmFind).Single()
+                f.tbFind.Text = "grace"
+                f.btnFindNext.PerformClick()
+                Assert.Equal("grace", .rtbLyrics.SelectedText)
+                f.Close()
+            End With
+            ed.tsbReturn.PerformClick()
+        End Sub)
+        Dim s = Stored(id)
+        Assert.Contains("Amazing grace", s.Lyrics)
+        Assert.Contains("\b", s.LyricsFile)
+    End Sub
+
+    <Fact>
+    Public Sub TagsAuthorCategoryBibleLibraryAndDetailsAreSaved()
+        Dim title = Unique("Tags")
+        Dim surname = Unique("Author")
+        Dim category = Unique("Cat")
+        Dim library = Unique("Lib")
+        Dim id = NewSong(title)
+        EditSong(title, Sub(ed)
+            ed.btnAuthor.PerformClick()
+            WhenShown(Of NewAuthor)(Sub(na)
+                WhenShown(Of AddAuthor)(Sub(aa)
+                    aa.tbSurname.Text = surname
+                    aa.btnSave.PerformClick()
+                End Sub)
+                na.brnNewAuthor.PerformClick()
+                na.btnOK.PerformClick()
+            End Sub)
+            ed.pnlAuthors.AddToList()
+            ed.tsbReturn.PerformClick()
+            ed.btnCat.PerformClick()
+            WhenShown(Of NewTopic)(Sub(nt)
+                Answer(category)
+                nt.btnAddNew.PerformClick()
+                nt.TopicsListBox.SelectedIndex = nt.TopicsListBox.FindStringExact(category)
+                nt.btnOK.PerformClick()
+            End Sub)
+            ed.pnlTopics.AddToList()
+            ed.tsbReturn.PerformClick()
+            ed.btnLib.PerformClick()
+            WhenShown(Of NewLibrary)(Sub(nl)
+                Answer(library)
+                nl.btnNew.PerformClick()
+                nl.lbLibraries.SelectedIndex = nl.lbLibraries.FindStringExact(library)
+                nl.OK_Button.PerformClick()
+            End Sub)
+            ed.pnlLibraries.AddToList()
+            ed.tsbReturn.PerformClick()
+            ed.btnBible.PerformClick()
+            WhenShown(Of AddBible)(Sub(ab)
+                ab.tbverses.Text = "1-3"
+                ab.btnOK.PerformClick()
+            End Sub)
+            ed.pnlBible.AddToList()
+            ed.tsbReturn.PerformClick()
+            ed.btnDetails.PerformClick()
+            ed.pnlDetails.tbTempo.Text = "96"
+            ed.pnlDetails.btnTestTempo.PerformClick()
+            Assert.True(Application.OpenForms.OfType(Of Tempo).Single().Visible)
+            ed.pnlDetails.tbMelody.Text = "12345"
+            ed.pnlDetails.rtbNotes.Text = "Slowly"
+            ed.tsbReturn.PerformClick()
+        End Sub)
+        Dim s = Stored(id)
+        Assert.Equal(surname, s.mySongAuthors(0).Surname)
+        Assert.Equal(category, s.Topics(0).TopicDesc)
+        Assert.Equal(library, s.mySongLibraries(0).BookName)
+        Assert.Equal("1-3", s.mySongBiblerefs(0).Verses)
+        Assert.Equal(96, s.Tempo)
+        Assert.Equal("12345", s.Melody)
+        Assert.Contains("Slowly", ConvertRtfToText(s.Notes))
+    End Sub
+
+    <Fact>
+    Public Sub LinkWithANewIconIsSaved()
+        Dim icon = Unique("Icon")
+        Dim png = Path.Combine(Path.GetTempPath(), icon & ".png")
+        Using b As New Bitmap(64, 64)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
+        Dim id = NewSong(Unique("Link"), Sub(ed)
+            ed.btnLinks.PerformClick()
+            WhenShown(Of assignLinkIcons)(Sub(al)
+                ' The new icon's form asks for its picture while it loads.
+                PickFile(png, Sub() WhenShown(Of AddLinkIcon)(Sub(ai)
+                    ai.tbName.Text = icon
+                    ai.tbURL.Text = "https://example.org/song"
+                    ai.tsbSave.PerformClick()
+                End Sub))
+                al.tsbNew.PerformClick()
+                al.tsbAssign.PerformClick()
+            End Sub)
+            ed.pnlLinks.AddToList()
+            ed.tsbReturn.PerformClick()
+        End Sub)
+        Assert.Equal(icon, Stored(id).SLinks(0).LinkName)
+    End Sub
+
+    <Fact>
+    Public Sub DuplicateIsANewSongAndDeleteRemovesIt()
+        Dim title = Unique("Dup")
+        Dim id = NewSong(title)
+        Dim copy = Unique("Copy")
+        Dim copyId As Integer
+        OnUI(Sub()
+            Dim all = Pick(title)
+            WhenShown(Of SongEditor)(Sub(ed)
+                Dim sng = ed.maintSong
+                AddTitle(ed, copy)
+                ed.tsbSave.PerformClick()
+                copyId = sng.SongID
+            End Sub)
+            all.btnDuplicate.PerformClick()
+        End Sub)
+        Assert.NotEqual(id, copyId)
+        Assert.Contains("Amazing grace", ConvertRtfToText(Stored(copyId).SongFile))
+        OnUI(Sub()
+            Dim all = Pick(copy)
+            WhenShown(Of frmMessageBox)(Sub(m)
+                WhenShown(Of frmMessageBox)(Sub(m2) m2.OK_Button.PerformClick())
+                m.OK_Button.PerformClick()
+            End Sub)
+            all.btnDeleteSong.PerformClick()
+            Assert.Equal(-1, all.lbTitles.FindStringExact(copy))
+        End Sub)
+        Assert.Equal(0, Stored(copyId).Titles.Count)
+        Assert.Equal(1, Stored(id).Titles.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ChordSheetPreviewsFullScreenAndPrintsToAFile()
+        Dim title = Unique("Print")
+        NewSong(title, Sub(ed)
+            ed.btnChords.PerformClick()
+            ed.pnlChords.tsbPreview.PerformClick()
+            Dim fs = MibeVel.My.MyProject.Forms.EditorFullScreen
+            Assert.True(fs.Visible)
+            fs.Close()
+            ed.tsbReturn.PerformClick()
+        End Sub)
+        Dim file = Path.Combine(Path.GetTempPath(), Unique("chords") & ".png")
+        OnUI(Sub()
+            Dim all = Pick(title)
+            WhenShown(Of PrintSizeDialog)(Sub(p) p.btnOK.PerformClick())
+            WhenShown(Of PrintPreviewDialog)(Sub(p) p.Close())
+            all.btnPrint.PerformClick()
+            ' Mono prints and previews only to an installed printer: the document's first page is
+            ' drawn here on an A4 page image instead, and saved.
+            Using page As New Bitmap(827, 1169), g = Graphics.FromImage(page)
+                g.Clear(Color.White)
+                Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Rectangle(100, 100, 627, 969), New Rectangle(0, 0, 827, 1169), Nothing)
+                For Each raise In {"OnBeginPrint", "OnPrintPage"}
+                    GetType(Drawing.Printing.PrintDocument).GetMethod(raise, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(all.PrintDocument1, {If(raise = "OnPrintPage", e, New Drawing.Printing.PrintEventArgs())})
+                Next
+                page.Save(file, Imaging.ImageFormat.Png)
+            End Using
+        End Sub)
+        ' The title and the sheet below it are drawn dark on the page.
+        Using bmp As New Bitmap(file)
+            Assert.Contains(Enumerable.Range(100, 140).SelectMany(Function(y) Enumerable.Range(95, 300).Select(Function(x) bmp.GetPixel(x, y).GetBrightness())), Function(b) b < 0.5)
+        End Using
+    End Sub
+
+    ' ---- the user's steps in AllSongs and the editor ----
+
+    Private Shared Function Unique(what As String) As String
+        Return what & " " & Guid.NewGuid.ToString("N").Substring(0, 12)
+    End Function
+
+    ' AllSongs -> Add song: a title and a chord sheet, then work on the open editor, then Save.
+    Private Function NewSong(title As String, Optional work As Action(Of SongEditor) = Nothing) As Integer
+        Dim id As Integer
+        OnUI(Sub()
+            WhenShown(Of SongEditor)(Sub(ed)
+                AddTitle(ed, title)
+                ed.btnChords.PerformClick()
+                ed.pnlChords.rtbSong.Text = Sheet
+                ed.tsbReturn.PerformClick()
+                If work IsNot Nothing Then work(ed)
+                Dim sng = ed.maintSong
+                ed.tsbSave.PerformClick()
+                id = sng.SongID
+            End Sub)
+            Songs().btnAddsong.PerformClick()
+        End Sub)
+        Assert.True(id > 0)
+        Return id
+    End Function
+
+    ' AllSongs: the song picked, Edit, work on the open editor, then Save.
+    Private Sub EditSong(title As String, work As Action(Of SongEditor))
+        OnUI(Sub()
+            Dim all = Pick(title)
+            WhenShown(Of SongEditor)(Sub(ed)
+                work(ed)
+                ed.tsbSave.PerformClick()
+                Assert.False(ed.Visible)
+            End Sub)
+            all.btnEdit.PerformClick()
+        End Sub)
+    End Sub
+
+    ' The Titles section's Add button (shown first on a duplicate), answered with the title.
+    Private Sub AddTitle(ed As SongEditor, title As String)
+        If ed.pnlSelectEdit.Visible Then ed.btnTitles.PerformClick()
+        Answer(title)
+        ed.pnlTitles.AddToList()
+        ed.tsbReturn.PerformClick()
+    End Sub
+
+    ' The next input box answered with text.
+    Private Sub Answer(text As String)
+        WhenShown(Of frmInputBox)(Sub(f)
+            f.inptxtbox.Text = text
+            f.cmdOKBtn.PerformClick()
+        End Sub)
+    End Sub
+
+    ' The next file dialog answered with the file: its name typed and Open pressed; then nxt.
+    Private Sub PickFile(file As String, nxt As Action)
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+            Dim dlg = Application.OpenForms.OfType(Of Form).Where(Function(f) f.Visible).Select(Function(f) Descendants(f).ToList()).FirstOrDefault(Function(c) c.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Open"))
+            If dlg Is Nothing Then Exit Sub
+            tmr.Dispose()
+            dlg.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
+            nxt()
+            dlg.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+        End Sub
+        tmr.Start()
+    End Sub
+
+    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
+
+    ' AllSongs shown; on an empty library its Load says so, and the user answers OK.
+    Private Function Songs() As AllSongs
+        Dim all = MibeVel.My.MyProject.Forms.AllSongs
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+            Dim m = Application.OpenForms.OfType(Of frmMessageBox).FirstOrDefault(Function(f) f.Visible)
+            If m IsNot Nothing Then m.OK_Button.PerformClick()
+        End Sub
+        tmr.Start()
+        all.Show()
+        tmr.Dispose()
+        Return all
+    End Function
+
+    ' The title clicked in AllSongs' list, waiting for the song to load.
+    Private Function Pick(title As String) As AllSongs
+        Dim all = Songs()
+        all.lbTitles.SelectedIndex = all.lbTitles.FindStringExact(title)
+        Dim until = Date.Now.AddSeconds(20)
+        While all.lblTitle.Text <> title And Date.Now < until
+            Application.DoEvents()
+        End While
+        Return all
+    End Function
+
+    ' The song as the program loads it from the database.
+    Private Function Stored(id As Integer) As Song
+        Dim s As New Song
+        OnUI(Sub() VistaDBConn.setThisSong(s, id))
+        Return s
+    End Function
+End Class
