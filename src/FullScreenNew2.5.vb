@@ -228,9 +228,9 @@ Partial Public Class FullScreenNew2
             curPLSong.PLDisplayText = rtbhidden.Rtf
             DisplayrtbSong(curPLSong.PLDisplayText)
         Else
-            CType(curSongs(mySong.SongID), Song).SongKey.TransValue = sint  'changed 9/4/24
-            CType(curSongs(mySong.SongID), Song).CapoKey.CurrentKey = mySong.SongKey.TransposeKey 'changed 9/4/24
-            CType(curSongs(mySong.SongID), Song).CapoDisplayText = mySong.CapoDisplayText
+            CType(curSongs(mySong.SongID.ToString), Song).SongKey.TransValue = sint  'changed 9/4/24
+            CType(curSongs(mySong.SongID.ToString), Song).CapoKey.CurrentKey = mySong.SongKey.TransposeKey 'changed 9/4/24
+            CType(curSongs(mySong.SongID.ToString), Song).CapoDisplayText = mySong.CapoDisplayText
             mySong.DisplayText = rtbhidden.Rtf
             DisplayrtbSong(mySong.DisplayText)
         End If

@@ -126,6 +126,7 @@ Partial Class Management
         Me.tsMain.Font = New System.Drawing.Font("Microsoft Sans Serif", 36.0!)
         Me.tsMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbStart})
         Me.tsMain.Name = "tsMain"
+        Me.tsMain.Size = New System.Drawing.Size(1000, 62)
         '
         'tsbStart
         '
@@ -134,7 +135,7 @@ Partial Class Management
         '
         'Management
         '
-        Me.ClientSize = New System.Drawing.Size(1000, 800)
+        Me.ClientSize = New System.Drawing.Size(1000, 900)
         Me.Controls.Add(Me.tlpMain)
         Me.Controls.Add(Me.tsMain)
         Me.Name = "Management"

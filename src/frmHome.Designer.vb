@@ -100,6 +100,7 @@ Partial Class frmHome
         Me.tsMain.ImageScalingSize = New System.Drawing.Size(16, 16)
         Me.tsMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbHelp, Me.tsbExit})
         Me.tsMain.Name = "tsMain"
+        Me.tsMain.Size = New System.Drawing.Size(1100, 62)
         '
         'tsbHelp
         '

@@ -129,6 +129,8 @@ Public Class SheetMusicTests
         fs.scFS.Panel2Collapsed = True
         fs.Show()
         MibeVel.My.MyProject.Forms.AllSongs.fScreenLoaded = True
+        ' Leaving full screen clears the flag again, as its Escape key does.
+        AddHandler fs.FormClosed, Sub() MibeVel.My.MyProject.Forms.AllSongs.fScreenLoaded = False
         fs.setupPL()
         fs.listType = 1
         fs.mbDisplayNow = True
