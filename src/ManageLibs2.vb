@@ -287,7 +287,7 @@ Public Class ManageLibs2
 
                                     Dim idx As Integer = SongBookBindingSource.Find("BookName", stResp)
                                     If idx >= 0 Then
-                                        SongBookBindingSource.Position = idx
+                                        cbLibrary.SelectedIndex = idx
                                         thisLibrary = stResp
                                         fillLibSongs()
                                         fillSongs()
@@ -631,7 +631,7 @@ Public Class ManageLibs2
                 intCItem = SongBookBindingSource.Find("BookName", strLibName)
 
                 If intCItem >= 0 Then
-                    SongBookBindingSource.Position = intCItem
+                    cbLibrary.SelectedIndex = intCItem
                 End If
                 thisLibrary = strLibName
                 'now update colLibraries
