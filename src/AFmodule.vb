@@ -1374,7 +1374,7 @@ Module AFmodule
                                                         ' index 4 like the character. When the built line
                                                         ' has already passed that index, one space is used
                                                         ' instead.
-                                                        If pos2 >= strChorddLine.Length Then
+                                                        If pos2 > strChorddLine.Length Then
                                                             spcnt = pos2 - 1 - strChorddLine.Length
                                                         Else
                                                             spcnt = 1

@@ -1148,12 +1148,16 @@ Public Class EditMusic
 
                     .mySong = New Song
                     .mySong.curDisplay = 1
+                    .mySong.ppsMusic = pps
                     EditorFullScreen.mySong.Images = New PMPart
                     Dim ppaths As MusicPage
                     For i = 0 To ThumbnailEx1.ItemCount - 1
                         ppaths = pImages.Item(i)
                         EditorFullScreen.mySong.Images.Add(pImages.Item(i))
                     Next
+                    .WindowState = FormWindowState.Maximized
+                    .TopMost = True
+                    .Show()
                 End If
             End With
         End If

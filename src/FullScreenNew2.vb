@@ -201,8 +201,8 @@ Partial Public Class FullScreenNew2
     ''' Font wraps a GDI+ handle and is IDisposable. A font replaced here without Dispose keeps its
     ''' handle until finalization.
     ''' </summary>
-    Private annFont As Font
-    Private annSFont As Font
+    Private annFont As Font = New Font(ff, CurrentUser.AnnotTextSize)
+    Private annSFont As Font = New Font(ff, CurrentUser.AnnotTextSize)
     Private pShapeOpacity As Single
 
     Private pLineOpacity As Single

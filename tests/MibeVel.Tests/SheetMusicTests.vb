@@ -80,12 +80,164 @@ Public Class SheetMusicTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ChordsImportedFromAPdfsTextAreSavedWithTheSong()
+        Dim pdf = NewPdf()
+        Dim songID = EditNewSong("PDF chords " & Guid.NewGuid().ToString("N"), Sub(ed)
+            ed.btnChords.PerformClick()
+            WhenFileAsked(pdf)
+            WhenShown(Of ChordPDFtip)(Sub(t) t.btnOK.PerformClick())
+            ' The import screen answers once its PDF is shown (its Load lets events run while it loads).
+            Dim answer As Action(Of ImportChordsPDF2) = Nothing
+            answer = Sub(f)
+                If Not (f.SplitContainer1.Panel2.Enabled AndAlso Viewers(f).Any(Function(g) g.PageCount > 0)) Then WhenShown(answer) : Exit Sub
+                f.btnExtract.PerformClick()
+                f.SaveToolStripButton.PerformClick()
+            End Sub
+            WhenShown(answer)
+            ed.pnlChords.tsbpdf.PerformClick()
+            Assert.Contains("Page one words", ed.pnlChords.rtbSong.Text)
+        End Sub)
+        Dim s As New Song
+        OnUI(Sub() VistaDBConn.setThisSong(s, songID))
+        Assert.Contains("Page one words", s.SongFile)
+    End Sub
+
+    <Fact>
+    Public Sub ScannedPageBecomesTheSongsMusicPage()
+        Dim songID = EditNewSong("Scanned " & Guid.NewGuid().ToString("N"), Sub(ed)
+            WhenShown(Of SelectMusicInput)(Sub(si) si.btnScan.PerformClick())
+            WhenShown(Of Scanning)(Sub(f)
+                f.btnScan.PerformClick()
+                f.btnAddPage.PerformClick()
+                f.tsbSave.PerformClick()
+            End Sub)
+            ed.btnMusic.PerformClick()
+        End Sub)
+        Dim pages = SongPages(songID)
+        Assert.Equal(1, pages.Count)
+        Using img = Image.FromFile(PicFile(pages(0)))
+            Assert.True(img.Width > 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MusicEditorPreviewsThePagesFullScreen()
+        EditNewSong("Preview " & Guid.NewGuid().ToString("N"), Sub(ed)
+            ImportPdfPages(ed)
+            ed.pnlMusic.tsbPreview.PerformClick()
+            Dim fs = MibeVel.My.MyProject.Forms.EditorFullScreen
+            Application.DoEvents()
+            Assert.True(fs.Visible)
+            Assert.True(Viewers(fs).Any(Function(g) g.PageCount > 0))
+            fs.Close()
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EditedPageCroppedAndBrightenedIsTheSongsSavedPage()
+        Dim songID = EditNewSong("Edited " & Guid.NewGuid().ToString("N"), Sub(ed)
+            ImportPdfPages(ed)
+            WhenShown(Of EditImage)(Sub(f)
+                Dim v = Viewers(f).First()
+                Drag(v, New Point(v.Width \ 4, v.Height \ 4), New Point(v.Width * 3 \ 4, v.Height * 3 \ 4))
+                f.tsCrop.PerformClick()
+                f.tsAdjust.PerformClick()
+                f.tbBrightness.Value = 50
+                GetType(TrackBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.tbBrightness, {EventArgs.Empty})
+                f.btnApply.PerformClick()
+                f.tsUpdatePage.PerformClick()
+            End Sub)
+            ed.pnlMusic.tsbEdit.PerformClick()
+        End Sub)
+        Dim pages = SongPages(songID)
+        Assert.Equal(2, pages.Count)
+        Assert.StartsWith("PM5_modify_", pages(1))
+        Using img As New Bitmap(PicFile(pages(1)))
+            Assert.True(img.Width < 1275 AndAlso img.Height < 1650)
+            ' The black bar under the text is lifted to grey by the brightness.
+            Dim column = Enumerable.Range(0, img.Height).Select(Function(y) img.GetPixel(img.Width \ 2, y).R).ToList()
+            Assert.True(column.Min() > 0 AndAlso column.Min() < 200)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MarksPageLinksPenShapesTextAndLinksAreSavedWithThePage()
+        Dim songID = SongFromPdf("Annotation tools " & Guid.NewGuid().ToString("N"))
+        OnUI(Sub()
+                 Dim v = ShowFullScreen(songID)
+                 Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
+                 Dim p = Function(x As Double, y As Double) New Point(CInt(v.Width * x), CInt(v.Height * y))
+                 Drag(v, p(0.5, 0.5), p(0.5, 0.5))
+                 ' A mark picked in its window, and a page link (page 1 is picked as the window opens), each placed by a click.
+                 fs.tsbMarkers.PerformClick()
+                 Dim marks = Application.OpenForms.OfType(Of InsertMark).First()
+                 marks.tsbBar.PerformClick()
+                 Dim mark = marks.flpChords.Controls.OfType(Of Label).First(Function(l) l.Text = "1")
+                 GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(mark, {EventArgs.Empty})
+                 Drag(v, p(0.3, 0.3), p(0.3, 0.3))
+                 fs.tsPageJump.PerformClick()
+                 Drag(v, p(0.7, 0.3), p(0.7, 0.3))
+                 Assert.Equal(2, v.GetAnnotationCount())
+                 For Each tool As ToolStripItem In {fs.tsbFinePen, fs.tsbRectangle, fs.tsbEllipse, fs.tsbStraightline, fs.tsText, fs.tsLink}
+                     tool.PerformClick()
+                     Drag(v, p(0.2, 0.6), p(0.4, 0.7))
+                 Next
+                 Assert.Equal(8, v.GetAnnotationCount())
+                 fs.tsmSave.PerformClick()
+                 fs.Close()
+             End Sub)
+        OnUI(Sub()
+                 Assert.Equal(8, ShowFullScreen(songID).GetAnnotationCount())
+                 MibeVel.My.MyProject.Forms.FullScreenNew2.Close()
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BurnedAnnotationsBecomeANewPageImageAndDeleteAllClearsThePage()
+        Dim songID = SongFromPdf("Burned " & Guid.NewGuid().ToString("N"))
+        OnUI(Sub()
+                 Dim v = ShowFullScreen(songID)
+                 Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
+                 Dim p = Function(x As Double, y As Double) New Point(CInt(v.Width * x), CInt(v.Height * y))
+                 Drag(v, p(0.5, 0.5), p(0.5, 0.5))
+                 fs.tsbRect.PerformClick()
+                 Drag(v, p(0.4, 0.6), p(0.6, 0.8))
+                 WhenShown(Of frmMessageBox)(Sub(f) f.OK_Button.PerformClick())
+                 fs.tsBurnAnnot.PerformClick()
+                 Assert.Equal(0, v.GetAnnotationCount())
+                 fs.tsbRectangle.PerformClick()
+                 Drag(v, p(0.2, 0.2), p(0.3, 0.3))
+                 Assert.Equal(1, v.GetAnnotationCount())
+                 WhenShown(Of frmMessageBox)(Sub(f) f.OK_Button.PerformClick())
+                 fs.tsmDeleteAll.PerformClick()
+                 Assert.Equal(0, v.GetAnnotationCount())
+                 ' Nothing was saved since the burn, and the program says so.
+                 WhenShown(Of frmMessageBox)(Sub(f) f.OK_Button.PerformClick())
+                 fs.tsmSave.PerformClick()
+                 fs.Close()
+             End Sub)
+        Dim page = SongPages(songID)(0)
+        Assert.StartsWith("PM5_burnAnnot_", page)
+        Using img As New Bitmap(PicFile(page))
+            ' The highlight now lies in the page image itself, below the page's text and bar.
+            Assert.NotEqual(Color.White.ToArgb(), img.GetPixel(img.Width \ 2, img.Height * 7 \ 10).ToArgb())
+        End Using
+        OnUI(Sub()
+                 Assert.Equal(0, ShowFullScreen(songID).GetAnnotationCount())
+                 MibeVel.My.MyProject.Forms.FullScreenNew2.Close()
+             End Sub)
+    End Sub
+
 #Region "Helpers"
     ''' <summary>Adds a song through the song editor with one title and the pages of a two-page PDF, imported on the PDF import screen; returns its SongID.</summary>
     Private Function SongFromPdf(title As String) As Integer
+        Return EditNewSong(title, AddressOf ImportPdfPages)
+    End Function
+
+    ''' <summary>A new song in the song editor with one title; the edit runs, the song is saved and its SongID returned.</summary>
+    Private Function EditNewSong(title As String, edit As Action(Of SongEditor)) As Integer
         Started()
-        Dim pdf = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pdf")
-        MakePdf(pdf, {"C      G", "Page one words", "Am     F", "Page two words"})
         Dim songID As Integer = 0
         OnUI(Sub()
                  Dim ed As New SongEditor With {.mbEdit = False, .mbEditTags = False}
@@ -98,16 +250,7 @@ Public Class SheetMusicTests
                  ed.btnTitles.PerformClick()
                  ed.pnlTitles.AddToList()
                  ed.tsbSongEditor.PerformClick()
-                 ' A song without pages asks at once how to add one; the PDF comes from the import screen.
-                 WhenShown(Of SelectMusicInput)(Sub(si) si.tsbCancel.PerformClick())
-                 ed.btnMusic.PerformClick()
-                 Dim ni As New MusicImportPDF(pdf) With {.intStartPageNo = ed.pnlMusic.pImages.Count, .activeParent = ed}
-                 WhenShown(Of MusicImportPDF)(Sub(f)
-                                                  f.tsbSelAll.PerformClick()
-                                                  f.btnSave.PerformClick()
-                                                  f.tsbSave.PerformClick()
-                                              End Sub)
-                 ni.ShowDialog()
+                 edit(ed)
                  ed.tsbSave.PerformClick()
                  If Not ed.IsDisposed Then ed.Close()
                  Using con As New VistaDBConnection(dbConnections.curConString)
@@ -120,6 +263,27 @@ Public Class SheetMusicTests
         Assert.True(songID > 0)
         Return songID
     End Function
+
+    ''' <summary>On the music panel: a song without pages asks at once how to add one; the PDF's pages come from the import screen.</summary>
+    Private Shared Sub ImportPdfPages(ed As SongEditor)
+        Dim pdf = NewPdf()
+        WhenShown(Of SelectMusicInput)(Sub(si) si.tsbCancel.PerformClick())
+        ed.btnMusic.PerformClick()
+        Dim ni As New MusicImportPDF(pdf) With {.intStartPageNo = ed.pnlMusic.pImages.Count, .activeParent = ed}
+        WhenShown(Of MusicImportPDF)(Sub(f)
+                                         f.tsbSelAll.PerformClick()
+                                         f.btnSave.PerformClick()
+                                         f.tsbSave.PerformClick()
+                                     End Sub)
+        ni.ShowDialog()
+    End Sub
+
+    Private Shared Function NewPdf() As String
+        Dim pdf = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pdf")
+        MakePdf(pdf, {"C      G", "Page one words", "Am     F", "Page two words"})
+        Return pdf
+    End Function
+
 
     ''' <summary>The song shown full screen as AllSongs shows it; returns the viewer of its first page.</summary>
     Private Shared Function ShowFullScreen(songID As Integer) As GdPicture14.GdViewer
@@ -141,7 +305,7 @@ Public Class SheetMusicTests
     End Function
 
     Private Shared Function Viewers(c As Control) As IEnumerable(Of GdPicture14.GdViewer)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is GdPicture14.GdViewer, {CType(x, GdPicture14.GdViewer)}, Viewers(x)))
+        Return Descendants(c).OfType(Of GdPicture14.GdViewer)()
     End Function
 
     Private Shared Function NewSong() As Song
@@ -174,7 +338,7 @@ Public Class SheetMusicTests
         Return (picFolder & "\" & name).Replace("\", "/")
     End Function
 
-    ''' <summary>A press, a move and a release of the left button on a viewer, as the user's drag.</summary>
+    ''' <summary>A press, a move, a release and the click of the left button on a viewer, as the user's drag.</summary>
     Private Shared Sub Drag(c As Control, a As Point, b As Point)
         Dim raise = Sub(name As String, p As Point)
                         c.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
@@ -183,6 +347,7 @@ Public Class SheetMusicTests
         raise("OnMouseMove", New Point((a.X + b.X) \ 2, (a.Y + b.Y) \ 2))
         raise("OnMouseMove", b)
         raise("OnMouseUp", b)
+        raise("OnClick", b)
     End Sub
 
     ''' <summary>A small PDF written by hand: one letter-size page per two lines of text, with a black bar under the text.</summary>

@@ -214,7 +214,7 @@ Public Class SongEditingTests
             ed.btnLinks.PerformClick()
             WhenShown(Of assignLinkIcons)(Sub(al)
                 ' The new icon's form asks for its picture while it loads.
-                PickFile(png, Sub() WhenShown(Of AddLinkIcon)(Sub(ai)
+                WhenFileAsked(png, Sub() WhenShown(Of AddLinkIcon)(Sub(ai)
                     ai.tbName.Text = icon
                     ai.tbURL.Text = "https://example.org/song"
                     ai.tsbSave.PerformClick()
@@ -275,7 +275,13 @@ Public Class SongEditingTests
             Dim all = Pick(title)
             WhenShown(Of PrintSizeDialog)(Sub(p) p.btnOK.PerformClick())
             WhenShown(Of PrintPreviewDialog)(Sub(p) p.Close())
+            ' Mono's preview says "No printers are installed." in a box of its own, at times before
+            ' the preview shows; the user presses OK.
+            Dim noPrinter As New Timer With {.Interval = 100}
+            AddHandler noPrinter.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm").ToList().ForEach(Sub(f) f.Close())
+            noPrinter.Start()
             all.btnPrint.PerformClick()
+            noPrinter.Dispose()
             ' Mono prints and previews only to an installed printer: the document's first page is
             ' drawn here on an A4 page image instead, and saved.
             Using page As New Bitmap(827, 1169), g = Graphics.FromImage(page)
@@ -347,24 +353,6 @@ Public Class SongEditingTests
             f.cmdOKBtn.PerformClick()
         End Sub)
     End Sub
-
-    ' The next file dialog answered with the file: its name typed and Open pressed; then nxt.
-    Private Sub PickFile(file As String, nxt As Action)
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-            Dim dlg = Application.OpenForms.OfType(Of Form).Where(Function(f) f.Visible).Select(Function(f) Descendants(f).ToList()).FirstOrDefault(Function(c) c.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Open"))
-            If dlg Is Nothing Then Exit Sub
-            tmr.Dispose()
-            dlg.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = file
-            nxt()
-            dlg.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
-        End Sub
-        tmr.Start()
-    End Sub
-
-    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Descendants(x)))
-    End Function
 
     ' AllSongs shown; on an empty library its Load says so, and the user answers OK.
     Private Function Songs() As AllSongs

@@ -91,4 +91,25 @@ Public Module TestStart
                              End Sub
         tmr.Start()
     End Sub
+
+    ''' <summary>
+    ''' On the UI thread: answers the next file-open dialog with the file, as the user types its
+    ''' name (then does more, if given) and presses Open.
+    ''' </summary>
+    Public Sub WhenFileAsked(file As String, Optional more As Action = Nothing)
+        Dim tmr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 Dim dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                                 If dlg Is Nothing Then Exit Sub
+                                 tmr.Dispose()
+                                 Descendants(dlg).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                 If more IsNot Nothing Then more()
+                                 Descendants(dlg).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    Public Function Descendants(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
 End Module
