@@ -596,7 +596,8 @@ Partial Public Class PMBoxIntegrationAF
             If (mySaveFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK _
             And .FileName.Length > 0) Then
                 ' The log is written as plain text under an .rtf name, so formatting is not kept.
-                rtf.SaveFile(.FileName, RichTextBoxStreamType.PlainText)
+                ' (Mono's SaveFile in plain text splits wrapped lines and at times throws.)
+                IO.File.WriteAllText(.FileName, rtf.Text)
             End If
         End With
     End Sub

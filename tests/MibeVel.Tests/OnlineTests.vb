@@ -151,6 +151,7 @@ Public Class OnlineTests
         ' Another computer: a fresh library in a new data folder.
         Dim oldDb As String = CurrentUser.dBaseName
         Dim fresh = Path.Combine(Path.GetTempPath(), "lib-" & Guid.NewGuid.ToString("N"))
+        Dim log = Path.Combine(fresh, "download log.rtf")
         Directory.CreateDirectory(fresh)
         Try
             OnUI(Sub()
@@ -180,6 +181,10 @@ Public Class OnlineTests
                     Assert.Equal(1, CInt(Scalar(cn, "Select count(*) from Songs where songGUID = @p0 and DefaultTitle = @p1", songGuid, title)))
                     Assert.Equal(1, CInt(Scalar(cn, "Select count(*) from PlaylistDetails inner join Playlists on Playlists.PLID = PlaylistDetails.PLID where PLName = @p0 and songGUID = @p1", plName, songGuid)))
                 End Using
+                ' The download log shown and saved to a file.
+                box.btnLog.PerformClick()
+                WhenFileAsked(log)
+                box.btnSavePMlog.PerformClick()
                 box.Close()
             End Sub)
             Assert.Contains("Song added: " & title, downSong)
@@ -187,6 +192,7 @@ Public Class OnlineTests
             Assert.Contains("Playlist downloaded: " & plName, downPL)
             Assert.Contains("Playlist deleted - " & plName, delPL)
             Assert.Contains("Song deleted - " & title, delSong)
+            Assert.Contains(title, File.ReadAllText(log))
         Finally
             OnUI(Sub()
                 CurrentUser.dBaseName = oldDb

@@ -93,8 +93,8 @@ Public Module TestStart
     End Sub
 
     ''' <summary>
-    ''' On the UI thread: answers the next file-open dialog with the file, as the user types its
-    ''' name (then does more, if given) and presses Open.
+    ''' On the UI thread: answers the next file dialog with the file, as the user types its name
+    ''' (then does more, if given) and presses Open or Save.
     ''' </summary>
     Public Sub WhenFileAsked(file As String, Optional more As Action = Nothing)
         Dim tmr As New System.Windows.Forms.Timer With {.Interval = 100}
@@ -104,7 +104,7 @@ Public Module TestStart
                                  tmr.Dispose()
                                  Descendants(dlg).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
                                  If more IsNot Nothing Then more()
-                                 Descendants(dlg).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                 Descendants(dlg).OfType(Of Button).First(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", ""))).PerformClick()
                              End Sub
         tmr.Start()
     End Sub
