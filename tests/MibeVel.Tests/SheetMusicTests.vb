@@ -162,6 +162,32 @@ Public Class SheetMusicTests
     End Sub
 
     <Fact>
+    Public Sub PageLinkSavedOnThePageJumpsToItsPage()
+        Dim songID = SongFromPdf("Page link " & Guid.NewGuid().ToString("N"))
+        OnUI(Sub()
+                 Dim v = ShowFullScreen(songID)
+                 Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
+                 Dim mid = New Point(v.Width \ 2, v.Height \ 2)
+                 Drag(v, mid, mid)
+                 fs.tsPageJump.PerformClick()
+                 Application.OpenForms.OfType(Of InsertGoTo).First().cbPages.SelectedIndex = 1
+                 Drag(v, mid, mid)
+                 fs.tsmSave.PerformClick()
+                 fs.Close()
+             End Sub)
+        OnUI(Sub()
+                 Dim v = ShowFullScreen(songID)
+                 Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
+                 Dim mid = New Point(v.Width \ 2, v.Height \ 2)
+                 Assert.StartsWith("1 of 2", fs.lblpaging.Text)
+                 Cursor.Position = v.PointToScreen(mid)
+                 Drag(v, mid, mid)
+                 Assert.StartsWith("2 of 2", fs.lblpaging.Text)
+                 fs.Close()
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MarksPageLinksPenShapesTextAndLinksAreSavedWithThePage()
         Dim songID = SongFromPdf("Annotation tools " & Guid.NewGuid().ToString("N"))
         OnUI(Sub()
