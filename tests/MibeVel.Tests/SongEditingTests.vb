@@ -274,11 +274,10 @@ Public Class SongEditingTests
         OnUI(Sub()
             Dim all = Pick(title)
             WhenShown(Of PrintSizeDialog)(Sub(p) p.btnOK.PerformClick())
-            WhenShown(Of PrintPreviewDialog)(Sub(p) p.Close())
-            ' Mono's preview says "No printers are installed." in a box of its own, at times before
-            ' the preview shows; the user presses OK.
+            ' Mono's preview says "No printers are installed." in a box of its own, at times while
+            ' the preview opens; the user closes both, for as long as either shows.
             Dim noPrinter As New Timer With {.Interval = 100}
-            AddHandler noPrinter.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm").ToList().ForEach(Sub(f) f.Close())
+            AddHandler noPrinter.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso (f.GetType().Name = "MessageBoxForm" OrElse TypeOf f Is PrintPreviewDialog)).ToList().ForEach(Sub(f) f.Close())
             noPrinter.Start()
             all.btnPrint.PerformClick()
             noPrinter.Dispose()
