@@ -14,6 +14,7 @@ Imports Xunit
 Public Module TestStart
     Private uiThread As Thread
     Private loadError As ExceptionDispatchInfo
+    Private stuck As ManualResetEventSlim
     Private ReadOnly work As New System.Collections.Concurrent.BlockingCollection(Of Action)
 
     ''' <summary>
@@ -38,6 +39,8 @@ Public Module TestStart
             uiThread.SetApartmentState(ApartmentState.STA)
             uiThread.Start()
         End If
+        ' A thread still held by an earlier action would only make this one wait out its time too.
+        If stuck IsNot Nothing AndAlso Not stuck.IsSet Then Throw New TimeoutException("The UI thread is still busy with an earlier test.")
         Dim err As ExceptionDispatchInfo = Nothing
         Dim done As New ManualResetEventSlim
         work.Add(Sub()
@@ -50,7 +53,10 @@ Public Module TestStart
                      End Try
                      done.Set()
                  End Sub)
-        If Not done.Wait(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("The UI thread is still busy: a dialog may be waiting for an answer.")
+        If Not done.Wait(TimeSpan.FromMinutes(2)) Then
+            stuck = done
+            Throw New TimeoutException("The UI thread is still busy: a dialog may be waiting for an answer.")
+        End If
         If err IsNot Nothing Then err.Throw()
     End Sub
 
