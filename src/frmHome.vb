@@ -12,14 +12,7 @@ Public Class frmHome
         For Each fontFile As String In Directory.GetFiles(fontFolder)
             pfc.AddFontFile(fontFile)
         Next
-        ff = pfc.Families(CurrentUser.FontIndex)
-        Try
-            Dim h As Integer = New Font(ff, 12).Height
-        Catch ex As ArgumentException
-            ' Mono's GDI+ gives a private font no metrics (Font.Height fails in every label and
-            ' text box); the installed family of the same name has them.
-            ff = New FontFamily(ff.Name)
-        End Try
+        ff = fontFamilyAt(CurrentUser.FontIndex)
         setSubChords()
         initialisedb()
         If gDBnotfound Then
@@ -39,6 +32,19 @@ Public Class frmHome
         settablelayout(tlpMain, 1)
         settoolstrip(tsMain)
     End Sub
+
+    ''' <summary>
+    ''' The family of a font-list entry. Mono's GDI+ gives a private font no metrics (Font.Height
+    ''' fails in every label and text box); there the installed family of the same name is used.
+    ''' </summary>
+    Public Shared Function fontFamilyAt(i As Integer) As FontFamily
+        Try
+            Dim h As Integer = New Font(pfc.Families(i), 12).Height
+            Return pfc.Families(i)
+        Catch ex As ArgumentException
+            Return New FontFamily(pfc.Families(i).Name)
+        End Try
+    End Function
 
     ''' <summary>
     ''' The chord suffixes that IsChordLn and the chord builder read. IsChordLn compares from

@@ -28,31 +28,18 @@ Public Class pnlColorSettings
 
         If cbFont.SelectedIndex >= 0 Then
             intFF = cbFont.SelectedIndex
-            pFF = fontFamilyAt(intFF)
+            pFF = frmHome.fontFamilyAt(intFF)
             If mbfirst = False Then
                 gChgFont = True
                 CurrentUser.fstyle = fstyle
                 CurrentUser.FontIndex = intFF
                 CurrentUser.saveFontFamily()
-                ff = fontFamilyAt(intFF)
+                ff = frmHome.fontFamilyAt(intFF)
                 changetextstyle()
             End If
         End If
     End Sub
 
-
-    ''' <summary>
-    ''' The family of a font-list entry. Mono's GDI+ gives a private font no metrics, so there the
-    ''' installed family of the same name is used, as frmHome does for the start-up font.
-    ''' </summary>
-    Private Function fontFamilyAt(i As Integer) As FontFamily
-        Try
-            Dim h As Integer = New Font(pfc.Families(i), 12).Height
-            Return pfc.Families(i)
-        Catch ex As ArgumentException
-            Return New FontFamily(pfc.Families(i).Name)
-        End Try
-    End Function
 
     Private Sub changetextstyle()
 
@@ -174,7 +161,7 @@ Public Class pnlColorSettings
         fstyle = CurrentUser.fstyle
 
         ' FontIndex must lie within pfc.Families or the lookup throws.
-        pFF = fontFamilyAt(intFF)
+        pFF = frmHome.fontFamilyAt(intFF)
 
         setChgColour()
 
@@ -206,7 +193,7 @@ Public Class pnlColorSettings
 
         CurrentUser.FontIndex = intFF
         CurrentUser.saveFontFamily()
-        ff = fontFamilyAt(intFF)
+        ff = frmHome.fontFamilyAt(intFF)
 
     End Sub
 

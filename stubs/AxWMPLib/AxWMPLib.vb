@@ -6,14 +6,13 @@ Namespace AxWMPLib
 
     ''' <summary>
     ''' A plain player device for the program's own PMmediaplayer: it loads a file by URL, plays,
-    ''' pauses and stops, and keeps its state and the time played. It makes no sound.
+    ''' pauses and stops, and keeps its state. It makes no sound.
     ''' </summary>
     Public Class AxWindowsMediaPlayer
         Inherits System.ComponentModel.Component
 
         Private pURL As String = ""
         Private pState As WMPLib.WMPPlayState = WMPLib.WMPPlayState.wmppsUndefined
-        Private pClock As New System.Diagnostics.Stopwatch
 
         Public Event PlayStateChange(ByVal sender As Object, ByVal NewState As WMPLib.WMPPlayState)
 
@@ -26,7 +25,6 @@ Namespace AxWMPLib
                 Return pURL
             End Get
             Set(value As String)
-                pClock.Reset()
                 If value Is Nothing Then value = ""
                 pURL = value
                 If pURL <> "" AndAlso System.IO.File.Exists(pURL) Then
@@ -43,28 +41,18 @@ Namespace AxWMPLib
             End Get
         End Property
 
-        ''' <summary>Seconds played since the file was loaded or stopped.</summary>
-        Public ReadOnly Property currentPosition As Double
-            Get
-                Return pClock.Elapsed.TotalSeconds
-            End Get
-        End Property
-
         Public Sub play()
             If pState = WMPLib.WMPPlayState.wmppsUndefined Then Exit Sub
-            pClock.Start()
             setState(WMPLib.WMPPlayState.wmppsPlaying)
         End Sub
 
         Public Sub pause()
             If pState <> WMPLib.WMPPlayState.wmppsPlaying Then Exit Sub
-            pClock.Stop()
             setState(WMPLib.WMPPlayState.wmppsPaused)
         End Sub
 
         Public Sub [stop]()
             If pState = WMPLib.WMPPlayState.wmppsUndefined Then Exit Sub
-            pClock.Reset()
             setState(WMPLib.WMPPlayState.wmppsStopped)
         End Sub
 

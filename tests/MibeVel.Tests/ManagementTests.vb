@@ -107,18 +107,6 @@ Public Class ManagementTests
         Assert.True(cond(), "timed out")
     End Sub
 
-    Private Shared Function Sql(text As String, ParamArray values() As Object) As Object
-        Using con As New VistaDBConnection(dbConnections.curConString)
-            con.Open()
-            Using cmd As New VistaDBCommand(text, con)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     Private Shared Function U() As String
         Return Guid.NewGuid.ToString("N").Substring(0, 12)
     End Function

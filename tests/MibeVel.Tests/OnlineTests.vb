@@ -120,15 +120,12 @@ Public Class OnlineTests
         Dim songGuid As String = Nothing, img As String = Nothing
         OnUI(Sub()
             Dim id = NewSong(title)
-            Using cn As New VistaDBConnection(dbConnections.curConString)
-                cn.Open()
-                songGuid = Scalar(cn, "Select songGUID from Songs where SongID = @p0", id)
-                img = Scalar(cn, "Select ImgPath from SongImages where SongID = @p0", id)
-                Scalar(cn, "Insert into Playlists(PLName, CreateDate, MaintDate) values(@p0, @p1, @p1)", plName, Now)
-                Dim plid = Scalar(cn, "Select max(PLID) from Playlists")
-                Scalar(cn, "Insert into PlaylistDetails(PLID, SongID, SongKey, UseImage, Notes, FSize, ImgToPage, CreateDate, DefaultDisplay, SongType, posn, keyFlat, Title, TransVal, CapoKey, DisplayCapo, MaintDate, songGUID) " &
-                       "values(@p0, @p1, 'C', 0, '', 12, 0, @p2, 0, 0, 1, 0, @p3, 0, 'C', 0, @p2, @p4)", plid, id, Now, title, songGuid)
-            End Using
+            songGuid = Sql("Select songGUID from Songs where SongID = @p0", id)
+            img = Sql("Select ImgPath from SongImages where SongID = @p0", id)
+            Sql("Insert into Playlists(PLName, CreateDate, MaintDate) values(@p0, @p1, @p1)", plName, Now)
+            Dim plid = Sql("Select max(PLID) from Playlists")
+            Sql("Insert into PlaylistDetails(PLID, SongID, SongKey, UseImage, Notes, FSize, ImgToPage, CreateDate, DefaultDisplay, SongType, posn, keyFlat, Title, TransVal, CapoKey, DisplayCapo, MaintDate, songGUID) " &
+                "values(@p0, @p1, 'C', 0, '', 12, 0, @p2, 0, 0, 1, 0, @p3, 0, 'C', 0, @p2, @p4)", plid, id, Now, title, songGuid)
         End Sub)
         Dim box = OpenBox(user)
         Dim upSong = "", upPL = "", meter = ""
@@ -176,11 +173,8 @@ Public Class OnlineTests
                 SelectRow(box.dgvPMBox, "DefaultTitle", title)
                 delSong = RunOp(box.btnDeleteRow, True)
                 Assert.Null(FindRow(box.dgvPMBox, "DefaultTitle", title))
-                Using cn As New VistaDBConnection(dbConnections.curConString)
-                    cn.Open()
-                    Assert.Equal(1, CInt(Scalar(cn, "Select count(*) from Songs where songGUID = @p0 and DefaultTitle = @p1", songGuid, title)))
-                    Assert.Equal(1, CInt(Scalar(cn, "Select count(*) from PlaylistDetails inner join Playlists on Playlists.PLID = PlaylistDetails.PLID where PLName = @p0 and songGUID = @p1", plName, songGuid)))
-                End Using
+                Assert.Equal(1, CInt(Sql("Select count(*) from Songs where songGUID = @p0 and DefaultTitle = @p1", songGuid, title)))
+                Assert.Equal(1, CInt(Sql("Select count(*) from PlaylistDetails inner join Playlists on Playlists.PLID = PlaylistDetails.PLID where PLName = @p0 and songGUID = @p1", plName, songGuid)))
                 ' The download log shown and saved to a file.
                 box.btnLog.PerformClick()
                 WhenFileAsked(log)
@@ -441,15 +435,6 @@ Public Class OnlineTests
             t.Rows.Add(img, 1)
             Assert.Equal("", VistaDBConn.UpdateImages(cmd, id, ds, "C", cmd))
             Return id
-        End Using
-    End Function
-
-    Private Shared Function Scalar(cn As VistaDBConnection, sql As String, ParamArray values As Object()) As Object
-        Using cmd As New VistaDBCommand(sql, cn)
-            For i = 0 To values.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, values(i))
-            Next
-            Return cmd.ExecuteScalar()
         End Using
     End Function
 End Class

@@ -118,4 +118,17 @@ Public Module TestStart
     Public Function Descendants(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Descendants(x)))
     End Function
+
+    ''' <summary>Runs text on the current library with values as @p0, @p1, ... and returns the first value.</summary>
+    Public Function Sql(text As String, ParamArray values() As Object) As Object
+        Using con As New VistaDB.Provider.VistaDBConnection(dbConnections.curConString)
+            con.Open()
+            Using cmd As New VistaDB.Provider.VistaDBCommand(text, con)
+                For i = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
 End Module
