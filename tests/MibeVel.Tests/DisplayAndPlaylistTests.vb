@@ -327,7 +327,7 @@ Public Class DisplayAndPlaylistTests
     Private Shared Sub WhenDialog(answer As Action(Of Form), isIt As Func(Of Form, Boolean))
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
-                                 Dim frm = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso isIt(x))
+                                 Dim frm = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) Ready(x) AndAlso isIt(x))
                                  If frm Is Nothing Then Exit Sub
                                  tmr.Dispose()
                                  answer(frm)

@@ -32,7 +32,7 @@ Public Class ManagementTests
         End Function
         Private Sub Tick(sender As Object, e As EventArgs)
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If Not f.Visible Then Continue For
+                If Not Ready(f) Then Continue For
                 If TypeOf f Is frmMessageBox Then
                     Dim m = CType(f, frmMessageBox)
                     Messages.Add(m.tbMessage.Text)

@@ -94,7 +94,7 @@ Public Class OnlineTests
             SelectRow(box.dgvLocal, "DefaultTitle", title)
             Dim tmr As New Timer With {.Interval = 100}
             AddHandler tmr.Tick, Sub()
-                Dim mb = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.Visible)
+                Dim mb = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso Ready(f))
                 If mb Is Nothing Then Exit Sub
                 tmr.Stop()
                 caption = mb.Text

@@ -228,7 +228,7 @@ Public Class PreferencesTests
         btn.SelectedColor = c
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
-                                 Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Modal)
+                                 Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) Ready(f) AndAlso f.Modal)
                                  If dlg Is Nothing Then Exit Sub
                                  tmr.Dispose()
                                  dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()

@@ -54,7 +54,7 @@ Public Class ScreensTests
     Private Shared Function AnswerDialogs() As Timer
         Dim tmr As New Timer With {.Interval = 150}
         AddHandler tmr.Tick, Sub()
-                                 For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(d) d.Visible AndAlso d.Modal AndAlso TypeOf d IsNot SongEditor).ToList()
+                                 For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(d) Ready(d) AndAlso d.Modal AndAlso TypeOf d IsNot SongEditor).ToList()
                                      Dim mb = TryCast(f, frmMessageBox)
                                      Dim seen = current & " -> " & f.GetType().Name & " " & f.Text
                                      If Not expectedDialogs.Any(Function(x) seen.StartsWith(x)) Then failures.Add(seen & If(mb IsNot Nothing, ": " & mb.tbMessage.Text, ""))

@@ -277,7 +277,7 @@ Public Class SongEditingTests
             ' Mono's preview says "No printers are installed." in a box of its own, at times while
             ' the preview opens; the user closes both, for as long as either shows.
             Dim noPrinter As New Timer With {.Interval = 100}
-            AddHandler noPrinter.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso (f.GetType().Name = "MessageBoxForm" OrElse TypeOf f Is PrintPreviewDialog)).ToList().ForEach(Sub(f) f.Close())
+            AddHandler noPrinter.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) Ready(f) AndAlso (f.GetType().Name = "MessageBoxForm" OrElse TypeOf f Is PrintPreviewDialog)).ToList().ForEach(Sub(f) f.Close())
             noPrinter.Start()
             all.btnPrint.PerformClick()
             noPrinter.Dispose()
@@ -358,7 +358,7 @@ Public Class SongEditingTests
         Dim all = MibeVel.My.MyProject.Forms.AllSongs
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
-            Dim m = Application.OpenForms.OfType(Of frmMessageBox).FirstOrDefault(Function(f) f.Visible)
+            Dim m = Application.OpenForms.OfType(Of frmMessageBox).FirstOrDefault(Function(f) Ready(f))
             If m IsNot Nothing Then m.OK_Button.PerformClick()
         End Sub
         tmr.Start()

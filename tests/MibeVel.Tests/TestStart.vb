@@ -83,13 +83,21 @@ Public Module TestStart
     End Sub
 
     ''' <summary>
+    ''' A form ready for a user: shown, its Load done and its Shown raised (Mono makes a form
+    ''' Visible during its Load, where a timer can tick inside the Load's DoEvents).
+    ''' </summary>
+    Public Function Ready(f As Form) As Boolean
+        Return f.Visible AndAlso CBool(GetType(Form).GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+    End Function
+
+    ''' <summary>
     ''' On the UI thread: answers the next shown form of type T (a dialog shown modally by the
     ''' code under test) from inside its modal loop.
     ''' </summary>
     Public Sub WhenShown(Of T As Form)(answer As Action(Of T))
         Dim tmr As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
-                                 Dim frm = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                                 Dim frm = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) Ready(f))
                                  If frm Is Nothing Then Exit Sub
                                  tmr.Stop()
                                  tmr.Dispose()
@@ -105,7 +113,7 @@ Public Module TestStart
     Public Sub WhenFileAsked(file As String, Optional more As Action = Nothing)
         Dim tmr As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
-                                 Dim dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                                 Dim dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) Ready(f) AndAlso f.GetType().Name = "DialogForm")
                                  If dlg Is Nothing Then Exit Sub
                                  tmr.Dispose()
                                  Descendants(dlg).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
