@@ -993,10 +993,10 @@ Public Class EditMusic
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim mybuff As String = ""
                     For Each thisimage In .FileNames
-                        Dim J() As String = Split(thisimage, "\")
+                        Dim J() As String
                         Dim fExists As Boolean = False
-                        fname = J(J.Length - 1)
-                        fpath = Mid(thisimage, 1, thisimage.Length - fname.Length - 1)
+                        fname = System.IO.Path.GetFileName(thisimage)
+                        fpath = System.IO.Path.GetDirectoryName(thisimage)
 
                         'check that file is not already in pictures folder
                         If fpath <> picFolder Then

@@ -122,6 +122,20 @@ Public Class SheetMusicTests
     End Sub
 
     <Fact>
+    Public Sub ImageFilePageBecomesTheSongsMusicPage()
+        Dim file = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName, "page.png")
+        Using bmp As New Bitmap(200, 300)
+            bmp.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        Dim songID = EditNewSong("Image page " & Guid.NewGuid().ToString("N"), Sub(ed)
+            WhenShown(Of SelectMusicInput)(Sub(si) si.btnImage.PerformClick())
+            WhenFileAsked(file)
+            ed.btnMusic.PerformClick()
+        End Sub)
+        Assert.Equal({"page.png"}, SongPages(songID))
+    End Sub
+
+    <Fact>
     Public Sub MusicEditorPreviewsThePagesFullScreen()
         EditNewSong("Preview " & Guid.NewGuid().ToString("N"), Sub(ed)
             ImportPdfPages(ed)
