@@ -70,8 +70,7 @@ Public Class SavedPLs
     Private Sub tsbPreviewPL_Click(sender As Object, e As EventArgs) Handles tsbPreviewPL.Click
         If lbPL.SelectedIndex >= 0 Then
             Try
-                curPlaylist = New Playlist
-                With curPlaylist
+                With New Playlist
                     .PlaylistName = dsPL.Tables(0).Rows(lbPL.SelectedIndex).Item("PLName").ToString()
                     .PLID = CInt(lbPL.SelectedValue)
                     Dim y = New ViewPlaylist(.PLID)

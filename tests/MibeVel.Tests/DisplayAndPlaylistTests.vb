@@ -213,7 +213,6 @@ Public Class DisplayAndPlaylistTests
                                            End Sub)
                  f.btnSavePL.PerformClick()
                  plid = curPlaylist.PLID
-                 ClearPlaylist(f)
                  Dim pnl = OpenSaved(f, plid)
                  Dim preview As New List(Of String)
                  WhenShown(Of ViewPlaylist)(Sub(v)
@@ -222,6 +221,9 @@ Public Class DisplayAndPlaylistTests
                                             End Sub)
                  pnl.tsbPreviewPL.PerformClick()
                  Assert.Equal({"Sp" & tag & " b", "Sp" & tag & " a"}, preview)
+                 ' The preview leaves the current playlist as it was.
+                 Assert.Equal("b a", Order(f))
+                 ClearPlaylist(f)
                  pnl.tsbOpenSelPL.PerformClick()
                  Assert.Equal("b a", Order(f))
                  ' Played full screen: next song, the playlist panel and the entry's notes.
