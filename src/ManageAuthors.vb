@@ -159,7 +159,7 @@ Public Class ManageAuthors
             ' filter on the binding source.
             tbforename.Text = RptDataSet.allAuthors.Rows(lbAuthors.SelectedIndex).Item("forename").ToString
             tbSurname.Text = RptDataSet.allAuthors.Rows(lbAuthors.SelectedIndex).Item("surname").ToString
-            strOrigAuthor = tbSurname.Text + " " + tbforename.Text
+            strOrigAuthor = tbforename.Text + " " + tbSurname.Text
             mbAdd = False
             showpopup()
             tbforename.Focus()

@@ -254,11 +254,16 @@ Public Class ManagementTests
                      frm.tbSurname.Text = surname
                      frm.btnSave.PerformClick()
                      Dim authorID = CInt(Sql("Select AuthorID from Author where Surname = @p0", surname))
+                     ' A song of the author's, its author text as the program writes it.
+                     Dim songID = MakeSong("Authored " & U())
+                     Sql("Insert into AuthorLink(AuthorID, SongID) values(@p0, @p1); Update Songs set Author = @p2 where SongID = @p1", authorID, songID, "Ann " & surname)
                      frm.lbAuthors.SelectedValue = authorID
                      frm.btnEdit.PerformClick()
                      frm.tbforename.Text = "Anne"
                      frm.btnSave.PerformClick()
                      Assert.Equal("Anne", Sql("Select Forename from Author where AuthorID = @p0", authorID))
+                     Assert.Equal("Anne " & surname, Sql("Select Author from Songs where SongID = @p0", songID))
+                     Sql("Delete from AuthorLink where SongID = @p0", songID)
                      frm.lbAuthors.SelectedValue = authorID
                      frm.btnRemove.PerformClick()
                      Assert.Null(Sql("Select AuthorID from Author where AuthorID = @p0", authorID))
