@@ -14,11 +14,13 @@ Public Class Management
     End Sub
 
     ''' <summary>
-    ''' The screens opened with Show return through Management.Show, so the hub hides meanwhile.
+    ''' The hub hides while a screen it opened shows, and shows again when that screen closes,
+    ''' unless the screen went to the home form.
     ''' </summary>
     Private Sub openScreen(frm As Form)
         frm.Show()
         Hide()
+        AddHandler frm.FormClosed, Sub() If Not frmHome.Visible Then Show()
     End Sub
 
     Private Sub btnBackup_Click(sender As Object, e As EventArgs) Handles btnBackup.Click

@@ -388,12 +388,16 @@ Public Class ManagementTests
                  MakeSong(title)
                  Dim before = Describe(title)
                  Dim target = NewFolder()
+                 ' Management opened from home, which hides: it shows again as each screen it opened closes.
+                 Dim home = MibeVel.My.MyProject.Forms.frmHome
+                 home.btnManagement.PerformClick()
                  Using ans As New Answers(target)
                      Dim frm = Open(Of Backupnew)(Mgmt.btnBackup)
                      WaitFor(Function() frm.btnBackup.Enabled)
                      frm.btnBackup.PerformClick()
                      Assert.Equal({"Backup completed"}, ans.Messages)
                  End Using
+                 Assert.True(Mgmt.Visible AndAlso Not home.Visible)
                  Dim backup = Directory.GetDirectories(target).Single()
                  Sql("Update Songs set DefaultTitle = @p1 where DefaultTitle = @p0", title, title & " changed")
                  MakeSong(later)
@@ -404,6 +408,9 @@ Public Class ManagementTests
                      frm.btnBackup.PerformClick()
                      Assert.Equal("Restore finished", ans.Messages.Last())
                  End Using
+                 Assert.True(Mgmt.Visible)
+                 Mgmt.tsbStart.PerformClick()
+                 Assert.True(home.Visible)
                  Assert.Equal(before, Describe(title))
                  Assert.Null(Sql("Select SongID from Songs where DefaultTitle = @p0", later))
              End Sub)
