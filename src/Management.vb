@@ -37,7 +37,7 @@ Public Class Management
 
     Private Sub btnImport_Click(sender As Object, e As EventArgs) Handles btnImport.Click
         frmImp = Nothing
-        If ImportPMzip.ShowDialog() = DialogResult.OK AndAlso frmImp IsNot Nothing Then frmImp.ShowDialog()
+        If New ImportPMzip().ShowDialog() = DialogResult.OK AndAlso frmImp IsNot Nothing Then frmImp.ShowDialog()
     End Sub
 
     Private Sub btnLibraries_Click(sender As Object, e As EventArgs) Handles btnLibraries.Click

@@ -304,22 +304,28 @@ Public Class ManagementTests
                  Assert.Equal(fresh, Unix(dbConnections.curDataPath))
                  Assert.Equal(0L, Count("Songs"))
                  Dim log As List(Of String)
-                 Using ans As New Answers(pmz)
+                 ' The same package imported twice in a row: the second finds its songs there already.
+                 Using ans As New Answers(pmz, pmz)
                      log = ans.Logs
-                     WhenShown(Of ImportPMzip)(Sub(f)
-                                                   f.btnBrowse.PerformClick()
-                                                   f.btnNext.PerformClick()
-                                                   f.btnAll.PerformClick()
-                                                   f.btnImport.PerformClick()
-                                               End Sub)
-                     Click(Mgmt.btnImport)
+                     For Each time In {1, 2}
+                         WhenShown(Of ImportPMzip)(Sub(f)
+                                                       f.btnBrowse.PerformClick()
+                                                       f.btnNext.PerformClick()
+                                                       f.btnAll.PerformClick()
+                                                       f.btnImport.PerformClick()
+                                                       If f.Visible Then f.Close()
+                                                   End Sub)
+                         Click(Mgmt.btnImport)
+                     Next
+                     Assert.Empty(ans.Messages)
                  End Using
                  Dim after = titles.Select(AddressOf Describe).ToList()
                  Using ans As New Answers(home)
                      Click(Mgmt.btnChangeData)
                  End Using
                  Assert.Equal(home, Unix(dbConnections.curDataPath))
-                 Assert.Contains("Song added: " & titles(1), log.Single())
+                 Assert.Contains("Song added: " & titles(1), log(0))
+                 Assert.Contains("Duplicate song not imported: " & titles(1), log(1))
                  Assert.Equal(before, after)
              End Sub)
     End Sub
