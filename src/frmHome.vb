@@ -9,7 +9,7 @@ Public Class frmHome
     Public mbgetupdate As Boolean = False
 
     Private Sub frmHome_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        For Each fontFile As String In Directory.GetFiles(fontFolder)
+        For Each fontFile As String In Directory.GetFiles(fontFolder).OrderBy(Function(f) f, StringComparer.Ordinal)
             pfc.AddFontFile(fontFile)
         Next
         ff = fontFamilyAt(CurrentUser.FontIndex)

@@ -28,6 +28,8 @@ Public Class PreferencesTests
                 Dim blue = Color.FromArgb(0, 0, 200)
                 Prefs(False, "Chord sheets", Sub(p As pnlColorSettings)
                                                  Assert.Equal(oldFont, p.cbFont.SelectedIndex)
+                                                 ' Each entry of the font list, kept as its index, is a family of its own.
+                                                 Assert.Equal(p.cbFont.Items.Count, p.cbFont.Items.Cast(Of String).Distinct().Count())
                                                  p.cbFont.SelectedIndex = (oldFont + 1) Mod p.cbFont.Items.Count
                                                  PickColour(p.cpbChordcolour, blue)
                                              End Sub)
