@@ -9,7 +9,7 @@ Public Class frmHome
     Public mbgetupdate As Boolean = False
 
     Private Sub frmHome_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        For Each fontFile As String In Directory.GetFiles(fontFolder).OrderBy(Function(f) f, StringComparer.Ordinal)
+        For Each fontFile As String In Directory.GetFiles(fontFolder)
             pfc.AddFontFile(fontFile)
         Next
         ff = fontFamilyAt(CurrentUser.FontIndex)
@@ -34,15 +34,18 @@ Public Class frmHome
     End Sub
 
     ''' <summary>
-    ''' The family of a font-list entry. Mono's GDI+ gives a private font no metrics (Font.Height
-    ''' fails in every label and text box); there the installed family of the same name is used.
+    ''' The family of a font-list entry, the list being the families in name order (Mono's GDI+
+    ''' orders pfc.Families by the font files' folder). Mono's GDI+ gives a private font no metrics
+    ''' (Font.Height fails in every label and text box); there the installed family of the same name
+    ''' is used.
     ''' </summary>
     Public Shared Function fontFamilyAt(i As Integer) As FontFamily
+        Dim family = pfc.Families.OrderBy(Function(f) f.Name, StringComparer.Ordinal).ElementAt(i)
         Try
-            Dim h As Integer = New Font(pfc.Families(i), 12).Height
-            Return pfc.Families(i)
+            Dim h As Integer = New Font(family, 12).Height
+            Return family
         Catch ex As ArgumentException
-            Return New FontFamily(pfc.Families(i).Name)
+            Return New FontFamily(family.Name)
         End Try
     End Function
 

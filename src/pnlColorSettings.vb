@@ -57,11 +57,11 @@ Public Class pnlColorSettings
         ' Fills the list only once, so later loads do not add duplicate names.
         If cbFont.Items.Count = 0 Then
             For ipos = 0 To (pfc.Families.Length - 1)
-                cbFont.Items.Add(pfc.Families(ipos).Name)
+                cbFont.Items.Add(frmHome.fontFamilyAt(ipos).Name)
             Next
         End If
 
-        ' Items were added in family order, so this index matches pfc.Families. It must be below
+        ' Items were added through fontFamilyAt, so this index is the one it takes. It must be below
         ' the item count.
         cbFont.SelectedIndex = CurrentUser.FontIndex
     End Sub

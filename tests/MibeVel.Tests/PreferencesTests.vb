@@ -28,8 +28,9 @@ Public Class PreferencesTests
                 Dim blue = Color.FromArgb(0, 0, 200)
                 Prefs(False, "Chord sheets", Sub(p As pnlColorSettings)
                                                  Assert.Equal(oldFont, p.cbFont.SelectedIndex)
-                                                 ' Each entry of the font list, kept as its index, is a family of its own.
-                                                 Assert.Equal(p.cbFont.Items.Count, p.cbFont.Items.Cast(Of String).Distinct().Count())
+                                                 ' The font list, kept as an index, is each family once in name order, wherever the program lies.
+                                                 Dim names = p.cbFont.Items.Cast(Of String).ToList()
+                                                 Assert.Equal(names.Distinct().OrderBy(Function(n) n, StringComparer.Ordinal), names)
                                                  p.cbFont.SelectedIndex = (oldFont + 1) Mod p.cbFont.Items.Count
                                                  PickColour(p.cpbChordcolour, blue)
                                              End Sub)
@@ -40,7 +41,7 @@ Public Class PreferencesTests
                 Using ed As New EditChords2(True, New Song With {.SongFile = "{\rtf1 C  G  Am\par Amazing grace\par}", .SongKey = New SongKey(0) With {.CurrentKey = "C"}})
                     ed.LoadSettings()
                     ed.rtbSong.Select(0, 1)
-                    Assert.Equal(pfc.Families(again.FontIndex).Name, ed.rtbSong.Font.FontFamily.Name)
+                    Assert.Equal(frmHome.fontFamilyAt(again.FontIndex).Name, ed.rtbSong.Font.FontFamily.Name)
                     Assert.Equal(blue.ToArgb, ed.rtbSong.SelectionColor.ToArgb)
                 End Using
                 Prefs(False, "Chord sheets", Sub(p As pnlColorSettings)
