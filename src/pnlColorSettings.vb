@@ -19,7 +19,9 @@ Public Class pnlColorSettings
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-
+        ' Reading Handle makes the previews' windows now, as Windows does on their first formatting:
+        ' Mono sets a box's whole text in its font when its window is made later, losing the preview.
+        Dim previewWindows = {rtfChord.Handle, rtfText.Handle}
     End Sub
     '------------------------------------------------------------------------------------------
     'SET USERS FONT'--------------------------------------------------------------------------

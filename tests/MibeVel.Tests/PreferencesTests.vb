@@ -31,6 +31,10 @@ Public Class PreferencesTests
                                                  ' The font list, kept as an index, is each family once in name order, wherever the program lies.
                                                  Dim names = p.cbFont.Items.Cast(Of String).ToList()
                                                  Assert.Equal(names.Distinct().OrderBy(Function(n) n, StringComparer.Ordinal), names)
+                                                 ' The previews show a sample in the chosen font and colour: a chord line over a lyric line, and a lyric line.
+                                                 Assert.Equal({2, 1}, {p.rtfChord.Lines.Length, p.rtfText.Lines.Length})
+                                                 p.rtfChord.Select(0, 1)
+                                                 Assert.Equal({names(oldFont), oldColour.ToArgb.ToString}, {p.rtfChord.SelectionFont.Name, p.rtfChord.SelectionColor.ToArgb.ToString})
                                                  p.cbFont.SelectedIndex = (oldFont + 1) Mod p.cbFont.Items.Count
                                                  PickColour(p.cpbChordcolour, blue)
                                              End Sub)
