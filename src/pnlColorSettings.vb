@@ -19,7 +19,9 @@ Public Class pnlColorSettings
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-
+        ' Reading Handle makes the previews' windows now, as Windows does on their first formatting:
+        ' Mono sets a box's whole text in its font when its window is made later, losing the preview.
+        Dim previewWindows = {rtfChord.Handle, rtfText.Handle}
     End Sub
     '------------------------------------------------------------------------------------------
     'SET USERS FONT'--------------------------------------------------------------------------
@@ -57,11 +59,11 @@ Public Class pnlColorSettings
         ' Fills the list only once, so later loads do not add duplicate names.
         If cbFont.Items.Count = 0 Then
             For ipos = 0 To (pfc.Families.Length - 1)
-                cbFont.Items.Add(pfc.Families(ipos).Name)
+                cbFont.Items.Add(frmHome.fontFamilyAt(ipos).Name)
             Next
         End If
 
-        ' Items were added in family order, so this index matches pfc.Families. It must be below
+        ' Items were added through fontFamilyAt, so this index is the one it takes. It must be below
         ' the item count.
         cbFont.SelectedIndex = CurrentUser.FontIndex
     End Sub

@@ -254,11 +254,16 @@ Public Class ManagementTests
                      frm.tbSurname.Text = surname
                      frm.btnSave.PerformClick()
                      Dim authorID = CInt(Sql("Select AuthorID from Author where Surname = @p0", surname))
+                     ' A song of the author's, its author text as the program writes it.
+                     Dim songID = MakeSong("Authored " & U())
+                     Sql("Insert into AuthorLink(AuthorID, SongID) values(@p0, @p1); Update Songs set Author = @p2 where SongID = @p1", authorID, songID, "Ann " & surname)
                      frm.lbAuthors.SelectedValue = authorID
                      frm.btnEdit.PerformClick()
                      frm.tbforename.Text = "Anne"
                      frm.btnSave.PerformClick()
                      Assert.Equal("Anne", Sql("Select Forename from Author where AuthorID = @p0", authorID))
+                     Assert.Equal("Anne " & surname, Sql("Select Author from Songs where SongID = @p0", songID))
+                     Sql("Delete from AuthorLink where SongID = @p0", songID)
                      frm.lbAuthors.SelectedValue = authorID
                      frm.btnRemove.PerformClick()
                      Assert.Null(Sql("Select AuthorID from Author where AuthorID = @p0", authorID))
@@ -299,22 +304,28 @@ Public Class ManagementTests
                  Assert.Equal(fresh, Unix(dbConnections.curDataPath))
                  Assert.Equal(0L, Count("Songs"))
                  Dim log As List(Of String)
-                 Using ans As New Answers(pmz)
+                 ' The same package imported twice in a row: the second finds its songs there already.
+                 Using ans As New Answers(pmz, pmz)
                      log = ans.Logs
-                     WhenShown(Of ImportPMzip)(Sub(f)
-                                                   f.btnBrowse.PerformClick()
-                                                   f.btnNext.PerformClick()
-                                                   f.btnAll.PerformClick()
-                                                   f.btnImport.PerformClick()
-                                               End Sub)
-                     Click(Mgmt.btnImport)
+                     For Each time In {1, 2}
+                         WhenShown(Of ImportPMzip)(Sub(f)
+                                                       f.btnBrowse.PerformClick()
+                                                       f.btnNext.PerformClick()
+                                                       f.btnAll.PerformClick()
+                                                       f.btnImport.PerformClick()
+                                                       If f.Visible Then f.Close()
+                                                   End Sub)
+                         Click(Mgmt.btnImport)
+                     Next
+                     Assert.Empty(ans.Messages)
                  End Using
                  Dim after = titles.Select(AddressOf Describe).ToList()
                  Using ans As New Answers(home)
                      Click(Mgmt.btnChangeData)
                  End Using
                  Assert.Equal(home, Unix(dbConnections.curDataPath))
-                 Assert.Contains("Song added: " & titles(1), log.Single())
+                 Assert.Contains("Song added: " & titles(1), log(0))
+                 Assert.Contains("Duplicate song not imported: " & titles(1), log(1))
                  Assert.Equal(before, after)
              End Sub)
     End Sub
@@ -383,12 +394,16 @@ Public Class ManagementTests
                  MakeSong(title)
                  Dim before = Describe(title)
                  Dim target = NewFolder()
+                 ' Management opened from home, which hides: it shows again as each screen it opened closes.
+                 Dim home = MibeVel.My.MyProject.Forms.frmHome
+                 home.btnManagement.PerformClick()
                  Using ans As New Answers(target)
                      Dim frm = Open(Of Backupnew)(Mgmt.btnBackup)
                      WaitFor(Function() frm.btnBackup.Enabled)
                      frm.btnBackup.PerformClick()
                      Assert.Equal({"Backup completed"}, ans.Messages)
                  End Using
+                 Assert.True(Mgmt.Visible AndAlso Not home.Visible)
                  Dim backup = Directory.GetDirectories(target).Single()
                  Sql("Update Songs set DefaultTitle = @p1 where DefaultTitle = @p0", title, title & " changed")
                  MakeSong(later)
@@ -399,6 +414,9 @@ Public Class ManagementTests
                      frm.btnBackup.PerformClick()
                      Assert.Equal("Restore finished", ans.Messages.Last())
                  End Using
+                 Assert.True(Mgmt.Visible)
+                 Mgmt.tsbStart.PerformClick()
+                 Assert.True(home.Visible)
                  Assert.Equal(before, Describe(title))
                  Assert.Null(Sql("Select SongID from Songs where DefaultTitle = @p0", later))
              End Sub)

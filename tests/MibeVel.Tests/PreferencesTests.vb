@@ -28,6 +28,13 @@ Public Class PreferencesTests
                 Dim blue = Color.FromArgb(0, 0, 200)
                 Prefs(False, "Chord sheets", Sub(p As pnlColorSettings)
                                                  Assert.Equal(oldFont, p.cbFont.SelectedIndex)
+                                                 ' The font list, kept as an index, is each family once in name order, wherever the program lies.
+                                                 Dim names = p.cbFont.Items.Cast(Of String).ToList()
+                                                 Assert.Equal(names.Distinct().OrderBy(Function(n) n, StringComparer.Ordinal), names)
+                                                 ' The previews show a sample in the chosen font and colour: a chord line over a lyric line, and a lyric line.
+                                                 Assert.Equal({2, 1}, {p.rtfChord.Lines.Length, p.rtfText.Lines.Length})
+                                                 p.rtfChord.Select(0, 1)
+                                                 Assert.Equal({names(oldFont), oldColour.ToArgb.ToString}, {p.rtfChord.SelectionFont.Name, p.rtfChord.SelectionColor.ToArgb.ToString})
                                                  p.cbFont.SelectedIndex = (oldFont + 1) Mod p.cbFont.Items.Count
                                                  PickColour(p.cpbChordcolour, blue)
                                              End Sub)
@@ -38,7 +45,7 @@ Public Class PreferencesTests
                 Using ed As New EditChords2(True, New Song With {.SongFile = "{\rtf1 C  G  Am\par Amazing grace\par}", .SongKey = New SongKey(0) With {.CurrentKey = "C"}})
                     ed.LoadSettings()
                     ed.rtbSong.Select(0, 1)
-                    Assert.Equal(pfc.Families(again.FontIndex).Name, ed.rtbSong.Font.FontFamily.Name)
+                    Assert.Equal(frmHome.fontFamilyAt(again.FontIndex).Name, ed.rtbSong.Font.FontFamily.Name)
                     Assert.Equal(blue.ToArgb, ed.rtbSong.SelectionColor.ToArgb)
                 End Using
                 Prefs(False, "Chord sheets", Sub(p As pnlColorSettings)
