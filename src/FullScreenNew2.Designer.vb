@@ -1030,6 +1030,7 @@ Partial Class FullScreenNew2
         Me.tsMain.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.tsMain.ImageScalingSize = New System.Drawing.Size(32, 32)
         Me.tsMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbSelect, Me.tsbDelete, Me.tsbCopy, Me.tsbHighlight, Me.tsbFinePen, Me.tsText, Me.tsStickyNote, Me.tsbLine, Me.tsbShape, Me.tsbGallery, Me.tsbMarkers, Me.tsbRubber, Me.tsLink, Me.tsPageJump})
+        Me.tsMain.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.VerticalStackWithOverflow
         Me.tsMain.Location = New System.Drawing.Point(0, 3)
         Me.tsMain.Name = "tsMain"
         Me.tsMain.Padding = New System.Windows.Forms.Padding(0)

@@ -35,8 +35,11 @@ Public Class SheetMusicTests
         Dim songID = SongFromPdf("Annotated " & Guid.NewGuid().ToString("N"))
         OnUI(Sub()
                  Dim v = ShowFullScreen(songID)
-                 ' A tap in the page's middle starts annotating; a highlight rectangle is drawn and saved.
+                 Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
+                 ' A tap in the page's middle starts annotating; the page keeps most of the screen beside the tool strips.
                  Drag(v, New Point(v.Width \ 2, v.Height \ 2), New Point(v.Width \ 2, v.Height \ 2))
+                 Assert.True(fs.tscMain.ContentPanel.Width > fs.ClientSize.Width \ 2, fs.tsMain.Size.ToString())
+                 ' A highlight rectangle is drawn and saved.
                  MibeVel.My.MyProject.Forms.FullScreenNew2.tsbRect.PerformClick()
                  Drag(v, New Point(v.Width \ 2 - 60, v.Height \ 2 - 40), New Point(v.Width \ 2 + 60, v.Height \ 2 + 40))
                  Assert.Equal(1, v.GetAnnotationCount())
@@ -318,6 +321,8 @@ Public Class SheetMusicTests
         Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
         fs.scFS.Panel2Collapsed = True
         fs.Show()
+        ' Maximised, as the screen has no window manager to do it.
+        fs.Bounds = Screen.PrimaryScreen.Bounds
         MibeVel.My.MyProject.Forms.AllSongs.fScreenLoaded = True
         ' Leaving full screen clears the flag again, as its Escape key does.
         AddHandler fs.FormClosed, Sub() MibeVel.My.MyProject.Forms.AllSongs.fScreenLoaded = False
