@@ -216,6 +216,7 @@ Partial Public Class FullScreenNew2
         Me.curAnnotation.FillColour = pHighlightRectColour
 
         Me.curAnnotation.setInitAttr(Annotation.GdPictureAnnotationType.AnnotationTypeRectangleHighlighter)
+        Me.curAnnotation.hasFillColour = True
 
         ' setAnnotProperties must run before the interactive add, because it copies the
         ' annotation's colours into m_StrokingColor and m_FillingColor, which are then passed to

@@ -167,28 +167,28 @@ Partial Public Class FullScreenNew2
     Private m_penWidth As Single
     Private m_drawingMode As Integer
 
-    Private eraserLinew As Single
-    Private fhHLLineWidth As Single
-    Private rcLineWidth As Single
-    Private frcLineWidth As Single
-    Private elLineWidth As Single
-    Private felLineWidth As Single
-    Private lnLineWidth As Single
-    Private fhLineWidth As Single
+    Private eraserLinew As Single = 0.1F
+    Private fhHLLineWidth As Single = 0.1F
+    Private rcLineWidth As Single = 0.02F
+    Private frcLineWidth As Single = 0.02F
+    Private elLineWidth As Single = 0.02F
+    Private felLineWidth As Single = 0.02F
+    Private lnLineWidth As Single = 0.02F
+    Private fhLineWidth As Single = 0.02F
 
 
-    Private pHighlightRectColour As Color
-    Private pHighlightColour As Color
-    Private pShapeOutlineColour As Color
-    Private plineColour As Color
-    Private pPencolour As Color
-    Private pShapeFillColour As Color
-    Private pTextForeColour As Color
-    Private ptbFillColour As Color
+    Private pHighlightRectColour As Color = CurrentUser.HighlightColour
+    Private pHighlightColour As Color = CurrentUser.HighlightColour
+    Private pShapeOutlineColour As Color = CurrentUser.PenColour
+    Private plineColour As Color = CurrentUser.PenColour
+    Private pPencolour As Color = CurrentUser.PenColour
+    Private pShapeFillColour As Color = Color.Red
+    Private pTextForeColour As Color = CurrentUser.AnnotTextColour
+    Private ptbFillColour As Color = Color.Transparent
 
-    Private m_arrowWidth As Single
-    Private m_arrowheight As Single
-    Private mb_arrowFilled As Boolean
+    Private m_arrowWidth As Single = 5
+    Private m_arrowheight As Single = 7
+    Private mb_arrowFilled As Boolean = True
 
     Private allowCoolMove As Boolean
     Private myCoolPoint As Point
@@ -203,11 +203,11 @@ Partial Public Class FullScreenNew2
     ''' </summary>
     Private annFont As Font = New Font(ff, CurrentUser.AnnotTextSize)
     Private annSFont As Font = New Font(ff, CurrentUser.AnnotTextSize)
-    Private pShapeOpacity As Single
+    Private pShapeOpacity As Single = 1
 
-    Private pLineOpacity As Single
-    Private pTextOpacity As Single
-    Private pfhOpacity As Single
+    Private pLineOpacity As Single = 1
+    Private pTextOpacity As Single = 1
+    Private pfhOpacity As Single = 1
 #End Region
     Private cursorposn As Point
     Private mbKeepDrawing As Boolean

@@ -193,6 +193,11 @@ Public Class SheetMusicTests
     <Fact>
     Public Sub MarksPageLinksPenShapesTextAndLinksAreSavedWithThePage()
         Dim songID = SongFromPdf("Annotation tools " & Guid.NewGuid().ToString("N"))
+        ' The user's highlight, pen and text colours, as Preferences saves them.
+        Dim was = {CurrentUser.HighlightColour, CurrentUser.PenColour, CurrentUser.AnnotTextColour}
+        CurrentUser.HighlightColour = Color.FromArgb(0, 200, 255)
+        CurrentUser.PenColour = Color.FromArgb(0, 150, 0)
+        CurrentUser.AnnotTextColour = Color.FromArgb(200, 0, 0)
         OnUI(Sub()
                  Dim v = ShowFullScreen(songID)
                  Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
@@ -208,16 +213,27 @@ Public Class SheetMusicTests
                  fs.tsPageJump.PerformClick()
                  Drag(v, p(0.7, 0.3), p(0.7, 0.3))
                  Assert.Equal(2, v.GetAnnotationCount())
-                 For Each tool As ToolStripItem In {fs.tsbFinePen, fs.tsbRectangle, fs.tsbEllipse, fs.tsbStraightline, fs.tsText, fs.tsLink}
-                     tool.PerformClick()
-                     Drag(v, p(0.2, 0.6), p(0.4, 0.7))
+                 Dim tools As ToolStripItem() = {fs.tsbRect, fs.tsbFinePen, fs.tsbFreehandLine, fs.tsbRectangle, fs.tsbEllipse, fs.tsbStraightline, fs.tsbArrow, fs.tsText, fs.tsLink}
+                 Dim row = Function(i As Integer) New Rectangle(p(0.45, 0.42 + i * 0.06), New Size(p(0.1, 0.04)))
+                 For i = 0 To tools.Length - 1
+                     tools(i).PerformClick()
+                     Drag(v, row(i).Location, row(i).Location + row(i).Size)
                  Next
-                 Assert.Equal(8, v.GetAnnotationCount())
+                 Assert.Equal(11, v.GetAnnotationCount())
+                 ' Each shows on the page in the user's colour (the highlight's blue, the pen's green, the text's red).
+                 Dim green As Func(Of Color, Boolean) = Function(c) c.G - c.R > 80
+                 For i = 0 To tools.Length - 2
+                     Dim colour = If(i = 0, Function(c As Color) c.B - c.R > 60, If(tools(i) Is fs.tsText, Function(c As Color) c.R - c.G > 100, green))
+                     Assert.True(Shows(v, row(i), colour), tools(i).Name)
+                 Next
                  fs.tsmSave.PerformClick()
                  fs.Close()
              End Sub)
+        CurrentUser.HighlightColour = was(0)
+        CurrentUser.PenColour = was(1)
+        CurrentUser.AnnotTextColour = was(2)
         OnUI(Sub()
-                 Assert.Equal(8, ShowFullScreen(songID).GetAnnotationCount())
+                 Assert.Equal(11, ShowFullScreen(songID).GetAnnotationCount())
                  MibeVel.My.MyProject.Forms.FullScreenNew2.Close()
              End Sub)
     End Sub
@@ -333,6 +349,14 @@ Public Class SheetMusicTests
         fs.DisplaySong()
         Application.DoEvents()
         Return Viewers(fs).First(Function(g) g.PageCount > 0 AndAlso g.Visible)
+    End Function
+
+    ''' <summary>Whether the viewer, drawn as the user sees it, shows a pixel in r (its client coordinates) that the colour test accepts.</summary>
+    Private Shared Function Shows(v As Control, r As Rectangle, colour As Func(Of Color, Boolean)) As Boolean
+        Using shot As New Bitmap(v.Width, v.Height)
+            v.DrawToBitmap(shot, New Rectangle(0, 0, v.Width, v.Height))
+            Return Enumerable.Range(r.Left, r.Width).Any(Function(x) Enumerable.Range(r.Top, r.Height).Any(Function(y) colour(shot.GetPixel(x, y))))
+        End Using
     End Function
 
     Private Shared Function Viewers(c As Control) As IEnumerable(Of GdPicture14.GdViewer)
