@@ -54,7 +54,7 @@ Namespace GdPicture14.Annotations
         Public Property Width As Single
         Public Property Height As Single
         Public Property Opacity As Single = 1
-        Public Property BorderColor As Color = Color.Black
+        Public Property StrokeColor As Color = Color.Black
         Public Property BorderWidth As Single = 0.02F
         Public Property CanRotate As Boolean = True
         Public Property CanSelect As Boolean = True
@@ -97,7 +97,7 @@ Namespace GdPicture14.Annotations
         End Function
 
         Friend Function BorderPen(ByVal rx As Single) As Pen
-            Dim p As New Pen(Faded(BorderColor), Math.Max(1.0F, BorderWidth * rx))
+            Dim p As New Pen(Faded(StrokeColor), Math.Max(1.0F, BorderWidth * rx))
             p.LineJoin = LineJoin.Round
             p.StartCap = LineCap.Round
             p.EndCap = LineCap.Round
@@ -219,7 +219,7 @@ Namespace GdPicture14.Annotations
                 New PointF(CSng(ex - ux * h - uy * w), CSng(ey - uy * h + ux * w)),
                 New PointF(CSng(ex - ux * h + uy * w), CSng(ey - uy * h - ux * w))}
             If ArrowFilled Then
-                Using b As New SolidBrush(Faded(BorderColor)) : g.FillPolygon(b, pts) : End Using
+                Using b As New SolidBrush(Faded(StrokeColor)) : g.FillPolygon(b, pts) : End Using
             Else
                 Using p As Pen = BorderPen(rx) : g.DrawLines(p, {pts(1), pts(0), pts(2)}) : End Using
             End If
@@ -246,15 +246,15 @@ Namespace GdPicture14.Annotations
             Return Points.Select(Function(p) New PointF((Left + p.X * Width) * rx, (Top + p.Y * Height) * ry)).ToArray()
         End Function
 
-        Friend Overridable Function StrokeColor() As Color
-            Return Faded(BorderColor)
+        Friend Overridable Function DrawColor() As Color
+            Return Faded(StrokeColor)
         End Function
 
         Friend Overrides Sub Draw(ByVal g As Graphics, ByVal rx As Single, ByVal ry As Single)
             Dim pts As PointF() = PixelPoints(rx, ry)
             If pts.Length < 2 Then Return
             Using p As Pen = BorderPen(rx)
-                p.Color = StrokeColor()
+                p.Color = DrawColor()
                 g.DrawLines(p, pts)
             End Using
         End Sub
@@ -281,8 +281,8 @@ Namespace GdPicture14.Annotations
             Return GdPictureAnnotationType.AnnotationTypeFreeHandHighlighter
         End Function
 
-        Friend Overrides Function StrokeColor() As Color
-            Return Color.FromArgb(110, BorderColor)
+        Friend Overrides Function DrawColor() As Color
+            Return Color.FromArgb(110, StrokeColor)
         End Function
     End Class
 

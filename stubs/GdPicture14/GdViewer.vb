@@ -551,11 +551,11 @@ Namespace GdPicture14
         End Sub
 
         Public Sub AddRectangleAnnotInteractive(ByVal fill As Boolean, ByVal border As Boolean, ByVal fillColor As Color, ByVal borderColor As Color, ByVal borderWidth As Single, ByVal opacity As Single)
-            Arm(New AnnotationRectangle With {.Fill = fill, .Border = border, .FillColor = fillColor, .BorderColor = borderColor, .BorderWidth = borderWidth, .Opacity = opacity}, Gesture.Box)
+            Arm(New AnnotationRectangle With {.Fill = fill, .Border = border, .FillColor = fillColor, .StrokeColor = borderColor, .BorderWidth = borderWidth, .Opacity = opacity}, Gesture.Box)
         End Sub
 
         Public Sub AddEllipseAnnotInteractive(ByVal fill As Boolean, ByVal border As Boolean, ByVal fillColor As Color, ByVal borderColor As Color, ByVal borderWidth As Single, ByVal opacity As Single)
-            Arm(New AnnotationEllipse With {.Fill = fill, .Border = border, .FillColor = fillColor, .BorderColor = borderColor, .BorderWidth = borderWidth, .Opacity = opacity}, Gesture.Box)
+            Arm(New AnnotationEllipse With {.Fill = fill, .Border = border, .FillColor = fillColor, .StrokeColor = borderColor, .BorderWidth = borderWidth, .Opacity = opacity}, Gesture.Box)
         End Sub
 
         Public Sub AddRectangleHighlighterAnnotInteractive(ByVal fillColor As Color)
@@ -563,29 +563,29 @@ Namespace GdPicture14
         End Sub
 
         Public Sub AddLineAnnotInteractive(ByVal color As Color, ByVal width As Single, ByVal startCap As LineCap, ByVal endCap As LineCap, ByVal opacity As Single)
-            Arm(New AnnotationLine With {.BorderColor = color, .BorderWidth = width, .Opacity = opacity}, Gesture.Line)
+            Arm(New AnnotationLine With {.StrokeColor = color, .BorderWidth = width, .Opacity = opacity}, Gesture.Line)
         End Sub
 
         Public Sub AddLineArrowAnnotInteractive(ByVal color As Color, ByVal width As Single, ByVal arrowWidth As Single, ByVal arrowHeight As Single, ByVal arrowFilled As Boolean, ByVal opacity As Single)
-            Arm(New AnnotationLineArrow With {.BorderColor = color, .BorderWidth = width, .ArrowWidth = arrowWidth, .ArrowHeight = arrowHeight, .ArrowFilled = arrowFilled, .Opacity = opacity}, Gesture.Line)
+            Arm(New AnnotationLineArrow With {.StrokeColor = color, .BorderWidth = width, .ArrowWidth = arrowWidth, .ArrowHeight = arrowHeight, .ArrowFilled = arrowFilled, .Opacity = opacity}, Gesture.Line)
         End Sub
 
         Public Sub AddFreeHandAnnotInteractive(ByVal color As Color, ByVal width As Single, ByVal startCap As LineCap, ByVal endCap As LineCap, ByVal opacity As Single)
-            Arm(New AnnotationFreeHand With {.BorderColor = color, .BorderWidth = width, .Opacity = opacity}, Gesture.Path)
+            Arm(New AnnotationFreeHand With {.StrokeColor = color, .BorderWidth = width, .Opacity = opacity}, Gesture.Path)
         End Sub
 
         Public Sub AddFreeHandHighlighterAnnotInteractive(ByVal color As Color, ByVal width As Single)
-            Arm(New AnnotationFreeHandHighlighter With {.BorderColor = color, .BorderWidth = width}, Gesture.Path)
+            Arm(New AnnotationFreeHandHighlighter With {.StrokeColor = color, .BorderWidth = width}, Gesture.Path)
         End Sub
 
         Public Sub AddConnectedLinesAnnotInteractive(ByVal color As Color, ByVal width As Single, ByVal opacity As Single)
-            Arm(New AnnotationConnectedLines With {.BorderColor = color, .BorderWidth = width, .Opacity = opacity}, Gesture.Path)
+            Arm(New AnnotationConnectedLines With {.StrokeColor = color, .BorderWidth = width, .Opacity = opacity}, Gesture.Path)
         End Sub
 
         Public Sub AddTextAnnotationInteractive(ByVal text As String, ByVal foreColor As Color, ByVal fontName As String, ByVal fontStyle As FontStyle, ByVal fontSize As Single,
                                                 ByVal border As Boolean, ByVal borderColor As Color, ByVal backColor As Color, ByVal opacity As Single, ByVal angle As Single)
             Arm(New AnnotationText With {.Text = text, .ForeColor = foreColor, .FontName = fontName, .FontStyle = fontStyle, .FontSize = fontSize,
-                .Border = border, .BorderColor = borderColor, .FillColor = backColor, .Opacity = opacity}, Gesture.Box)
+                .Border = border, .StrokeColor = borderColor, .FillColor = backColor, .Opacity = opacity}, Gesture.Box)
         End Sub
 
         Public Sub AddStickyNoteAnnotationInteractive(ByVal text As String, ByVal foreColor As Color, ByVal fontName As String, ByVal fontStyle As FontStyle, ByVal fontSize As Single, ByVal opacity As Single, ByVal angle As Single)
@@ -788,7 +788,7 @@ Namespace GdPicture14
                 End If
                 Dim px As Single = CSng(1 / Math.Max(s, 0.01))
                 If mDrag = DragKind.Adding AndAlso mPending IsNot Nothing Then
-                    Using p As New Pen(mPending.BorderColor, Math.Max(px, mPending.BorderWidth * rx))
+                    Using p As New Pen(mPending.StrokeColor, Math.Max(px, mPending.BorderWidth * rx))
                         If mPendingGesture = Gesture.Path AndAlso mPathInches.Count > 1 Then
                             g.DrawLines(p, mPathInches.Select(Function(q) New PointF(q.X * rx, q.Y * ry)).ToArray())
                         ElseIf mPendingGesture = Gesture.Line Then

@@ -324,17 +324,6 @@ Public Class DisplayAndPlaylistTests
         Return pnl
     End Function
 
-    Private Shared Sub WhenDialog(answer As Action(Of Form), isIt As Func(Of Form, Boolean))
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 Dim frm = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) Ready(x) AndAlso isIt(x))
-                                 If frm Is Nothing Then Exit Sub
-                                 tmr.Dispose()
-                                 answer(frm)
-                             End Sub
-        tmr.Start()
-    End Sub
-
     Private Shared Sub Key(fs As FullScreenNew2, k As Keys)
         Threading.Thread.Sleep(CurrentUser.minDelay + 10)
         fs.FullScreen_KeyDown(fs, New KeyEventArgs(k))

@@ -239,6 +239,34 @@ Public Class SheetMusicTests
     End Sub
 
     <Fact>
+    Public Sub PenColourRecoloursTheSelectedArrow()
+        Dim songID = SongFromPdf("Pen colour " & Guid.NewGuid().ToString("N"))
+        OnUI(Sub()
+                 Dim v = ShowFullScreen(songID)
+                 Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
+                 Dim p = Function(x As Double, y As Double) New Point(CInt(v.Width * x), CInt(v.Height * y))
+                 Drag(v, p(0.5, 0.5), p(0.5, 0.5))
+                 fs.tsbArrow.PerformClick()
+                 Drag(v, p(0.4, 0.6), p(0.6, 0.7))
+                 fs.tsbSelect.PerformClick()
+                 Drag(v, p(0.5, 0.65), p(0.5, 0.65))
+                 ' Pen colour: red from the colour dialog's base colours, then OK.
+                 WhenDialog(Sub(d)
+                                Dim bf = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                                Dim red = Descendants(d).First(Function(c) c.GetType().Name = "SmallColorControl" AndAlso CType(c.GetType().GetField("internalcolor", bf).GetValue(c), Color).ToArgb() = Color.Red.ToArgb())
+                                red.GetType().GetMethod("OnClick", bf).Invoke(red, {EventArgs.Empty})
+                                Descendants(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                            End Sub, Function(d) d.GetType().Name = "DialogForm")
+                 fs.btStrokingColor.PerformClick()
+                 Assert.Equal(Color.Red.ToArgb(), fs.btStrokingColor.BackColor.ToArgb())
+                 ' Unselected (a click beside it), the arrow shows red.
+                 Drag(v, p(0.2, 0.9), p(0.2, 0.9))
+                 Assert.True(Shows(v, New Rectangle(p(0.4, 0.6), New Size(p(0.2, 0.1))), Function(c) c.R - c.G > 150))
+                 fs.Close()
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub BurnedAnnotationsBecomeANewPageImageAndDeleteAllClearsThePage()
         Dim songID = SongFromPdf("Burned " & Guid.NewGuid().ToString("N"))
         OnUI(Sub()

@@ -107,6 +107,21 @@ Public Module TestStart
     End Sub
 
     ''' <summary>
+    ''' On the UI thread: answers the next shown form that isIt accepts (e.g. a common dialog's
+    ''' form, whose type is not public).
+    ''' </summary>
+    Public Sub WhenDialog(answer As Action(Of Form), isIt As Func(Of Form, Boolean))
+        Dim tmr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 Dim frm = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) Ready(x) AndAlso isIt(x))
+                                 If frm Is Nothing Then Exit Sub
+                                 tmr.Dispose()
+                                 answer(frm)
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>
     ''' On the UI thread: answers the next file dialog with the file, as the user types its name
     ''' (then does more, if given) and presses Open or Save.
     ''' </summary>
