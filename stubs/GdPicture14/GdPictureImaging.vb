@@ -214,10 +214,48 @@ Namespace GdPicture14
             Return Resize(imageId, newWidth, Math.Max(1, CInt(bmp.Height * newWidth / bmp.Width)), interpolation)
         End Function
 
-        ' Clean-up filters: the stand-in leaves the image as it is.
+        ''' <summary>
+        ''' Finds the page's skew as the angle (within 10 degrees, in tenths) at which its dark
+        ''' pixels fall into the sharpest rows, and turns the page back by it; uncovered corners are
+        ''' white.
+        ''' </summary>
         Public Function AutoDeskew(ByVal imageId As Integer) As GdPictureStatus
-            Return Exists(imageId)
+            Dim bmp As Bitmap = ImageStore.GetImage(imageId)
+            If bmp Is Nothing Then Return GdPictureStatus.InvalidParameter
+            Dim stp As Integer = Math.Max(1, Math.Max(bmp.Width, bmp.Height) \ 600)
+            Dim dark As New List(Of Point)
+            For y As Integer = 0 To bmp.Height - 1 Step stp
+                For x As Integer = 0 To bmp.Width - 1 Step stp
+                    Dim c As Color = bmp.GetPixel(x, y)
+                    If c.A > 127 AndAlso c.GetBrightness() < 0.5F Then dark.Add(New Point(x, y))
+                Next
+            Next
+            Dim best As Double = 0, bestScore As Double = -1
+            For i As Integer = 0 To 200
+                ' 0, -0.1, 0.1, -0.2 ... degrees: of equally sharp angles the smallest wins.
+                Dim tenth As Integer = If(i Mod 2 = 0, i \ 2, -(i + 1) \ 2)
+                Dim a As Double = tenth * Math.PI / 1800, rows((2 * bmp.Width + bmp.Height) \ stp + 1) As Integer
+                For Each p As Point In dark
+                    rows(CInt((p.Y * Math.Cos(a) - p.X * Math.Sin(a) + bmp.Width) / stp)) += 1
+                Next
+                Dim score As Double = rows.Sum(Function(n) CDbl(n) * n)
+                If score > bestScore Then bestScore = score : best = tenth / 10.0
+            Next
+            If best = 0 Then Return GdPictureStatus.OK
+            Dim res As New Bitmap(bmp.Width, bmp.Height, PixelFormat.Format32bppArgb)
+            res.SetResolution(bmp.HorizontalResolution, bmp.VerticalResolution)
+            Using g As Graphics = Graphics.FromImage(res)
+                g.Clear(Color.White)
+                g.InterpolationMode = InterpolationMode.HighQualityBicubic
+                g.TranslateTransform(bmp.Width / 2.0F, bmp.Height / 2.0F)
+                g.RotateTransform(CSng(-best))
+                g.DrawImage(bmp, -bmp.Width / 2.0F, -bmp.Height / 2.0F, bmp.Width, bmp.Height)
+            End Using
+            ImageStore.Replace(imageId, res)
+            Return GdPictureStatus.OK
         End Function
+
+        ' Clean-up filters: the stand-in leaves the image as it is.
 
         Public Function CropBlackBorders(ByVal imageId As Integer) As GdPictureStatus
             Return Exists(imageId)

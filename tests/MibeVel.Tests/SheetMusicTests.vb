@@ -55,31 +55,29 @@ Public Class SheetMusicTests
 
     <Fact>
     Public Sub EditImageRotatesThePageAndSavesItAsANewFile()
-        Dim src = "PM5_test_" & Guid.NewGuid().ToString("N") & ".png"
-        OnUI(Sub()
-                 Using bmp As New Bitmap(300, 200)
-                     Using g = Graphics.FromImage(bmp)
-                         g.Clear(Color.White)
-                         g.FillRectangle(Brushes.Black, 0, 0, 100, 200)
-                     End Using
-                     bmp.Save(PicFile(src), Imaging.ImageFormat.Png)
-                 End Using
-                 editImagePath = src
-                 Dim edit As New EditImage
-                 WhenShown(Of EditImage)(Sub(f)
-                                             f.tsRotate.PerformClick()
-                                             f.tsUpdatePage.PerformClick()
-                                         End Sub)
-                 Assert.Equal(DialogResult.OK, edit.ShowDialog())
-                 Assert.False(gAddImage)
-             End Sub)
-        Assert.NotEqual(src, editImagePath)
-        Using img As New Bitmap(PicFile(editImagePath))
+        Using img As New Bitmap(EditedPage(300, 200, Sub(g) g.FillRectangle(Brushes.Black, 0, 0, 100, 200), Sub(f) f.tsRotate.PerformClick()))
             Assert.Equal(200, img.Width)
             Assert.Equal(300, img.Height)
             ' Turned a quarter clockwise, the black left band lies along the top.
             Assert.Equal(Color.Black.ToArgb(), img.GetPixel(100, 10).ToArgb())
             Assert.Equal(Color.White.ToArgb(), img.GetPixel(100, 290).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoDeskewTurnsAPageScannedAskewStraight()
+        ' Bars of a page scanned 3 degrees askew.
+        Dim askew = Sub(g As Graphics)
+                        g.TranslateTransform(300, 400)
+                        g.RotateTransform(3)
+                        For y = -300 To 300 Step 100
+                            g.FillRectangle(Brushes.Black, -200, y, 400, 12)
+                        Next
+                    End Sub
+        Using img As New Bitmap(EditedPage(600, 800, askew, Sub(f) f.tsAutoDeskew.PerformClick()))
+            ' The middle bar's top edge lies level from its left end to its right.
+            Dim top = Function(x As Integer) Enumerable.Range(350, 100).First(Function(y) img.GetPixel(x, y).R < 128)
+            Assert.InRange(top(450) - top(150), -2, 2)
         End Using
     End Sub
 
@@ -377,6 +375,31 @@ Public Class SheetMusicTests
         fs.DisplaySong()
         Application.DoEvents()
         Return Viewers(fs).First(Function(g) g.PageCount > 0 AndAlso g.Visible)
+    End Function
+
+    ''' <summary>A white page image of the size, drawn on, edited in EditImage by the clicks and saved as a new page; returns the new page's file.</summary>
+    Private Shared Function EditedPage(w As Integer, h As Integer, draw As Action(Of Graphics), clicks As Action(Of EditImage)) As String
+        Started()
+        Dim src = "PM5_test_" & Guid.NewGuid().ToString("N") & ".png"
+        OnUI(Sub()
+                 Using bmp As New Bitmap(w, h)
+                     Using g = Graphics.FromImage(bmp)
+                         g.Clear(Color.White)
+                         draw(g)
+                     End Using
+                     bmp.Save(PicFile(src), Imaging.ImageFormat.Png)
+                 End Using
+                 editImagePath = src
+                 Dim edit As New EditImage
+                 WhenShown(Of EditImage)(Sub(f)
+                                             clicks(f)
+                                             f.tsUpdatePage.PerformClick()
+                                         End Sub)
+                 Assert.Equal(DialogResult.OK, edit.ShowDialog())
+                 Assert.False(gAddImage)
+             End Sub)
+        Assert.NotEqual(src, editImagePath)
+        Return PicFile(editImagePath)
     End Function
 
     ''' <summary>Whether the viewer, drawn as the user sees it, shows a pixel in r (its client coordinates) that the colour test accepts.</summary>
