@@ -214,7 +214,8 @@ Namespace GdPicture14.Annotations
             Dim len As Double = Math.Sqrt((Width * rx) ^ 2 + (Height * ry) ^ 2)
             If len < 1 Then Return
             Dim ux As Double = Width * rx / len, uy As Double = Height * ry / len
-            Dim h As Double = ArrowHeight * rx, w As Double = ArrowWidth * rx / 2
+            ' The head is measured in line widths, as the program's arrow sizes (1 to 20) mean it.
+            Dim h As Double = ArrowHeight * BorderWidth * rx, w As Double = ArrowWidth * BorderWidth * rx / 2
             Dim pts As PointF() = {New PointF(ex, ey),
                 New PointF(CSng(ex - ux * h - uy * w), CSng(ey - uy * h + ux * w)),
                 New PointF(CSng(ex - ux * h + uy * w), CSng(ey - uy * h - ux * w))}

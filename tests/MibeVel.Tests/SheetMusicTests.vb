@@ -218,12 +218,13 @@ Public Class SheetMusicTests
                      Drag(v, row(i).Location, row(i).Location + row(i).Size)
                  Next
                  Assert.Equal(11, v.GetAnnotationCount())
-                 ' Each shows on the page in the user's colour (the highlight's blue, the pen's green, the text's red).
+                 ' Each shows on the page in the user's colour (the highlight's blue, the pen's green, the text's red), and only there.
                  Dim green As Func(Of Color, Boolean) = Function(c) c.G - c.R > 80
                  For i = 0 To tools.Length - 2
                      Dim colour = If(i = 0, Function(c As Color) c.B - c.R > 60, If(tools(i) Is fs.tsText, Function(c As Color) c.R - c.G > 100, green))
                      Assert.True(Shows(v, row(i), colour), tools(i).Name)
                  Next
+                 Assert.False(Shows(v, New Rectangle(p(0.2, 0.42), New Size(p(0.2, 0.53))), green))
                  fs.tsmSave.PerformClick()
                  fs.Close()
              End Sub)
