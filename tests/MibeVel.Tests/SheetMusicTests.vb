@@ -35,8 +35,11 @@ Public Class SheetMusicTests
         Dim songID = SongFromPdf("Annotated " & Guid.NewGuid().ToString("N"))
         OnUI(Sub()
                  Dim v = ShowFullScreen(songID)
-                 ' A tap in the page's middle starts annotating; a highlight rectangle is drawn and saved.
+                 Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
+                 ' A tap in the page's middle starts annotating; the page keeps most of the screen beside the tool strips.
                  Drag(v, New Point(v.Width \ 2, v.Height \ 2), New Point(v.Width \ 2, v.Height \ 2))
+                 Assert.True(fs.tscMain.ContentPanel.Width > fs.ClientSize.Width \ 2, fs.tsMain.Size.ToString())
+                 ' A highlight rectangle is drawn and saved.
                  MibeVel.My.MyProject.Forms.FullScreenNew2.tsbRect.PerformClick()
                  Drag(v, New Point(v.Width \ 2 - 60, v.Height \ 2 - 40), New Point(v.Width \ 2 + 60, v.Height \ 2 + 40))
                  Assert.Equal(1, v.GetAnnotationCount())
@@ -52,31 +55,29 @@ Public Class SheetMusicTests
 
     <Fact>
     Public Sub EditImageRotatesThePageAndSavesItAsANewFile()
-        Dim src = "PM5_test_" & Guid.NewGuid().ToString("N") & ".png"
-        OnUI(Sub()
-                 Using bmp As New Bitmap(300, 200)
-                     Using g = Graphics.FromImage(bmp)
-                         g.Clear(Color.White)
-                         g.FillRectangle(Brushes.Black, 0, 0, 100, 200)
-                     End Using
-                     bmp.Save(PicFile(src), Imaging.ImageFormat.Png)
-                 End Using
-                 editImagePath = src
-                 Dim edit As New EditImage
-                 WhenShown(Of EditImage)(Sub(f)
-                                             f.tsRotate.PerformClick()
-                                             f.tsUpdatePage.PerformClick()
-                                         End Sub)
-                 Assert.Equal(DialogResult.OK, edit.ShowDialog())
-                 Assert.False(gAddImage)
-             End Sub)
-        Assert.NotEqual(src, editImagePath)
-        Using img As New Bitmap(PicFile(editImagePath))
+        Using img As New Bitmap(EditedPage(300, 200, Sub(g) g.FillRectangle(Brushes.Black, 0, 0, 100, 200), Sub(f) f.tsRotate.PerformClick()))
             Assert.Equal(200, img.Width)
             Assert.Equal(300, img.Height)
             ' Turned a quarter clockwise, the black left band lies along the top.
             Assert.Equal(Color.Black.ToArgb(), img.GetPixel(100, 10).ToArgb())
             Assert.Equal(Color.White.ToArgb(), img.GetPixel(100, 290).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoDeskewTurnsAPageScannedAskewStraight()
+        ' Bars of a page scanned 3 degrees askew.
+        Dim askew = Sub(g As Graphics)
+                        g.TranslateTransform(300, 400)
+                        g.RotateTransform(3)
+                        For y = -300 To 300 Step 100
+                            g.FillRectangle(Brushes.Black, -200, y, 400, 12)
+                        Next
+                    End Sub
+        Using img As New Bitmap(EditedPage(600, 800, askew, Sub(f) f.tsAutoDeskew.PerformClick()))
+            ' The middle bar's top edge lies level from its left end to its right.
+            Dim top = Function(x As Integer) Enumerable.Range(350, 100).First(Function(y) img.GetPixel(x, y).R < 128)
+            Assert.InRange(top(450) - top(150), -2, 2)
         End Using
     End Sub
 
@@ -204,6 +205,11 @@ Public Class SheetMusicTests
     <Fact>
     Public Sub MarksPageLinksPenShapesTextAndLinksAreSavedWithThePage()
         Dim songID = SongFromPdf("Annotation tools " & Guid.NewGuid().ToString("N"))
+        ' The user's highlight, pen and text colours, as Preferences saves them.
+        Dim was = {CurrentUser.HighlightColour, CurrentUser.PenColour, CurrentUser.AnnotTextColour}
+        CurrentUser.HighlightColour = Color.FromArgb(0, 200, 255)
+        CurrentUser.PenColour = Color.FromArgb(0, 150, 0)
+        CurrentUser.AnnotTextColour = Color.FromArgb(200, 0, 0)
         OnUI(Sub()
                  Dim v = ShowFullScreen(songID)
                  Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
@@ -219,17 +225,57 @@ Public Class SheetMusicTests
                  fs.tsPageJump.PerformClick()
                  Drag(v, p(0.7, 0.3), p(0.7, 0.3))
                  Assert.Equal(2, v.GetAnnotationCount())
-                 For Each tool As ToolStripItem In {fs.tsbFinePen, fs.tsbRectangle, fs.tsbEllipse, fs.tsbStraightline, fs.tsText, fs.tsLink}
-                     tool.PerformClick()
-                     Drag(v, p(0.2, 0.6), p(0.4, 0.7))
+                 Dim tools As ToolStripItem() = {fs.tsbRect, fs.tsbFinePen, fs.tsbFreehandLine, fs.tsbRectangle, fs.tsbEllipse, fs.tsbStraightline, fs.tsbArrow, fs.tsText, fs.tsLink}
+                 Dim row = Function(i As Integer) New Rectangle(p(0.45, 0.42 + i * 0.06), New Size(p(0.1, 0.04)))
+                 For i = 0 To tools.Length - 1
+                     tools(i).PerformClick()
+                     Drag(v, row(i).Location, row(i).Location + row(i).Size)
                  Next
-                 Assert.Equal(8, v.GetAnnotationCount())
+                 Assert.Equal(11, v.GetAnnotationCount())
+                 ' Each shows on the page in the user's colour (the highlight's blue, the pen's green, the text's red), and only there.
+                 Dim green As Func(Of Color, Boolean) = Function(c) c.G - c.R > 80
+                 For i = 0 To tools.Length - 2
+                     Dim colour = If(i = 0, Function(c As Color) c.B - c.R > 60, If(tools(i) Is fs.tsText, Function(c As Color) c.R - c.G > 100, green))
+                     Assert.True(Shows(v, row(i), colour), tools(i).Name)
+                 Next
+                 Assert.False(Shows(v, New Rectangle(p(0.2, 0.42), New Size(p(0.2, 0.53))), green))
                  fs.tsmSave.PerformClick()
                  fs.Close()
              End Sub)
+        CurrentUser.HighlightColour = was(0)
+        CurrentUser.PenColour = was(1)
+        CurrentUser.AnnotTextColour = was(2)
         OnUI(Sub()
-                 Assert.Equal(8, ShowFullScreen(songID).GetAnnotationCount())
+                 Assert.Equal(11, ShowFullScreen(songID).GetAnnotationCount())
                  MibeVel.My.MyProject.Forms.FullScreenNew2.Close()
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PenColourRecoloursTheSelectedArrow()
+        Dim songID = SongFromPdf("Pen colour " & Guid.NewGuid().ToString("N"))
+        OnUI(Sub()
+                 Dim v = ShowFullScreen(songID)
+                 Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
+                 Dim p = Function(x As Double, y As Double) New Point(CInt(v.Width * x), CInt(v.Height * y))
+                 Drag(v, p(0.5, 0.5), p(0.5, 0.5))
+                 fs.tsbArrow.PerformClick()
+                 Drag(v, p(0.4, 0.6), p(0.6, 0.7))
+                 fs.tsbSelect.PerformClick()
+                 Drag(v, p(0.5, 0.65), p(0.5, 0.65))
+                 ' Pen colour: red from the colour dialog's base colours, then OK.
+                 WhenDialog(Sub(d)
+                                Dim bf = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                                Dim red = Descendants(d).First(Function(c) c.GetType().Name = "SmallColorControl" AndAlso CType(c.GetType().GetField("internalcolor", bf).GetValue(c), Color).ToArgb() = Color.Red.ToArgb())
+                                red.GetType().GetMethod("OnClick", bf).Invoke(red, {EventArgs.Empty})
+                                Descendants(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                            End Sub, Function(d) d.GetType().Name = "DialogForm")
+                 fs.btStrokingColor.PerformClick()
+                 Assert.Equal(Color.Red.ToArgb(), fs.btStrokingColor.BackColor.ToArgb())
+                 ' Unselected (a click beside it), the arrow shows red.
+                 Drag(v, p(0.2, 0.9), p(0.2, 0.9))
+                 Assert.True(Shows(v, New Rectangle(p(0.4, 0.6), New Size(p(0.2, 0.1))), Function(c) c.R - c.G > 150))
+                 fs.Close()
              End Sub)
     End Sub
 
@@ -332,6 +378,8 @@ Public Class SheetMusicTests
         Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
         fs.scFS.Panel2Collapsed = True
         fs.Show()
+        ' Maximised, as the screen has no window manager to do it.
+        fs.Bounds = Screen.PrimaryScreen.Bounds
         MibeVel.My.MyProject.Forms.AllSongs.fScreenLoaded = True
         ' Leaving full screen clears the flag again, as its Escape key does.
         AddHandler fs.FormClosed, Sub() MibeVel.My.MyProject.Forms.AllSongs.fScreenLoaded = False
@@ -342,6 +390,39 @@ Public Class SheetMusicTests
         fs.DisplaySong()
         Application.DoEvents()
         Return Viewers(fs).First(Function(g) g.PageCount > 0 AndAlso g.Visible)
+    End Function
+
+    ''' <summary>A white page image of the size, drawn on, edited in EditImage by the clicks and saved as a new page; returns the new page's file.</summary>
+    Private Shared Function EditedPage(w As Integer, h As Integer, draw As Action(Of Graphics), clicks As Action(Of EditImage)) As String
+        Started()
+        Dim src = "PM5_test_" & Guid.NewGuid().ToString("N") & ".png"
+        OnUI(Sub()
+                 Using bmp As New Bitmap(w, h)
+                     Using g = Graphics.FromImage(bmp)
+                         g.Clear(Color.White)
+                         draw(g)
+                     End Using
+                     bmp.Save(PicFile(src), Imaging.ImageFormat.Png)
+                 End Using
+                 editImagePath = src
+                 Dim edit As New EditImage
+                 WhenShown(Of EditImage)(Sub(f)
+                                             clicks(f)
+                                             f.tsUpdatePage.PerformClick()
+                                         End Sub)
+                 Assert.Equal(DialogResult.OK, edit.ShowDialog())
+                 Assert.False(gAddImage)
+             End Sub)
+        Assert.NotEqual(src, editImagePath)
+        Return PicFile(editImagePath)
+    End Function
+
+    ''' <summary>Whether the viewer, drawn as the user sees it, shows a pixel in r (its client coordinates) that the colour test accepts.</summary>
+    Private Shared Function Shows(v As Control, r As Rectangle, colour As Func(Of Color, Boolean)) As Boolean
+        Using shot As New Bitmap(v.Width, v.Height)
+            v.DrawToBitmap(shot, New Rectangle(0, 0, v.Width, v.Height))
+            Return Enumerable.Range(r.Left, r.Width).Any(Function(x) Enumerable.Range(r.Top, r.Height).Any(Function(y) colour(shot.GetPixel(x, y))))
+        End Using
     End Function
 
     Private Shared Function Viewers(c As Control) As IEnumerable(Of GdPicture14.GdViewer)
