@@ -477,7 +477,7 @@ Partial Class EditChords2
         '
         'btnAddChord
         '
-        Me.btnAddChord.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnAddChord.Anchor = System.Windows.Forms.AnchorStyles.Top
         Me.btnAddChord.AutoSize = True
         Me.btnAddChord.Location = New System.Drawing.Point(328, 1)
         Me.btnAddChord.Name = "btnAddChord"
@@ -767,14 +767,14 @@ Partial Class EditChords2
         Me.tlpKeys.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
         Me.tlpKeys.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
         Me.tlpKeys.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
-        Me.tlpKeys.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 55.55556!))
-        Me.tlpKeys.Controls.Add(Me.btnSplit, 6, 0)
-        Me.tlpKeys.Controls.Add(Me.btnTip, 8, 0)
+        Me.tlpKeys.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+        Me.tlpKeys.Controls.Add(Me.btnSplit, 4, 1)
+        Me.tlpKeys.Controls.Add(Me.btnTip, 6, 1)
         Me.tlpKeys.Controls.Add(Me.btnmajor, 0, 2)
-        Me.tlpKeys.Controls.Add(Me.rtbSong, 4, 1)
+        Me.tlpKeys.Controls.Add(Me.rtbSong, 4, 2)
         Me.tlpKeys.Controls.Add(Me.lbChords, 0, 4)
         Me.tlpKeys.Controls.Add(Me.chgKey, 2, 3)
-        Me.tlpKeys.Controls.Add(Me.btnPage, 7, 0)
+        Me.tlpKeys.Controls.Add(Me.btnPage, 5, 1)
         Me.tlpKeys.Controls.Add(Me.cbKeys, 0, 1)
         Me.tlpKeys.Controls.Add(Me.lblKey, 0, 0)
         Me.tlpKeys.Controls.Add(Me.Label11, 0, 3)
@@ -788,7 +788,7 @@ Partial Class EditChords2
         Me.tlpKeys.Name = "tlpKeys"
         Me.tlpKeys.RowCount = 5
         Me.tlpKeys.RowStyles.Add(New System.Windows.Forms.RowStyle())
-        Me.tlpKeys.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 10.0!))
+        Me.tlpKeys.RowStyles.Add(New System.Windows.Forms.RowStyle())
         Me.tlpKeys.RowStyles.Add(New System.Windows.Forms.RowStyle())
         Me.tlpKeys.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 10.0!))
         Me.tlpKeys.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 80.0!))
@@ -818,7 +818,7 @@ Partial Class EditChords2
         Me.rtbSong.EnableAutoDragDrop = True
         Me.rtbSong.Location = New System.Drawing.Point(103, 45)
         Me.rtbSong.Name = "rtbSong"
-        Me.tlpKeys.SetRowSpan(Me.rtbSong, 4)
+        Me.tlpKeys.SetRowSpan(Me.rtbSong, 3)
         Me.rtbSong.Size = New System.Drawing.Size(478, 430)
         Me.rtbSong.TabIndex = 0
         Me.rtbSong.Text = ""

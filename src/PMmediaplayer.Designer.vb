@@ -100,7 +100,7 @@ Partial Class PMmediaplayer
         'PMmediaplayer
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.AutoSize = True
         Me.Controls.Add(Me.flpAudio)
         Me.Name = "PMmediaplayer"

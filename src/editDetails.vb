@@ -305,7 +305,7 @@ Public Class editDetails
         Try
             If My.Computer.FileSystem.FileExists(pAudioPath) Then
                 Try
-                    Dim MediaDialog As New MediaDialog(mySong)
+                    Dim MediaDialog As New MediaDialog(New Song With {.AudioPath = pAudioPath})
                     MediaDialog.ShowDialog()
                 Catch ex As Exception
                 End Try

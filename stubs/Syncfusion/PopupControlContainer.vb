@@ -46,7 +46,8 @@ Namespace Syncfusion.Windows.Forms
                 Dim onScreen As Point = mHome.PointToScreen(pt)
                 If Parent IsNot frm Then frm.Controls.Add(Me)
                 Dim p As Point = frm.PointToClient(onScreen)
-                ' Kept inside the form where it fits.
+                ' Kept inside the form where it fits, at the size it takes once shown.
+                Visible = True
                 If p.X + Width > frm.ClientSize.Width Then p.X = frm.ClientSize.Width - Width
                 If p.Y + Height > frm.ClientSize.Height Then p.Y = frm.ClientSize.Height - Height
                 If p.X < 0 Then p.X = 0

@@ -61,15 +61,21 @@ Public Class SongEditingTests
         Dim title = Unique("Titles")
         Dim second = Unique("Second")
         Dim id = NewSong(title)
+        Dim missed As New List(Of String)
         EditSong(title, Sub(ed)
             AddTitle(ed, second)
             ed.btnTitles.PerformClick()
+            Dim titles = Descendants(ed.pnlTitles).OfType(Of SongListEdit).Single().lbItems
+            Seen(missed, titles, ed.pnlTitles.btnFL, ed.pnlTitles.btnCopyright)
+            titles.SelectedIndex = titles.FindStringExact(second)
             ed.pnlTitles.tbcopyright.Text = "(c) Test"
             ed.pnlTitles.tbccli.Text = "1234567"
             ed.tsbReturn.PerformClick()
         End Sub)
+        Assert.Empty(missed)
         Dim s = Stored(id)
         Assert.Equal({title, second}, s.Titles.Cast(Of Object).Select(Function(t) t.ToString).OrderBy(Function(t) t <> title))
+        Assert.Equal(second, s.defTitle)
         Assert.Equal("(c) Test", s.CopyInfo)
         Assert.Equal("1234567", s.CCLINumber)
     End Sub
@@ -78,9 +84,16 @@ Public Class SongEditingTests
     Public Sub ChordSheetKeyTransposePageBreakAndReplaceAreSaved()
         Dim title = Unique("Chords")
         Dim id = NewSong(title)
+        Dim missed As New List(Of String)
         EditSong(title, Sub(ed)
             ed.btnChords.PerformClick()
             With ed.pnlChords
+                Seen(missed, .cbKeys, .chgKey, .btnmajor, .btnminor, .btnSharp, .btnFlat, .lbChords)
+                ' The chord builder puts an F over the end of the words.
+                .rtbSong.Select(.rtbSong.GetFirstCharIndexFromLine(1) + 13, 0)
+                Press(.btnBuild, missed)
+                .cbChord.SelectedIndex = .cbChord.FindStringExact("F")
+                Press(.btnAddChord, missed)
                 .chgKey.SelectedIndex = 4                  ' +2: C -> D
                 .rtbSong.Select(.rtbSong.TextLength, 0)
                 .InsertPageBreakToolStripMenuItem.PerformClick()
@@ -94,10 +107,11 @@ Public Class SongEditingTests
             End With
             ed.tsbReturn.PerformClick()
         End Sub)
+        Assert.Empty(missed)
         Dim s = Stored(id)
         Dim text = ConvertRtfToText(s.SongFile)
         Assert.Equal("D", s.SongKey.CurrentKey)
-        Assert.StartsWith("D       A" & vbLf & "Amazing love", text)
+        Assert.StartsWith("D       A    G" & vbLf & "Amazing love", text)
         Assert.Contains("<page break>", text)
     End Sub
 
@@ -147,6 +161,10 @@ Public Class SongEditingTests
         Dim surname = Unique("Author")
         Dim category = Unique("Cat")
         Dim library = Unique("Lib")
+        Dim audio = Path.Combine(Path.GetTempPath(), Unique("audio") & ".wav")
+        File.WriteAllBytes(audio, {})
+        Dim played As String = ""
+        Dim missed As New List(Of String)
         Dim id = NewSong(title)
         EditSong(title, Sub(ed)
             ed.btnAuthor.PerformClick()
@@ -155,17 +173,19 @@ Public Class SongEditingTests
                     aa.tbSurname.Text = surname
                     aa.btnSave.PerformClick()
                 End Sub)
-                na.brnNewAuthor.PerformClick()
-                na.btnOK.PerformClick()
+                Seen(missed, na.OK_Button, na.Cancel_Button)
+                Press(na.brnNewAuthor, missed)
+                Press(na.btnOK, missed)
             End Sub)
             ed.pnlAuthors.AddToList()
             ed.tsbReturn.PerformClick()
             ed.btnCat.PerformClick()
             WhenShown(Of NewTopic)(Sub(nt)
                 Answer(category)
-                nt.btnAddNew.PerformClick()
+                Seen(missed, nt.OK_Button, nt.Cancel_Button)
+                Press(nt.btnAddNew, missed)
                 nt.TopicsListBox.SelectedIndex = nt.TopicsListBox.FindStringExact(category)
-                nt.btnOK.PerformClick()
+                Press(nt.btnOK, missed)
             End Sub)
             ed.pnlTopics.AddToList()
             ed.tsbReturn.PerformClick()
@@ -187,18 +207,29 @@ Public Class SongEditingTests
             ed.tsbReturn.PerformClick()
             ed.btnDetails.PerformClick()
             ed.pnlDetails.tbTempo.Text = "96"
-            ed.pnlDetails.btnTestTempo.PerformClick()
+            Press(ed.pnlDetails.btnTestTempo, missed)
             Assert.True(Application.OpenForms.OfType(Of Tempo).Single().Visible)
+            ' The audio file just attached plays before the song is saved.
+            WhenFileAsked(audio)
+            Press(ed.pnlDetails.btnAddAudio, missed)
+            WhenShown(Of MediaDialog)(Sub(md)
+                played = Descendants(md).OfType(Of PMmediaplayer).Single().lblAudio.Text
+                Press(md.Cancel_Button, missed)
+            End Sub)
+            Press(ed.pnlDetails.btnPlay, missed)
             ed.pnlDetails.tbMelody.Text = "12345"
             ed.pnlDetails.rtbNotes.Text = "Slowly"
             ed.tsbReturn.PerformClick()
         End Sub)
+        Assert.Empty(missed)
+        Assert.Equal(Path.GetFileName(audio), played)
         Dim s = Stored(id)
         Assert.Equal(surname, s.mySongAuthors(0).Surname)
         Assert.Equal(category, s.Topics(0).TopicDesc)
         Assert.Equal(library, s.mySongLibraries(0).BookName)
         Assert.Equal("1-3", s.mySongBiblerefs(0).Verses)
         Assert.Equal(96, s.Tempo)
+        Assert.Equal(audio, s.AudioPath)
         Assert.Equal("12345", s.Melody)
         Assert.Contains("Slowly", ConvertRtfToText(s.Notes))
     End Sub
@@ -329,6 +360,8 @@ Public Class SongEditingTests
         OnUI(Sub()
             Dim all = Pick(title)
             WhenShown(Of SongEditor)(Sub(ed)
+                ' Maximised, as the song list opens it (Xvfb has no window manager to do that).
+                ed.Bounds = Screen.PrimaryScreen.Bounds
                 work(ed)
                 ed.tsbSave.PerformClick()
                 Assert.False(ed.Visible)

@@ -123,6 +123,46 @@ Public Module TestStart
         tmr.Start()
     End Sub
 
+    ''' <summary>
+    ''' True when a user can see and press the control: the part of it inside its containers, its
+    ''' form and the screen is as big as its text (a list: three lines), and a click at that
+    ''' part's middle lands on it.
+    ''' </summary>
+    Public Function Usable(c As Control) As Boolean
+        If Not c.Visible Then Return False
+        Dim r = c.Parent.RectangleToScreen(c.Bounds)
+        Dim p = c.Parent
+        While p IsNot Nothing
+            r.Intersect(p.RectangleToScreen(p.ClientRectangle))
+            p = p.Parent
+        End While
+        r.Intersect(Screen.PrimaryScreen.Bounds)
+        Dim need = TextRenderer.MeasureText(If(TypeOf c Is ListBox OrElse c.Text = "", "W", c.Text), c.Font)
+        If TypeOf c Is ListBox Then need.Height *= 3
+        If r.Width < need.Width OrElse r.Height < need.Height Then Return False
+        Dim mid As New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2)
+        Dim hit As Control = c.FindForm()
+        Do
+            Dim inner = hit.GetChildAtPoint(hit.PointToClient(mid), GetChildAtPointSkip.Invisible)
+            If inner Is Nothing Then Return hit Is c OrElse c.Contains(hit)
+            hit = inner
+        Loop
+    End Function
+
+    ''' <summary>
+    ''' Adds to missed the names of the controls that are not Usable, for the test to assert on once
+    ''' its dialogs have closed (an assertion that fails inside a dialog leaves it open).
+    ''' </summary>
+    Public Sub Seen(missed As List(Of String), ParamArray controls As Control())
+        missed.AddRange(controls.Where(Function(c) Not Usable(c)).Select(Function(c) c.Name))
+    End Sub
+
+    ''' <summary>Presses the button as a user does; see Seen.</summary>
+    Public Sub Press(b As Button, missed As List(Of String))
+        Seen(missed, b)
+        b.PerformClick()
+    End Sub
+
     Public Function Descendants(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Descendants(x)))
     End Function
