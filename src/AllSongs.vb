@@ -2139,6 +2139,8 @@ Public Class AllSongs
                 ll.LinkName = curSong.SLinks.Item(i).LinkName
                 ll.LinkURL = curSong.SLinks.Item(i).LinkURL
                 ll.canEditSongLink = curSong.SLinks.Item(i).canEditSongLink
+                ll.iconID = curSong.SLinks.Item(i).iconID
+                frmSongs.maintSong.SLinks.Add(ll)
             Next
         End If
         frmSongs.maintSong.ppsMusic = curSong.ppsMusic

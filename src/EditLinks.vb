@@ -113,7 +113,8 @@ Public Class EditLinks
         Catch ex As Exception
         End Try
         With pmySong
-            .SLinks = Nothing
+            ' Reloaded from the database; a duplicate (SongID 0) keeps the links copied from its original.
+            If .SongID <> 0 Then .SLinks = Nothing
             If .SLinks.Count > 0 Then
                 For i As Integer = 0 To .SLinks.Count - 1
                     ' Each stored link is copied into a new LinkIcon before it is listed.

@@ -826,7 +826,8 @@ Public Class SongEditor
                             End If
                         End If
                         ' Details, titles, authors, categories, libraries and links save in every
-                        ' mode, including tag-only edits, provided their panel was opened.
+                        ' mode, including tag-only edits, provided their panel was opened. A
+                        ' duplicate's tag panels hold the original's tags and save them unchanged.
                         If pnlDetails IsNot Nothing And mbsuccess = True Then
                             If pnlDetails.hasChanges Then
                                 pnlDetails.Save(cmd)
@@ -850,7 +851,7 @@ Public Class SongEditor
 
                         If pnlAuthors IsNot Nothing And mbsuccess = True Then
 
-                            If pnlAuthors.hasChanges Then
+                            If pnlAuthors.hasChanges Or mbDuplicate Then
 
                                 pnlAuthors.Save(cmd)
                                 If pnlAuthors.errormessage <> "" Then
@@ -861,7 +862,7 @@ Public Class SongEditor
 
                         End If
                         If pnlTopics IsNot Nothing And mbsuccess = True Then
-                            If pnlTopics.hasChanges Then
+                            If pnlTopics.hasChanges Or mbDuplicate Then
                                 pnlTopics.Save(cmd)
 
                                 If pnlTopics.errormessage <> "" Then
@@ -874,7 +875,7 @@ Public Class SongEditor
                         ' Bible references are neither written nor read back unless the user has
                         ' Bible support switched on.
                         If pnlBible IsNot Nothing And mbsuccess = True And CurrentUser.UseBible Then
-                            If pnlBible.hasChanges Then
+                            If pnlBible.hasChanges Or mbDuplicate Then
                                 pnlBible.Save(cmd)
 
                                 If pnlBible.errormessage <> "" Then
@@ -886,7 +887,7 @@ Public Class SongEditor
                         End If
 
                         If pnlLibraries IsNot Nothing And mbsuccess = True Then
-                            If pnlLibraries.hasChanges Then
+                            If pnlLibraries.hasChanges Or mbDuplicate Then
                                 pnlLibraries.Save(cmd)
 
                                 If pnlLibraries.errormessage <> "" Then
@@ -897,7 +898,7 @@ Public Class SongEditor
 
                         End If
                         If pnlLinks IsNot Nothing And mbsuccess = True Then
-                            If pnlLinks.hasChanges Then
+                            If pnlLinks.hasChanges Or mbDuplicate Then
                                 pnlLinks.Save(cmd)
 
                                 If pnlLinks.errormessage <> "" Then

@@ -263,6 +263,24 @@ Public Class SongEditingTests
     Public Sub DuplicateIsANewSongAndDeleteRemovesIt()
         Dim title = Unique("Dup")
         Dim id = NewSong(title)
+        OnUI(Sub() Pick(title))
+        ' The original's tags: 2 authors, 1 category, 2 Bible references, 2 libraries and 2 links.
+        Dim tag = Unique("Tag")
+        Dim icon As New MemoryStream
+        Using b As New Bitmap(32, 32)
+            b.Save(icon, Imaging.ImageFormat.Png)
+        End Using
+        Sql("Insert into Author(Forename, Surname) values('A', @p0); Insert into Author(Forename, Surname) values('B', @p0); Insert into AuthorLink select AuthorID, @p1 from Author where Surname = @p0", tag, id)
+        Sql("Insert into Topics(Topic) values(@p0); Insert into TopicLink select TopicID, @p1 from Topics where Topic = @p0", tag, id)
+        Sql("Insert into BibleLink values(1, @p0, '1', '1-3', 1, 3); Insert into BibleLink values(2, @p0, '2', '4', 4, 4)", id)
+        Sql("Insert into SongBook values(@p0, '1', @p1); Insert into SongBook values(@p0, '2', @p2)", id, tag & " 1", tag & " 2")
+        Sql("Insert into LinkIcons(LinkIcon, iconGUID, defaultName, defaultURL, CanAssign) values(@p0, @p1, @p1, '', 1)", icon.ToArray(), tag)
+        Sql("Insert into SongLinks(SongID, IconID, LinkName, LinkURL, CanEdit) select @p0, iconID, 'One', 'https://example.org/1', 1 from LinkIcons where iconGUID = @p1; Insert into SongLinks(SongID, IconID, LinkName, LinkURL, CanEdit) select @p0, iconID, 'Two', 'https://example.org/2', 1 from LinkIcons where iconGUID = @p1", id, tag)
+        ' The song list lets go of the song it holds and is opened again, so it loads these tags.
+        OnUI(Sub()
+            MibeVel.My.MyProject.Forms.AllSongs.Close()
+            curSongs.Remove(id.ToString)
+        End Sub)
         Dim copy = Unique("Copy")
         Dim copyId As Integer
         OnUI(Sub()
@@ -276,7 +294,9 @@ Public Class SongEditingTests
             all.btnDuplicate.PerformClick()
         End Sub)
         Assert.NotEqual(id, copyId)
-        Assert.Contains("Amazing grace", ConvertRtfToText(Stored(copyId).SongFile))
+        Dim c = Stored(copyId)
+        Assert.Contains("Amazing grace", ConvertRtfToText(c.SongFile))
+        Assert.Equal({2, 1, 2, 2, 2}, {c.mySongAuthors.Count, c.Topics.Count, c.mySongBiblerefs.Count, c.mySongLibraries.Count, c.SLinks.Count})
         OnUI(Sub()
             Dim all = Pick(copy)
             WhenShown(Of frmMessageBox)(Sub(m)
