@@ -1768,9 +1768,9 @@ Public Class AllSongs
                         thisRTF = .DisplayText
                     End If
                 End If
-                ' RTF font sizes are in half-points. A display size of 14 with a print size of 11
-                ' turns \fs28 into \fs22.
-                thisRTF = Replace(thisRTF, "\fs" & (2 * .DisplayFsize).ToString, "\fs" & (2 * AFmodule.CurrentUser.PrintColour.fSize).ToString)
+                ' RTF font sizes are in half-points. A print size of 11 turns every size the sheet
+                ' was written at, such as \fs28, into \fs22.
+                thisRTF = System.Text.RegularExpressions.Regex.Replace(thisRTF, "\\fs\d+", "\fs" & (2 * AFmodule.CurrentUser.PrintColour.fSize).ToString)
                 strHidden = AFmodule.getHiddenColour(thisRTF)
                 rtfPage.Rtf = thisRTF
                 If AFmodule.IsChordLn(rtfPage.Lines(0), curSong.sLanguage) Then

@@ -324,7 +324,10 @@ Public Class SongEditingTests
         Dim file = Path.Combine(Path.GetTempPath(), Unique("chords") & ".png")
         OnUI(Sub()
             Dim all = Pick(title)
-            WhenShown(Of PrintSizeDialog)(Sub(p) p.btnOK.PerformClick())
+            WhenShown(Of PrintSizeDialog)(Sub(p)
+                p.nudSize.Value = 14
+                p.btnOK.PerformClick()
+            End Sub)
             ' Mono's preview says "No printers are installed." in a box of its own, at times while
             ' the preview opens; the user closes both, for as long as either shows.
             Dim noPrinter As New Timer With {.Interval = 100}
@@ -343,9 +346,11 @@ Public Class SongEditingTests
                 page.Save(file, Imaging.ImageFormat.Png)
             End Using
         End Sub)
-        ' The title and the sheet below it are drawn dark on the page.
+        ' The sheet's first line, "C       G", is printed at the 14 pt chosen: its letters stand about
+        ' 13 px high on this 96 dpi page (at the 36 pt the sheet was written at, 34 px).
         Using bmp As New Bitmap(file)
-            Assert.Contains(Enumerable.Range(100, 140).SelectMany(Function(y) Enumerable.Range(95, 300).Select(Function(x) bmp.GetPixel(x, y).GetBrightness())), Function(b) b < 0.5)
+            Dim inked = Enumerable.Range(100, 300).Where(Function(y) Enumerable.Range(100, 627).Any(Function(x) bmp.GetPixel(x, y).GetBrightness() < 0.9)).ToList()
+            Assert.InRange(inked.TakeWhile(Function(y, i) y = inked(0) + i).Count(), 8, 20)
         End Using
     End Sub
 
