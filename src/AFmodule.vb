@@ -1316,6 +1316,9 @@ Module AFmodule
         rtbctl.WordWrap = False
         rtbctl.Width = 5000
         rtbctl.Height = 2000
+        ' The box is never shown: its handle is made here so that it lays out the text and gives
+        ' character positions.
+        Dim hRtb As IntPtr = rtbctl.Handle
         Dim strFinal As String = ""
         rtbctl.Clear()
         Dim prevIsChord As Boolean

@@ -97,6 +97,9 @@ Public Class SheetMusicTests
             WhenShown(answer)
             ed.pnlChords.tsbpdf.PerformClick()
             Assert.Contains("Page one words", ed.pnlChords.rtbSong.Text)
+            ' The chords keep their places over the words: the G stands over "one".
+            Dim lines = ed.pnlChords.rtbSong.Lines
+            Assert.InRange(lines(0).IndexOf("G"), lines(1).IndexOf("one"), lines(1).IndexOf("one") + 2)
         End Sub)
         Dim s As New Song
         OnUI(Sub() VistaDBConn.setThisSong(s, songID))
