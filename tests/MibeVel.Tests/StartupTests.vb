@@ -25,10 +25,15 @@ Public Class StartupTests
     <Fact>
     Public Sub UnregisteredStartIsRefusedWhenActivationAnswersCancel()
         Dim started As Boolean = True
+        Dim unseen As String = ""
         Dim userBefore = CurrentUser
         OnUI(Sub()
                  WhenShown(Of Activation)(Sub(frm)
+                                              ' Maximised, as a window manager would: the register screen shows every field and both buttons.
+                                              frm.Bounds = Screen.PrimaryScreen.Bounds
                                               frm.btnNext.PerformClick()
+                                              Application.DoEvents()
+                                              unseen = String.Join(" ", frm.tlpRegister.Controls.Cast(Of Control)().Where(Function(c) Not frm.pnlRegister.ClientRectangle.Contains(frm.pnlRegister.RectangleToClient(c.RectangleToScreen(c.ClientRectangle)))).Select(Function(c) c.Name))
                                               frm.Cancel_Button.PerformClick()
                                           End Sub)
                  Dim app As New Global.MibeVel.My.MyApplication
@@ -39,5 +44,6 @@ Public Class StartupTests
         If userBefore IsNot Nothing Then CurrentUser = userBefore
         Assert.False(UserReg.IsRegistered)
         Assert.False(started)
+        Assert.Equal("", unseen)
     End Sub
 End Class
