@@ -113,6 +113,10 @@ Public Class ScreensTests
         Try
             frm.Show()
             Application.DoEvents()
+            ' What a user reads: a password box masks what is typed.
+            For Each c In Descendants(frm)
+                If TypeOf c Is TextBox AndAlso c.Name.Contains("Password") AndAlso CType(c, TextBox).PasswordChar = ChrW(0) Then failures.Add(t.Name & ": " & c.Name & " shows the password")
+            Next
         Finally
             frm.Close()
             frm.Dispose()
