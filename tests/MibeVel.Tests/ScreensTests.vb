@@ -13,6 +13,8 @@ Public Class ScreensTests
     Private Shared ReadOnly expectedDialogs As String() = {"AddLinkIcon -> DialogForm", "PMBoxIntegrationAF -> LoginForm1", "ImportChordsPDF2 -> ChordPDFtip", "AllSongs -> frmMessageBox No songs", "SongEditor -> frmMessageBox No songs", "SongEditor -> SelectMusicInput", "SongEditor -> frmMessageBox VeldaRa - Add/Edit song"}
     ' The song editor's section panels, made by the editor as each section opens.
     Private Shared ReadOnly editorPanels As String() = {"pnlChords", "pnlMusic", "pnlLyrics", "pnlTitles", "pnlAuthors", "pnlTopics", "pnlLibraries", "pnlDetails", "pnlBible", "pnlLinks"}
+    ' Words that only hold a control's place, where a user needs the text the control calls for.
+    Private Shared ReadOnly placeholders As String() = {"Header", "Help", "Cancel reg", "Password hint"}
     Private Shared current As String
     Private Shared failures As List(Of String)
 
@@ -113,9 +115,10 @@ Public Class ScreensTests
         Try
             frm.Show()
             Application.DoEvents()
-            ' What a user reads: a password box masks what is typed.
+            ' What a user reads: a password box masks what is typed, and no placeholder stands as a text.
             For Each c In Descendants(frm)
                 If TypeOf c Is TextBox AndAlso c.Name.Contains("Password") AndAlso CType(c, TextBox).PasswordChar = ChrW(0) Then failures.Add(t.Name & ": " & c.Name & " shows the password")
+                If placeholders.Contains(c.Text) Then failures.Add(t.Name & ": " & c.Name & " reads " & c.Text)
             Next
         Finally
             frm.Close()
