@@ -491,6 +491,12 @@ Namespace VistaDB.Provider
                     cmd.Dispose()
                 ElseIf WantReader AndAlso Result Is Nothing AndAlso last Then
                     Result = cmd.ExecuteReader()
+                    Dim types As String = ValueTypes(CType(Result, SqliteDataReader))
+                    If types IsNot Nothing Then
+                        Result.Close()
+                        cmd.CommandText = "TYPES " & types & "; " & sql
+                        Result = cmd.ExecuteReader()
+                    End If
                 ElseIf WantReader AndAlso Result Is Nothing Then
                     Dim dt As New DataTable
                     Using r As SqliteDataReader = cmd.ExecuteReader()
@@ -510,6 +516,24 @@ Namespace VistaDB.Provider
                     cmd.Dispose()
                 End If
             End Sub
+
+            ''' <summary>SQLite declares no type for an expression column (as a CASE over dates), where
+            ''' the engine gives it the type of its values. Reads the rows up to each such column's first
+            ''' value: Nothing when the result has no such column (no row read), else a TYPES list for the
+            ''' reader naming DATETIME for each one whose value is a date as stored.</summary>
+            Private Shared Function ValueTypes(r As SqliteDataReader) As String
+                Dim open As List(Of Integer) = Enumerable.Range(0, r.FieldCount).Where(Function(c) r.GetDataTypeName(c) = "").ToList()
+                If open.Count = 0 Then Return Nothing
+                Dim types(r.FieldCount - 1) As String
+                Dim d As Date
+                While open.Count > 0 AndAlso r.Read()
+                    For Each c As Integer In open.Where(Function(i) Not r.IsDBNull(i)).ToList()
+                        If Date.TryParseExact(Convert.ToString(r.GetValue(c)), "yyyy-MM-dd HH:mm:ss.FFFFFFF", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then types(c) = "DATETIME"
+                        open.Remove(c)
+                    Next
+                End While
+                Return String.Join(",", types)
+            End Function
 
             Private Shared Function UniqueName(dt As DataTable, name As String) As String
                 Dim n As String = name

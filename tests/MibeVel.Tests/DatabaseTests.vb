@@ -123,6 +123,20 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub SongBoxPCListReadsModifiedAsADate()
+        Started()
+        OnUI(Sub()
+                 Dim id As Integer = AddSong("Md" & Guid.NewGuid().ToString("N").Substring(0, 10), Nothing, "Bach", "", "")
+                 ' the PC list as the song box window fills it, Modified showing when the song last changed
+                 Using box As New PMBoxIntegrationAF
+                     box.fillLocal()
+                     Dim row = box.dgvLocal.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("SongID").Value) = id)
+                     Assert.IsType(Of Date)(row.Cells("MaintDate").Value)
+                 End Using
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SchemaCheckOnAFreshSeedFindsOrCreatesTheUserAndDefaultPart()
         OnUI(Sub()
                  Dim db As dbConClass = SeedCopy()
