@@ -2186,7 +2186,7 @@ Module AFmodule
     ''' </summary>
     Public Function IsConnected() As Boolean
         Try
-            Dim na As Boolean = My.Computer.Network.Ping(New Uri("https://www.google.com/"))
+            Dim na As Boolean = My.Computer.Network.Ping(New Uri(System.Configuration.ConfigurationManager.AppSettings("ConnectionCheck")))
             Return na
         Catch ex As Exception
             Return False

@@ -15,7 +15,7 @@ Public Class OnlineTests
     Private lastMessage As String
 
     <Fact>
-    Public Sub ActivationRefusesAnEmptyKeyThenStopsAtNoConnection()
+    Public Sub ActivationRefusesAnEmptyKeyThenShowsTheServersRefusalOfTheKey()
         Started()
         Dim first As String = Nothing
         OnUI(Sub()
@@ -33,10 +33,12 @@ Public Class OnlineTests
             PressOK()
             f.OK_Button.PerformClick()
             Assert.True(f.Visible)
+            f.Cancel_Button.PerformClick()
+            Assert.Equal(DialogResult.Cancel, f.DialogResult)
             f.Close()
         End Sub)
         Assert.Equal("Please enter your Product Key!", first)
-        Assert.Contains("connected to the internet", lastMessage)
+        Assert.Equal("Incorrect Product Key - please re-enter", lastMessage)
     End Sub
 
     <Fact>
