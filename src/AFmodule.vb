@@ -2193,6 +2193,20 @@ Module AFmodule
         End Try
 
     End Function
+    ''' <summary>
+    ''' Runs a web-service call made on the UI thread without the thread's synchronization context:
+    ''' Mono's HttpWebRequest hands part of the call to the caller's context, which the UI thread,
+    ''' blocked in the call, never runs, so the call waited out the binding's timeout unanswered.
+    ''' </summary>
+    Public Function WebCall(Of T)(serviceCall As Func(Of T)) As T
+        Dim uiContext = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
+        Try
+            Return serviceCall()
+        Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(uiContext)
+        End Try
+    End Function
     Public Sub PMSoftwareLink(strurl As String)
         Try
             System.Diagnostics.Process.Start(strurl)

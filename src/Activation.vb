@@ -39,7 +39,7 @@ Public Class Activation
             Me.Cursor = Cursors.Default
             Me.Enabled = True
 
-            actreturn = myService.activateProduct(tbKey.Text, tbemail1.Text, 3, strTitle, tbForename.Text, tbSurname.Text, tbOrg.Text, strCountry)
+            actreturn = WebCall(Function() myService.activateProduct(tbKey.Text, tbemail1.Text, 3, strTitle, tbForename.Text, tbSurname.Text, tbOrg.Text, strCountry))
 
             Dim Activated As Boolean = actreturn.productKeyAccepted
             Dim Success As Boolean = actreturn.success

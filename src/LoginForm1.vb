@@ -10,7 +10,7 @@ Public Class LoginForm1
 
         Using PM5 As New PM5userSoapClient
             Try
-                Dim vUser() As String = PM5.getUserDetailsPro(UsernameTextBox.Text, PasswordTextBox.Text, My.Computer.Name)
+                Dim vUser() As String = WebCall(Function() PM5.getUserDetailsPro(UsernameTextBox.Text, PasswordTextBox.Text, My.Computer.Name))
                 ' The name is saved before the reply is checked, so a rejected name is still
                 ' remembered for next time.
                 CurrentUser.Saveusername(UsernameTextBox.Text)

@@ -146,7 +146,7 @@ Partial Public Class PMBoxIntegrationAF
     ''' </summary>
     Private Sub getServerLinkIcons()
         Try
-            uploadedIconGUIDs = PMService.getExistingIconGUIDS("YOUR_SERVICE_KEY")
+            uploadedIconGUIDs = WebCall(Function() PMService.getExistingIconGUIDS("YOUR_SERVICE_KEY"))
         Catch ex As Exception
             uploadedIconGUIDs = ""
         End Try
@@ -507,7 +507,7 @@ Partial Public Class PMBoxIntegrationAF
         Dim ds As DataSet
         Me.Cursor = Cursors.WaitCursor
         Try
-            ds = PMService.MyPlaylists(gUserID, "YOUR_SERVICE_KEY")
+            ds = WebCall(Function() PMService.MyPlaylists(gUserID, "YOUR_SERVICE_KEY"))
             With dgvBoxPL
                 .DataSource = ds.Tables(0)
                 ' Columns(0) is hidden by position, and PLID and userid are hidden by name.
@@ -556,9 +556,9 @@ Partial Public Class PMBoxIntegrationAF
             ' Registered users get only publisher songs. Every other user type gets
             ' PublisherSongs.
             If gUserType = "Registered" Then
-                ds = PMService.PublisherOnlySongs(gUserID, "YOUR_SERVICE_KEY")
+                ds = WebCall(Function() PMService.PublisherOnlySongs(gUserID, "YOUR_SERVICE_KEY"))
             Else
-                ds = PMService.PublisherSongs(gUserID, "YOUR_SERVICE_KEY")
+                ds = WebCall(Function() PMService.PublisherSongs(gUserID, "YOUR_SERVICE_KEY"))
             End If
             With dgvPMBox
                 .Columns.Clear()

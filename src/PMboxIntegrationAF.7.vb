@@ -21,7 +21,7 @@ Partial Public Class PMBoxIntegrationAF
         gActualStorage = 0
         Dim ds As DataSet
         Try
-            ds = PMService.MyStorage(gUserID, "YOUR_SERVICE_KEY")
+            ds = WebCall(Function() PMService.MyStorage(gUserID, "YOUR_SERVICE_KEY"))
         Catch ex As Exception
             ShowMessageBox(getLangWebMsg("Cannot connect, please check your internet connection"), getLangMessage("Error"), "OK", "")
             enableWebctls(False)
@@ -448,7 +448,7 @@ Partial Public Class PMBoxIntegrationAF
             Try
                 ' Lets the wait cursor paint before the blocking service call.
                 Application.DoEvents()
-                ds = PMService.MyPlaylistDtls(thisPLID, "YOUR_SERVICE_KEY")
+                ds = WebCall(Function() PMService.MyPlaylistDtls(thisPLID, "YOUR_SERVICE_KEY"))
                 Me.Cursor = Cursors.Default
                 PreviewPL(ds, dgvBoxPL.SelectedRows(0).Cells(2).Value)
             Catch ex As Exception
@@ -577,7 +577,7 @@ Partial Public Class PMBoxIntegrationAF
             Me.Cursor = Cursors.WaitCursor
             Try
                 Application.DoEvents()
-                ds = PMService.MyPlaylistDtls(thisPLID, "YOUR_SERVICE_KEY")
+                ds = WebCall(Function() PMService.MyPlaylistDtls(thisPLID, "YOUR_SERVICE_KEY"))
                 Me.Cursor = Cursors.Default
                 PreviewPL(ds, dgvBoxPL.SelectedRows(0).Cells(2).Value)
             Catch ex As Exception

@@ -164,7 +164,7 @@ Public Class RedeemVoucher
             ' A new client is needed each time because Using disposes it at the end of the block.
             PMService = New PM5WebService.PM5userSoapClient
             Using PMService
-                dataResult = PMService.redeemSongbookVoucher(gUserID, "", txtVoucher.Text, "pm5$$232")
+                dataResult = WebCall(Function() PMService.redeemSongbookVoucher(gUserID, "", txtVoucher.Text, "pm5$$232"))
             End Using
             'dataResult(0) is boolean
             'dataResult(1) is boolean if can download
@@ -226,7 +226,7 @@ Public Class RedeemVoucher
         ' A fresh client is needed because isValidVoucher disposes the previous one with Using.
         PMService = New PM5WebService.PM5userSoapClient
         Try
-            dsSongbook = PMService.DownloadVoucherIDs(intSongbookID, gUserID, "pm5$$232")
+            dsSongbook = WebCall(Function() PMService.DownloadVoucherIDs(intSongbookID, gUserID, "pm5$$232"))
             If dsSongbook.Tables.Count > 0 Then
                 If dsSongbook.Tables("SongbookSongs").Rows.Count > 0 Then
                     Me.Cursor = Cursors.WaitCursor

@@ -45,7 +45,7 @@ Public Class Register
         Application.DoEvents()
         Try
             Using client As New PM5WebService.PM5userSoapClient
-                strResult = client.PM5Register(tbUsername.Text, tbPassword1.Text, tbForename.Text, tbSurname.Text, tbemail1.Text, tbDisplayName.Text)
+                strResult = WebCall(Function() client.PM5Register(tbUsername.Text, tbPassword1.Text, tbForename.Text, tbSurname.Text, tbemail1.Text, tbDisplayName.Text))
             End Using
             w.Close()
             Me.Cursor = Cursors.Default

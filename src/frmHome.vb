@@ -72,7 +72,7 @@ Public Class frmHome
     Public Sub checkUpdate()
         Try
             Using client As New PM5WebService.PM5userSoapClient
-                gNewVersion = client.getPMAFversion("SERVICE_KEY_PLACEHOLDER")
+                gNewVersion = WebCall(Function() client.getPMAFversion("SERVICE_KEY_PLACEHOLDER"))
             End Using
             If New Version(gNewVersion) > My.Application.Info.Version Then
                 UpdateApp.ShowDialog()

@@ -48,7 +48,7 @@ Public Class login
         Try
             Dim vUser() As String
             Using PM5 As New PM5userSoapClient
-                vUser = PM5.getUserDetailsPro(UsernameTextBox.Text, PasswordTextBox.Text, My.Computer.Name)
+                vUser = WebCall(Function() PM5.getUserDetailsPro(UsernameTextBox.Text, PasswordTextBox.Text, My.Computer.Name))
             End Using
             CurrentUser.Saveusername(UsernameTextBox.Text)
             If vUser Is Nothing OrElse vUser.Length = 0 OrElse Not IsNumeric(vUser(0)) Then

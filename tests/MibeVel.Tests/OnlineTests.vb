@@ -281,14 +281,6 @@ Public Class OnlineTests
     Private Shared Function StartHosts(folder As String) As Object()
         Dim ctx = Threading.SynchronizationContext.Current
         Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
-        ' Mono's client may reuse a kept-alive connection the in-process listener has already
-        ' closed, and then waits for ever: idle connections are not kept.
-        System.Net.ServicePointManager.MaxServicePointIdleTime = 0
-        For Each url In {MibeVel.ActivationServer.Program.DefaultUrl, MibeVel.BoxServer.BoxStore.DefaultUrl}
-            Dim sp = System.Net.ServicePointManager.FindServicePoint(New Uri(url))
-            sp.MaxIdleTime = 0
-            sp.ConnectionLeaseTimeout = 0
-        Next
         Try
             Return {MibeVel.ActivationServer.Program.Start(), MibeVel.BoxServer.BoxStore.Start(folder)}
         Finally
