@@ -102,7 +102,7 @@ Public Class UpdateApp
             AddHandler client.DownloadProgressChanged, AddressOf client_ProgressChanged
             AddHandler client.DownloadFileCompleted, AddressOf client_DownloadCompleted
             Try
-                client.DownloadFileAsync(New Uri("https://downloads.vendor.example/pmupdates/PMAF/PMAF_" & gNewVersion & ".msi"), strDownloadFile)
+                client.DownloadFileAsync(New Uri(System.Configuration.ConfigurationManager.AppSettings("UpdatesAddress") & "PMAF_" & gNewVersion & ".msi"), strDownloadFile)
                 btnStartDownload.Text = getLangString("Downloading")
                 btnStartDownload.Enabled = False
                 Cancel_Button.Text = getLangString("Cancel")

@@ -7,6 +7,7 @@
 '   icons\<guid>.xml                  link icons (the icon calls carry no user, so they are server-wide)
 '   publisher\songs, \files, \icons   publisher songs, laid out as above (empty unless filled by hand)
 '   version.txt                       the latest-version answer (default 1.0.0.0)
+'   updates\<file>                    update downloads, served by name at /updates/ on the box's port
 ' Subscriptions and vouchers are billing: a new account is "Registered" (unpaid, no uploads), a
 ' voucher is always refused, and only BoxStore.SetAccountType, called by a test, sets a paid type.
 Imports System.IO
@@ -33,8 +34,33 @@ Namespace BoxServer
             Dim host As New ServiceHost(New BoxService(folder), New Uri(url))
             host.AddServiceEndpoint(GetType(PM5userSoap), binding, "")
             host.Open()
+            ServeUpdates(Path.Combine(Path.GetFullPath(folder), "updates"), url)
             Return host
         End Function
+
+        ' Update downloads: the files of dir, served by name under /updates/ on the box's port (on any
+        ' host name, as the service's own listener is bound).
+        Private Shared Sub ServeUpdates(dir As String, url As String)
+            Dim listener As New Net.HttpListener
+            listener.Prefixes.Add("http://+:" & New Uri(url).Port & "/updates/")
+            listener.Start()
+            Dim serve As New Threading.Thread(
+                Sub()
+                    While listener.IsListening
+                        Dim ctx As Net.HttpListenerContext = listener.GetContext()
+                        Dim f As String = Path.Combine(dir, Path.GetFileName(ctx.Request.Url.LocalPath))
+                        If File.Exists(f) Then
+                            Dim bytes As Byte() = File.ReadAllBytes(f)
+                            ctx.Response.ContentLength64 = bytes.Length
+                            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
+                        Else
+                            ctx.Response.StatusCode = 404
+                        End If
+                        ctx.Response.Close()
+                    End While
+                End Sub) With {.IsBackground = True}
+            serve.Start()
+        End Sub
 
         ''' <summary>
         ''' Billing, for tests only: sets the account type of user (e.g. "Standard", "Power User") and

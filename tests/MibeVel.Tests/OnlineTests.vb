@@ -253,15 +253,23 @@ Public Class OnlineTests
     End Sub
 
     <Fact>
-    Public Sub UpdateCheckOffersOnlyANewerVersion()
+    Public Sub UpdateCheckOffersOnlyANewerVersionAndDownloadsIt()
         Started()
         Dim versionFile = Path.Combine(BoxData, "version.txt")
-        Dim offered As String = Nothing
+        Dim update = Path.Combine(BoxData, "updates", "PMAF_99.1.0.0.msi")
+        Dim msi(20000) As Byte
+        Call New Random().NextBytes(msi)
+        Directory.CreateDirectory(Path.GetDirectoryName(update))
+        File.WriteAllBytes(update, msi)
+        Dim offered As String = Nothing, status As String = Nothing, downloaded As String = Nothing
         Try
             OnUI(Sub()
                 Dim home = MibeVel.My.MyProject.Forms.frmHome
                 WhenShown(Of UpdateApp)(Sub(f)
                     offered = f.lblNewversion.Text
+                    f.btnStartDownload.PerformClick()
+                    WaitFor(Function() f.btnStartDownload.Text = getLangString("Install update"))
+                    status = f.lblstatus.Text
                     f.Close()
                 End Sub)
                 File.WriteAllText(versionFile, MibeVel.My.Application.Info.Version.ToString)
@@ -269,11 +277,15 @@ Public Class OnlineTests
                 Assert.Null(offered)
                 File.WriteAllText(versionFile, "99.1.0.0")
                 home.checkUpdate()
+                downloaded = dataPath.Replace("\", "/") & "/Updates/PMAF_99.1.0.0.msi"
             End Sub)
         Finally
             File.Delete(versionFile)
+            File.Delete(update)
         End Try
         Assert.Equal("New version: 99.1.0.0", offered)
+        Assert.Equal("Download Complete", status)
+        Assert.Equal(msi, File.ReadAllBytes(downloaded))
     End Sub
 
     ' The servers open without the test thread's synchronization context, so that their calls
