@@ -15,7 +15,7 @@ Public Class OnlineTests
     Private lastMessage As String
 
     <Fact>
-    Public Sub ActivationRefusesAnEmptyKeyThenStopsAtNoConnection()
+    Public Sub ActivationRefusesAnEmptyKeyThenShowsTheServersRefusalOfTheKey()
         Started()
         Dim first As String = Nothing
         OnUI(Sub()
@@ -33,10 +33,12 @@ Public Class OnlineTests
             PressOK()
             f.OK_Button.PerformClick()
             Assert.True(f.Visible)
+            f.Cancel_Button.PerformClick()
+            Assert.Equal(DialogResult.Cancel, f.DialogResult)
             f.Close()
         End Sub)
         Assert.Equal("Please enter your Product Key!", first)
-        Assert.Contains("connected to the internet", lastMessage)
+        Assert.Equal("Incorrect Product Key - please re-enter", lastMessage)
     End Sub
 
     <Fact>
@@ -251,15 +253,23 @@ Public Class OnlineTests
     End Sub
 
     <Fact>
-    Public Sub UpdateCheckOffersOnlyANewerVersion()
+    Public Sub UpdateCheckOffersOnlyANewerVersionAndDownloadsIt()
         Started()
         Dim versionFile = Path.Combine(BoxData, "version.txt")
-        Dim offered As String = Nothing
+        Dim update = Path.Combine(BoxData, "updates", "PMAF_99.1.0.0.msi")
+        Dim msi(20000) As Byte
+        Call New Random().NextBytes(msi)
+        Directory.CreateDirectory(Path.GetDirectoryName(update))
+        File.WriteAllBytes(update, msi)
+        Dim offered As String = Nothing, status As String = Nothing, downloaded As String = Nothing
         Try
             OnUI(Sub()
                 Dim home = MibeVel.My.MyProject.Forms.frmHome
                 WhenShown(Of UpdateApp)(Sub(f)
                     offered = f.lblNewversion.Text
+                    f.btnStartDownload.PerformClick()
+                    WaitFor(Function() f.btnStartDownload.Text = getLangString("Install update"))
+                    status = f.lblstatus.Text
                     f.Close()
                 End Sub)
                 File.WriteAllText(versionFile, MibeVel.My.Application.Info.Version.ToString)
@@ -267,11 +277,15 @@ Public Class OnlineTests
                 Assert.Null(offered)
                 File.WriteAllText(versionFile, "99.1.0.0")
                 home.checkUpdate()
+                downloaded = dataPath.Replace("\", "/") & "/Updates/PMAF_99.1.0.0.msi"
             End Sub)
         Finally
             File.Delete(versionFile)
+            File.Delete(update)
         End Try
         Assert.Equal("New version: 99.1.0.0", offered)
+        Assert.Equal("Download Complete", status)
+        Assert.Equal(msi, File.ReadAllBytes(downloaded))
     End Sub
 
     ' The servers open without the test thread's synchronization context, so that their calls
@@ -279,14 +293,6 @@ Public Class OnlineTests
     Private Shared Function StartHosts(folder As String) As Object()
         Dim ctx = Threading.SynchronizationContext.Current
         Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
-        ' Mono's client may reuse a kept-alive connection the in-process listener has already
-        ' closed, and then waits for ever: idle connections are not kept.
-        System.Net.ServicePointManager.MaxServicePointIdleTime = 0
-        For Each url In {MibeVel.ActivationServer.Program.DefaultUrl, MibeVel.BoxServer.BoxStore.DefaultUrl}
-            Dim sp = System.Net.ServicePointManager.FindServicePoint(New Uri(url))
-            sp.MaxIdleTime = 0
-            sp.ConnectionLeaseTimeout = 0
-        Next
         Try
             Return {MibeVel.ActivationServer.Program.Start(), MibeVel.BoxServer.BoxStore.Start(folder)}
         Finally
