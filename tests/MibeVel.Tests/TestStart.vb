@@ -95,15 +95,7 @@ Public Module TestStart
     ''' code under test) from inside its modal loop.
     ''' </summary>
     Public Sub WhenShown(Of T As Form)(answer As Action(Of T))
-        Dim tmr As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 Dim frm = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) Ready(f))
-                                 If frm Is Nothing Then Exit Sub
-                                 tmr.Stop()
-                                 tmr.Dispose()
-                                 answer(frm)
-                             End Sub
-        tmr.Start()
+        WhenDialog(Sub(f) answer(CType(f, T)), Function(f) TypeOf f Is T)
     End Sub
 
     ''' <summary>
