@@ -1797,7 +1797,7 @@ Public Class EditChords2
                     End If
                 End If
             End If
-            rtbSong.SelectionColor = CurrentUser.userRTFColour.Textcol
+            Dim breakStart As Integer = .SelectionStart
             Select Case add_page_break
                 Case 0
                     rtbSong.SelectedText = "<page break>"
@@ -1808,6 +1808,11 @@ Public Class EditChords2
                 Case 3
                     rtbSong.SelectedText = vbCrLf & "<page break>"
             End Select
+            ' The marker is coloured once it is in: on Mono a colour set at the bare caret of the
+            ' focused box, followed by a line break, ends in an exception.
+            .Select(breakStart, .SelectionStart - breakStart)
+            .SelectionColor = CurrentUser.userRTFColour.Textcol
+            .Select(.SelectionStart + .SelectionLength, 0)
             .Focus()
         End With
     End Sub

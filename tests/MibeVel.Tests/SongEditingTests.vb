@@ -95,8 +95,6 @@ Public Class SongEditingTests
                 .cbChord.SelectedIndex = .cbChord.FindStringExact("F")
                 Press(.btnAddChord, missed)
                 .chgKey.SelectedIndex = 4                  ' +2: C -> D
-                .rtbSong.Select(.rtbSong.TextLength, 0)
-                .InsertPageBreakToolStripMenuItem.PerformClick()
                 .tsbReplace.PerformClick()
                 Dim r = Application.OpenForms.OfType(Of frmReplace).Single()
                 r.tbFind.Text = "grace"
@@ -104,6 +102,11 @@ Public Class SongEditingTests
                 WhenShown(Of frmMessageBox)(Sub(m) m.OK_Button.PerformClick())
                 r.btnReplaceAll.PerformClick()
                 r.Close()
+                ' The sheet's right-click Insert page break, the sheet focused and the caret late in a line.
+                .rtbSong.Focus()
+                .rtbSong.Select(.rtbSong.GetFirstCharIndexFromLine(1) + 10, 0)
+                Assert.True(.rtbSong.Focused)
+                .InsertPageBreakToolStripMenuItem.PerformClick()
             End With
             ed.tsbReturn.PerformClick()
         End Sub)
@@ -111,8 +114,7 @@ Public Class SongEditingTests
         Dim s = Stored(id)
         Dim text = ConvertRtfToText(s.SongFile)
         Assert.Equal("D", s.SongKey.CurrentKey)
-        Assert.StartsWith("D       A    G" & vbLf & "Amazing love", text)
-        Assert.Contains("<page break>", text)
+        Assert.StartsWith("D       A    G" & vbLf & "Amazing lo" & vbLf & "<page break>" & vbLf & "ve", text)
     End Sub
 
     <Fact>
