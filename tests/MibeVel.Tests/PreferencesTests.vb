@@ -31,12 +31,20 @@ Public Class PreferencesTests
                                                  ' The font list, kept as an index, is each family once in name order, wherever the program lies.
                                                  Dim names = p.cbFont.Items.Cast(Of String).ToList()
                                                  Assert.Equal(names.Distinct().OrderBy(Function(n) n, StringComparer.Ordinal), names)
-                                                 ' The previews show a sample in the chosen font and colour: a chord line over a lyric line, and a lyric line.
-                                                 Assert.Equal({2, 1}, {p.rtfChord.Lines.Length, p.rtfText.Lines.Length})
-                                                 p.rtfChord.Select(0, 1)
-                                                 Assert.Equal({names(oldFont), oldColour.ToArgb.ToString}, {p.rtfChord.SelectionFont.Name, p.rtfChord.SelectionColor.ToArgb.ToString})
+                                                 ' The previews show a sample in the chosen font, the chord box a chord line in the chord
+                                                 ' colour and the text box a lyric line in the text colour, on opening and after a change.
+                                                 Dim shows = Sub(font As String, chord As Color)
+                                                                 For Each box In {p.rtfChord, p.rtfText}
+                                                                     Assert.Single(box.Lines)
+                                                                     box.Select(box.TextLength - 1, 1)
+                                                                     Dim colour = If(box Is p.rtfChord, chord, CurrentUser.userRTFColour.Textcol)
+                                                                     Assert.Equal({font, colour.ToArgb.ToString}, {box.SelectionFont.Name, box.SelectionColor.ToArgb.ToString})
+                                                                 Next
+                                                             End Sub
+                                                 shows(names(oldFont), oldColour)
                                                  p.cbFont.SelectedIndex = (oldFont + 1) Mod p.cbFont.Items.Count
                                                  PickColour(p.cpbChordcolour, blue)
+                                                 shows(names((oldFont + 1) Mod names.Count), blue)
                                              End Sub)
                 Dim again As New UserDetails
                 Assert.Equal((oldFont + 1) Mod pfc.Families.Length, again.FontIndex)
