@@ -161,8 +161,8 @@ Public Class AddLinkIcon
                             curIcons = New Collection
                         End If
                         ' The key is the iconID as text after the insert. A duplicate key makes
-                        ' Collection.Add throw, and the inner Catch swallows it, so the form stays
-                        ' open with no message.
+                        ' Collection.Add throw, and the inner Catch reports it, so the form stays
+                        ' open with a message.
                         curIcons.Add(curIcon, curIcon.iconID.ToString)
                         ' This turns Save off and clears imgChanged, so a second click cannot
                         ' insert the same icon again.
@@ -177,7 +177,7 @@ Public Class AddLinkIcon
 
                 End With
             Catch ex As Exception
-                'do nothing
+                ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
             End Try
         Catch ex As Exception
             ShowMessageBox(ex.Message, getLangMessage("Error saving image"), "Ok", "")
