@@ -117,9 +117,10 @@ Public Class AllSongs
         ' The list is bound before dv is replaced and before the count is read. The label shows
         ' the count of the new table.
         setListSource()
-        ' Replacing dv leaves lbSearch bound to the old view. After a refresh, searchsongs must
-        ' run again to rebind it.
+        ' Replacing dv leaves lbSearch bound to the old view, so a bound search list is rebuilt
+        ' on the new one.
         dv = New DataView(DSTitles.Tables(0))
+        If lbSearch.DataSource IsNot Nothing Then searchsongs()
         lblTitleRecs.Text = lbTitles.Items.Count.ToString & " titles"
     End Sub
 
@@ -651,7 +652,9 @@ Public Class AllSongs
                         End With
                         con.Close()
                     Catch ex As Exception
-
+                        Enabled = False
+                        gMsgResult = AFmodule.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
+                        Enabled = True
                     End Try
                 End Using
                 ' Database errors inside the inner Try leave mbSuccess False, so no song rows are
@@ -715,6 +718,10 @@ Public Class AllSongs
                 da.Fill(dsPL)
                 con.Close()
             Catch ex As Exception
+                Enabled = False
+                gMsgResult = AFmodule.ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
+                Enabled = True
+                Exit Sub
             End Try
         End Using
         ' Display is suppressed while the list fills. The first entry is selected and displayed
@@ -1091,6 +1098,7 @@ Public Class AllSongs
         ' above, and its completion handler starts the next worker. That worker reads thisSongID
         ' when it runs, so the last song clicked is the one loaded.
         If mbBWProcessing = False Then
+            mbBWProcessing = True
             backgroundWorker1 = New System.ComponentModel.BackgroundWorker
             backgroundWorker1.WorkerSupportsCancellation = True
             backgroundWorker1.RunWorkerAsync()
@@ -1139,6 +1147,7 @@ Public Class AllSongs
             mbBWCancelled = False
             mbBWProcessing = False
             If mbloading Then
+                mbBWProcessing = True
                 backgroundWorker1 = New System.ComponentModel.BackgroundWorker
                 backgroundWorker1.WorkerSupportsCancellation = True
                 backgroundWorker1.RunWorkerAsync()
@@ -1804,6 +1813,7 @@ Public Class AllSongs
             gMsgResult = AFmodule.ShowMessageBox(LanguageStrings.getLangMessage("The current display does not allow this action"), "Information", "OK", "")
             Enabled = True
         End Try
+        rtfPage.Dispose()
 
     End Sub
 
@@ -1828,8 +1838,8 @@ Public Class AllSongs
         newfont = New Font("Arial", 10)
         ' 2. Draw the image.
         Try
+            imagePrint = System.Drawing.Image.FromFile(AFmodule.picFolder & "\" & PrintSong.Images(imageCount - 1).thisImagePath)
             Using imagePrint
-                imagePrint = System.Drawing.Image.FromFile(AFmodule.picFolder & "\" & PrintSong.Images(imageCount - 1).thisImagePath)
 
                 extraW = 30
                 ' A tall image is fitted to the height and then scaled to the width if it is still
@@ -1852,7 +1862,7 @@ Public Class AllSongs
                     xoff = IntRight
                     Scale = imagePrint.Height / imagePrint.Width
                     yoff = CType(xoff * Scale, Integer)
-                    If imagePrint.Height > IntLeft Then
+                    If yoff > IntLeft Then
                         Scale = imagePrint.Width / imagePrint.Height
                         yoff = IntLeft
                         xoff = CType(yoff * Scale, Integer)
@@ -1889,8 +1899,8 @@ Public Class AllSongs
                 If curSong.PMParts Is Nothing Then VistaDBConn.checkSongParts(curSong)
                 If curSong.Images.Count > 0 Then
                     PrintSong = curSong
+                    imagePrint = System.Drawing.Image.FromFile(AFmodule.picFolder & "\" & PrintSong.Images(0).thisImagePath)
                     Using imagePrint
-                        imagePrint = System.Drawing.Image.FromFile(AFmodule.picFolder & "\" & PrintSong.Images(0).thisImagePath)
                         'check orientation
                         If imagePrint.Width > imagePrint.Height Then
                             PrintDocument2.DefaultPageSettings.Landscape = True
@@ -2032,6 +2042,7 @@ Public Class AllSongs
                     AFmodule.ShowMessageBox(ex1.Message, "Delete not successful", "OK", "")
                 End Try
             Catch ex As Exception
+                AFmodule.ShowMessageBox(ex.Message, "Delete not successful", "OK", "")
             End Try
 
         End Using
