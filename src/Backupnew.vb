@@ -110,7 +110,7 @@ Public Class Backupnew
                                     strErrMsg = strErrMsg + "Cannot find file: " & picFolder & "\" & .allImages(i).ToString() & vbCrLf
                                 End If
                             Catch ex As Exception
-                                strErrMsg = strErrMsg & "Error copying: " & picFolder & "\" & .allImages(i).ToString()
+                                strErrMsg = strErrMsg & "Error copying: " & picFolder & "\" & .allImages(i).ToString() & vbCrLf
                             End Try
                             ' The progress value comes from totNumber, not Count, e.g. item 3 of
                             ' 12 gives 25. A value outside 0 to 100 throws and lands in the Catch
@@ -149,9 +149,13 @@ Public Class Backupnew
                 tsMain.Enabled = True
 
                 If blnCompleted Then
-                    showMessageBox(getLangMessage("Backup completed"), getLangMessage("Backup completed"), "OK", "")
+                    If strErrMsg <> "" Then
+                        showMessageBox(getLangMessage("Backup completed") & vbCrLf & strErrMsg, getLangMessage("Backup completed"), "OK", "")
+                    Else
+                        showMessageBox(getLangMessage("Backup completed"), getLangMessage("Backup completed"), "OK", "")
+                    End If
                 Else
-                    showMessageBox("Backup has been cancelled", "Backup cancelled", "OK", "")
+                    showMessageBox("Backup has been cancelled" & vbCrLf & strErrMsg, "Backup cancelled", "OK", "")
 
                 End If
 
