@@ -185,8 +185,8 @@ Public Class EditBibleRefs
             End Try
 
         End If
-        If pBible.Count > 0 Then
-            With cmd
+        With cmd
+            If pBible.Count > 0 Then
                 Try
                     .Parameters.Clear()
                     .CommandType = CommandType.Text
@@ -205,6 +205,7 @@ Public Class EditBibleRefs
                 Catch ex As Exception
                     pErrmsg = "Error updating Bible references"
                 End Try
+            End If
                 ' Runs only for an existing song and only if no error was recorded. A new song
                 ' gets its text through setAddParams.
                 If pErrmsg = "" And mbEdit Then
@@ -221,8 +222,7 @@ Public Class EditBibleRefs
                         pErrmsg = "Error updating Bible references"
                     End Try
                 End If
-            End With
-        End If
+        End With
     End Sub
     Public Sub setAddParams(ByVal cmd As VistaDB.Provider.VistaDBCommand) Implements iSongEditorPanel.setAddParams
         cmd.Parameters("@Bibleref").Value = myBibleRefs(pBible)
