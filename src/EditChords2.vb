@@ -89,7 +89,7 @@ Public Class EditChords2
             If rtbSong.Text <> strOrigText Then mbChanged = True
         End If
         If mbChanged = False Then
-            If curKey.CurrentKey <> mySong.SongKey.OriginalKey Then mbChanged = True
+            If curKey.CurrentKey <> If(mySong.SongKey.OriginalKey Is Nothing, mySong.SongKey.CurrentKey, mySong.SongKey.OriginalKey) Then mbChanged = True
         End If
         If mbChanged = False Then
             If mySong.sLanguage <> pLanguage Then mbChanged = True
@@ -861,7 +861,7 @@ Public Class EditChords2
                 Next
                 ' cbBass index 0 is the "(None)" entry, so root names start at index 1; RootKeys
                 ' is a 1-based collection.
-                For chk = 1 To Me.cbBass.Items.Count
+                For chk = 1 To Me.cbBass.Items.Count - 1
                     cbBass.Items(chk) = .RootKeys.Item(chk).ToString
                 Next
                 cbKeys.SelectedIndex = intselphord
@@ -1558,6 +1558,7 @@ Public Class EditChords2
                         rtbCopy.SelectedText = songImport.rtbText.Text
                         getCopyText()
                     End If
+                    songImport.Dispose()
 
                 Case ".rtf"
                     rtbCopy.LoadFile(FileName, RichTextBoxStreamType.RichText)
@@ -1687,20 +1688,20 @@ Public Class EditChords2
             End If
             intline2 = .GetLineFromCharIndex(.SelectionStart)
         End With
+        rtbSong.Rtf = rtbTrans.Rtf
+
+        rtbSong.SelectionStart = rtbTrans.SelectionStart
+        rtbSong.Focus()
         If intline2 >= intscroll Then
             'needed to do this otherwise the scroll holdup after addchars in the middle
             Dim intscroll2 As Integer = MoveDisplay.FirstVisibleLine(rtbSong)
             Try
-                MoveDisplay.ScrollTo(rtbTrans, intscroll - intscroll2)
+                MoveDisplay.ScrollTo(rtbSong, intscroll - intscroll2)
 
             Catch ex As Exception
 
             End Try
         End If
-        rtbSong.Rtf = rtbTrans.Rtf
-
-        rtbSong.SelectionStart = rtbTrans.SelectionStart
-        rtbSong.Focus()
     End Sub
 
     Private Sub btnParse_Click(sender As Object, e As EventArgs) Handles tsbParse.Click
@@ -1868,8 +1869,8 @@ Public Class EditChords2
                             'need to check the currbreak position before we 'remove' the line
                             If currbreak > .GetFirstCharIndexFromLine(inta) Then
                                 ' A dropped blank line before the caret shifts it left by that
-                                ' line's length.
-                                currbreak = currbreak - .Lines(inta).Length
+                                ' line's length plus its line break.
+                                currbreak = currbreak - .Lines(inta).Length - 1
                             End If
                         End If
                     Else
