@@ -82,6 +82,9 @@ Public Class EditImage
 
         End With
 
+        ' Keeps the loaded image as the first undo state.
+        SaveGraphicState()
+
     End Sub
 
     Private Sub resetAllEffects()
@@ -174,10 +177,10 @@ Public Class EditImage
 
 #Region "btnApply_Click"
     Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
-        ' The main viewer's image is released and replaced by its own clone of the adjusted
-        ' preview. The preview handle is then zeroed, so later slider moves and Cancel do not
-        ' release it.
-        picViewer.ReleaseGdPictureImage(editCtl.ctl_CurrentImage)
+        ' The main viewer's image is released, unless an undo slot holds it (after Undo or Redo),
+        ' and replaced by its own clone of the adjusted preview. The preview handle is then
+        ' zeroed, so later slider moves and Cancel do not release it.
+        If Array.IndexOf(arImagesUndo, editCtl.ctl_CurrentImage) < 0 Then picViewer.ReleaseGdPictureImage(editCtl.ctl_CurrentImage)
         Dim lngNewImage As Integer = oGdPictureImaging.CreateClonedGdPictureImage(clonedImageID)
 
         editCtl.displayfromExternalImage(lngNewImage)
@@ -197,6 +200,7 @@ Public Class EditImage
     ''' </summary>
     Private Sub tsbCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbCancel.Click
         If clonedImageID <> 0 Then oGdPictureImaging.ReleaseGdPictureImage(clonedImageID)
+        clonedImageID = 0
         pImageCtl.clearImage()
 
         resetEffects()
@@ -358,9 +362,9 @@ Public Class EditImage
     ''' <summary>
     ''' Keeps up to UNDO_LEVEL cloned images, slot 0 oldest. When the ten slots are full the oldest
     ''' is released and the rest shift down one, so the index stays at 9 and slot 9 is overwritten
-    ''' below. Otherwise every slot above the new index is released, which drops the redo states:
+    ''' below. Otherwise every slot from the new index up is released, which drops the redo states:
     ''' after three saves (index 2), undoing twice to index 0 and saving again leaves index 1 and
-    ''' frees slots 2 to 9.
+    ''' frees slots 1 to 9 before slot 1 is filled again.
     ''' </summary>
     Private Sub SaveGraphicState()
 
@@ -374,7 +378,7 @@ Public Class EditImage
                 nUndoIDX = UNDO_LEVEL - 1
             Next
         Else
-            For i As Integer = nUndoIDX + 1 To UNDO_LEVEL - 1
+            For i As Integer = nUndoIDX To UNDO_LEVEL - 1
                 If arImagesUndo(i) <> 0 Then
                     oGdPictureImaging.ReleaseGdPictureImage(arImagesUndo(i))
                     arImagesUndo(i) = 0
@@ -476,6 +480,7 @@ Public Class EditImage
     End Sub
 
     Private Sub saveImage()
+        Dim oldImagePath As String = editImagePath
         Try
 
             Try
@@ -490,10 +495,12 @@ Public Class EditImage
                 End If
 
                 ' The new name is written to the shared editImagePath so the caller can find the
-                ' saved file. hh is the 12-hour clock, so a save at 14:05:09 gives a time part of
-                ' 02_05_09.
-                editImagePath = ("PM5_modify_" & Format(Now, "yyMMdd_hh_mm_ss") & ".png")
+                ' saved file. It is stamped to the millisecond on the 24-hour clock, so it names no
+                ' earlier page.
+                editImagePath = ("PM5_modify_" & Format(Now, "yyMMdd_HH_mm_ss_fff") & ".png")
                 editCtl.savePNG(picFolder & "\" & editImagePath)
+                ' savePNG reports no failure, so the file itself is checked.
+                If Not My.Computer.FileSystem.FileExists(picFolder & "\" & editImagePath) Then Throw New IO.IOException(getAnnotMessage("Save failed"))
 
 
                 ' DialogResult is set before closing so the caller sees OK. With no page loaded
@@ -503,6 +510,8 @@ Public Class EditImage
                 Me.Close()
 
             Catch ex As Exception
+                editImagePath = oldImagePath
+                ShowMessageBox(ex.Message, getLangMessage("Save"), "OK", "")
             End Try
 
         Catch ex As Exception
