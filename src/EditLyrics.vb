@@ -293,7 +293,7 @@ Public Class EditLyrics : Inherits UserControl : Implements iSongEditorPanel
 
             Select Case strext
                 Case ".pdf"
-                    Dim ipdf As New ImportChordsPDF2(strfile, 5)
+                    Using ipdf As New ImportChordsPDF2(strfile, 5)
                     ipdf.intLanguage = mySong.sLanguage
                     ipdf.ShowDialog()
                     If ipdf.DialogResult <> System.Windows.Forms.DialogResult.OK Then
@@ -301,6 +301,7 @@ Public Class EditLyrics : Inherits UserControl : Implements iSongEditorPanel
                     End If
                     ' Accepted PDF text is inserted at the caret as plain text.
                     rtbLyrics.SelectedText = ipdf.rtbText.Text
+                    End Using
                 Case ".rtf"
                     strtemp = rtbLyrics.Text
                     ' LoadFile replaces the whole box. The earlier content survives only as plain
@@ -417,7 +418,7 @@ Public Class EditLyrics : Inherits UserControl : Implements iSongEditorPanel
         Dim s1 As Song = CType(curSongs(mySong.SongID.ToString), Song)
         s1.LyricsFile = rtbLyrics.Rtf
 
-        s1.Lyrics = s1.LyricsFile
+        s1.Lyrics = rtbLyrics.Text
 
     End Sub
 
