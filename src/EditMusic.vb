@@ -205,9 +205,9 @@ Public Class EditMusic
 
                 ppart.ImageKey = mySong.EnglishMusicKey
                 ppart.pageStart = 1
-                pPMParts.Add(ppart, CurrentUser.UserPartID.ToString)
-                intPartID = CurrentUser.UserPartID
-                intuserpart = CurrentUser.UserPartID
+                pPMParts.Add(ppart, ppart.PartID.ToString)
+                intPartID = ppart.PartID
+                intuserpart = ppart.PartID
                 mySong.Images = ppart
             End If
 
@@ -397,7 +397,7 @@ Public Class EditMusic
             Try
                 pErrmsg = VistaDBConn.UpdateImages(cmd, mySong.SongID, pPMParts, mySong, mySong.MusicKey, musicKey)
             Catch ex As Exception
-
+                pErrmsg = ex.Message
             End Try
         End If
         ' intuserpart moves to the new part only after a successful save, so a failed save keeps
@@ -477,7 +477,9 @@ Public Class EditMusic
             g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
             g.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
             g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
-            g.DrawString(intn, f, New SolidBrush(CurrentUser.controlForeColour), X, Y)
+            Using br As New SolidBrush(CurrentUser.controlForeColour)
+                g.DrawString(intn, f, br, X, Y)
+            End Using
             ThumbnailEx1.SetItemBitmap(i, b)
         Catch ex As Exception
 
@@ -1172,6 +1174,7 @@ Public Class EditMusic
         ' pbheight and Y set here are read by getThumbnailSize and getThumbnailBitmap, so
         ' thumbnail widths and number placement follow this measurement. Example: a digit 20 high
         ' gives pbheight 24 and Y = 2 + 4 \ 2 = 4.
+        If f IsNot Nothing Then f.Dispose()
         f = New Font(My.Settings.fontctl.FontFamily.Name, CurrentUser.ctlFontsize * 1.5, FontStyle.Regular, GraphicsUnit.World)
         fSize = e.Graphics.MeasureString("4", f, LayoutSizeF, StringFormat)
         pbheight = CInt(fSize.Height + 4)
@@ -1253,6 +1256,7 @@ Public Class EditMusic
         If cbAfter.SelectedIndex < 0 Then Exit Sub
 
         Dim isel As Integer = cbAfter.SelectedIndex
+        If itemXsel <= isel Then isel -= 1
 
         'are we moving to the end?
         If isel + 1 = ThumbnailEx1.ItemCount Then
@@ -1266,6 +1270,7 @@ Public Class EditMusic
         If cbBefore.SelectedIndex < 0 Then Exit Sub
 
         Dim isel As Integer = cbBefore.SelectedIndex
+        If itemXsel > isel Then isel += 1
         MoveThisPage(itemXsel, isel)
     End Sub
 
