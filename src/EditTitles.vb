@@ -411,13 +411,13 @@ Public Class EditTitles
         ' the current default title from strNewDefTitle.
         Select Case CurrentUser.CCLIcountry
             Case "US"
-                PMSoftwareLink("http://us.search.ccli.com/search/results?SearchTerm=" & Me.strNewDefTitle)
+                PMSoftwareLink("http://us.search.ccli.com/search/results?SearchTerm=" & Uri.EscapeDataString(Me.strNewDefTitle))
             Case "ZA"
-                PMSoftwareLink("http://za.search.ccli.com/search/results?SearchTerm=" & Me.strNewDefTitle)
+                PMSoftwareLink("http://za.search.ccli.com/search/results?SearchTerm=" & Uri.EscapeDataString(Me.strNewDefTitle))
             Case "AU"
-                PMSoftwareLink("http://au.search.ccli.com/search/results?SearchTerm=" & Me.strNewDefTitle)
+                PMSoftwareLink("http://au.search.ccli.com/search/results?SearchTerm=" & Uri.EscapeDataString(Me.strNewDefTitle))
             Case Else
-                PMSoftwareLink("http://uk.search.ccli.com/search/results?SearchTerm=" & Me.strNewDefTitle)
+                PMSoftwareLink("http://uk.search.ccli.com/search/results?SearchTerm=" & Uri.EscapeDataString(Me.strNewDefTitle))
         End Select
     End Sub
 
