@@ -130,11 +130,11 @@ Public Class EditorFullScreen
 
     Private Sub ChangeCursor(ByVal sender As Object)
 
-        ' Cursor.Position is in screen coordinates but is compared with the form's size, so the
-        ' 10% edge bands line up only while the form sits at the screen's top-left. On a 1920-wide
-        ' form the hand shows for x < 192 or x > 1728.
-        Dim x As Integer = System.Windows.Forms.Cursor.Position.X
-        Dim y As Integer = System.Windows.Forms.Cursor.Position.Y
+        ' Cursor.Position is converted to the form's coordinates and compared with the form's
+        ' size. On a 1920-wide form the hand shows for x < 192 or x > 1728.
+        Dim pt As Point = PointToClient(System.Windows.Forms.Cursor.Position)
+        Dim x As Integer = pt.X
+        Dim y As Integer = pt.Y
         Dim w As Integer
         If mbEscaping = False Then
             Try
@@ -199,6 +199,7 @@ Public Class EditorFullScreen
         Dim f As New frmCanvas
         f.BackColor = Color.Black
         f.ShowDialog()
+        f.Dispose()
 
     End Sub
     Private Sub WhiteScreen()
@@ -206,6 +207,7 @@ Public Class EditorFullScreen
         Dim f As New frmCanvas
         f.BackColor = Color.White
         f.ShowDialog()
+        f.Dispose()
 
     End Sub
     Public Sub ResizePics()
@@ -407,7 +409,9 @@ Public Class EditorFullScreen
             End If
         Next
         ' Paints over whatever the removed viewers left on the form.
-        CreateGraphics().Clear(Me.BackColor)
+        Using g As Graphics = CreateGraphics()
+            g.Clear(Me.BackColor)
+        End Using
     End Sub
     Private Sub deletetransPanels()
         Dim ctl As Control
@@ -917,8 +921,9 @@ exitsub:
 
         Dim w As Integer = Me.Width
 
-        Dim x As Integer = System.Windows.Forms.Cursor.Position.X
-        Dim y As Integer = System.Windows.Forms.Cursor.Position.Y
+        Dim pt As Point = PointToClient(System.Windows.Forms.Cursor.Position)
+        Dim x As Integer = pt.X
+        Dim y As Integer = pt.Y
         If ebutton.Button = Windows.Forms.MouseButtons.Left Then
             Try
                 ' The corner case must come first, or the left-band case would catch a click in
