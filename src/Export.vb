@@ -88,7 +88,8 @@ Public Class Export
             lbExport.DataSource = dtImport
             lbExport.DisplayMember = "Title"
             lbExport.ValueMember = "SongID"
-        Catch
+        Catch ex As System.Exception
+            gMsgResult = ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
         End Try
         dbConn.Close()
     End Sub
