@@ -199,9 +199,10 @@ Partial Public Class FullScreenNew2
 
         Dim xMouse As Integer
         Dim yMouse As Integer
-        ' These are screen coordinates from Cursor.Position.
-        xMouse = Cursor.Position.X
-        yMouse = Cursor.Position.Y
+        ' These are Cursor.Position converted to the viewing panel's coordinates.
+        Dim pt As Point = scFS.Panel1.PointToClient(Cursor.Position)
+        xMouse = pt.X
+        yMouse = pt.Y
 
         If Not mbEscaping Then
 
