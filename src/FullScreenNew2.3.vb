@@ -283,6 +283,7 @@ Partial Public Class FullScreenNew2
                     curPlaylist.PLIndex = intInd + 1
                     PLIndex = intInd + 1
                 Catch ex As Exception
+                    ShowMessageBox(ex.Message, "Error", "OK", "")
                 End Try
             End If
 
@@ -652,6 +653,7 @@ Partial Public Class FullScreenNew2
             tpb.CentreScreen = False
             DisplaySongChordsheet(curChordsheet, Keys.Down)
         Catch ex As Exception
+            ShowMessageBox(ex.Message, "Error", "OK", "")
         End Try
     End Sub
     Private Sub MoveOn()
@@ -737,7 +739,8 @@ Partial Public Class FullScreenNew2
                 End If
 
             Catch ex As Exception
-
+                If listType = 0 And curPlaylist IsNot Nothing Then PLIndex = curPlaylist.PLIndex
+                ShowMessageBox(ex.Message, "Error", "OK", "")
             End Try
         End If
     End Sub
