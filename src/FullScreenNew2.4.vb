@@ -35,7 +35,8 @@ Partial Public Class FullScreenNew2
             End If
             AllSongs.MoveToPrev(listType)
         Catch ex As Exception
-
+            If listType = 0 And curPlaylist IsNot Nothing Then PLIndex = curPlaylist.PLIndex
+            ShowMessageBox(ex.Message, "Error", "OK", "")
         End Try
 
     End Sub
@@ -95,6 +96,7 @@ Partial Public Class FullScreenNew2
         If frmpnotes.DialogResult = DialogResult.OK Then
             rtbNotes.Text = curPLSong.PLNotes
         End If
+        frmpnotes.Dispose()
     End Sub
     Private Sub DisplayNotes()
         If AllSongs.Name = "SongEditor" Then Exit Sub
@@ -302,7 +304,9 @@ Partial Public Class FullScreenNew2
     End Sub
     Private Sub DrawDivision(ByVal i As Integer)
         ' The line is drawn outside Paint, so it vanishes at the next repaint.
-        CreateGraphics.DrawLine(System.Drawing.Pens.Black, i, 0, i, Height)
+        Using g As System.Drawing.Graphics = CreateGraphics()
+            g.DrawLine(System.Drawing.Pens.Black, i, 0, i, Height)
+        End Using
     End Sub
     Private Sub setPictureBoxes()
 
