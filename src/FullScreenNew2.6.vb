@@ -362,7 +362,7 @@ Partial Public Class FullScreenNew2
         Me.setAnnotProperties()
         ' Hidden after setAnnotProperties, because setgbVisible there may have shown it.
         pnlFillColour.Visible = False
-        thispicviewer.AddEllipseAnnotInteractive(False, True, Color.Empty, pShapeOutlineColour, elLineWidth, 1.0)
+        thispicviewer.AddEllipseAnnotInteractive(False, True, Color.Empty, Me.curAnnotation.StrokingColour, elLineWidth, 1.0)
     End Sub
 
     Private Sub tsFilledEllipse_Click(sender As Object, e As EventArgs) Handles tsbFillEllipse.Click
@@ -428,7 +428,7 @@ Partial Public Class FullScreenNew2
             Dim x As Single = thispicviewer.GetMouseLeftInDocument
             x = x / thispicviewer.HorizontalResolution
             Dim y As Single = thispicviewer.GetMouseTopInDocument
-            y = y / thispicviewer.HorizontalResolution
+            y = y / thispicviewer.VerticalResolution
             ' Pasting a copied annotation takes priority over every drawing mode and ends the
             ' click handling.
             If mbCopied AndAlso strannotxml <> "" Then
@@ -567,6 +567,7 @@ Partial Public Class FullScreenNew2
                                     End Select
                                 Catch ex As Exception
                                 End Try
+                                which_imaging2.Dispose()
 
 
                                 ' Runs even if the insert above failed, so the manager is always
@@ -596,9 +597,9 @@ Partial Public Class FullScreenNew2
                     ' E.g. gPixelH 100, vRes 200, imgHeight 2000 and viewer height 1000 give 100 /
                     ' 200 * 2 = 1.0 inch.
                     gInchH = CDbl(gPixelH) / CDbl(picviewer.vRes) * (CDbl(picviewer.imgHeight) / CDbl(thispicviewer.Height))
-                    gInchW = CDbl(gPixelW) / CDbl(picviewer.vRes) * (CDbl(picviewer.imgHeight) / CDbl(thispicviewer.Height))
+                    gInchW = CDbl(gPixelW) / CDbl(picviewer.hRes) * (CDbl(picviewer.imgHeight) / CDbl(thispicviewer.Height))
                 Else
-                    gInchH = CDbl(gPixelH) / CDbl(picviewer.hRes) * (CDbl(picviewer.imgWidth) / CDbl(thispicviewer.Width))
+                    gInchH = CDbl(gPixelH) / CDbl(picviewer.vRes) * (CDbl(picviewer.imgWidth) / CDbl(thispicviewer.Width))
                     gInchW = CDbl(gPixelW) / CDbl(picviewer.hRes) * (CDbl(picviewer.imgWidth) / CDbl(thispicviewer.Width))
                 End If
             Else

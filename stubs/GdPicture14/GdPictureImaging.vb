@@ -9,11 +9,16 @@ Imports System.Runtime.InteropServices
 Namespace GdPicture14
 
     Public Class GdPictureImaging
+        Implements IDisposable
         Private Const ScannerName As String = "Stand-in scanner (blank page)"
         Private mSourceOpen As Boolean
         Private mScanDpi As Integer = 200
 
 #Region "Create, release, save"
+        ''' <summary>Images live in ImageStore by id until released, so the object itself holds nothing to free.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+
         Public Function CreateGdPictureImageFromFile(ByVal path As String) As Integer
             Return ImageStore.Add(ImageStore.LoadFile(path))
         End Function
