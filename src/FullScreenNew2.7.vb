@@ -138,7 +138,7 @@ Partial Public Class FullScreenNew2
                                 Case Annotations.Annotation.GdPictureAnnotationType.AnnotationRectangleHighlighter
                                     pHighlightRectColour = m_FillingColor
                                     CType(curAnnotation.curAnnot, AnnotationRectangleHighlighter).FillColor = m_FillingColor
-                                    CurrentUser.HighlightColour = pHighlightColour
+                                    CurrentUser.HighlightColour = pHighlightRectColour
                                     CurrentUser.saveHighlightColour()
                                 Case Annotations.Annotation.GdPictureAnnotationType.AnnotationRectangle
                                     pShapeFillColour = m_FillingColor
