@@ -128,7 +128,7 @@ Partial Public Class FullScreenNew2
         Dim strPath As String = Environment.GetFolderPath(Environment.SpecialFolder.System)
         Dim strPath2 As String = String.Empty
         strPath2 = Path.Combine(strPath, "osk.exe")
-        Dim oldval As Long
+        Dim oldval As IntPtr
 
         ' Only one keyboard process is kept; if the last one is still running, nothing new is
         ' started.
@@ -326,7 +326,7 @@ Partial Public Class FullScreenNew2
         Dim strNewImage = ""
         ' The name is built from the current time to the second, so two burns in the same second
         ' would get the same file name.
-        strNewImage = "PM5_burnAnnot_" & Format(Now(), "yyMMdd_hh_mm_ss") & ".png"
+        strNewImage = "PM5_burnAnnot_" & Format(Now(), "yyMMdd_HH_mm_ss") & ".png"
 
         Dim strXMP As String = ""
         strXMP = Format(Now(), "yyMMdd_hh_mm_ss") & ".xmp"
@@ -335,6 +335,7 @@ Partial Public Class FullScreenNew2
         ' The burn is done on a separate imagectl, so the page on screen is not changed until the
         ' database update succeeds.
         Dim mycontrol As New imagectl
+        Try
         'save annots into temp xmp file
         If Not My.Computer.FileSystem.DirectoryExists(picFolder & "\Annotations") Then
             My.Computer.FileSystem.CreateDirectory(picFolder & "\Annotations")
@@ -376,9 +377,8 @@ Partial Public Class FullScreenNew2
                     cm.CommandType = CommandType.Text
                     numRows = cm.ExecuteNonQuery()
 
-                    ' Only means the command did not throw. Whether a row changed is checked
-                    ' through numRows further down.
-                    mbOK = True
+                    ' Set only when the command did not throw and exactly one page row changed.
+                    mbOK = (numRows = 1)
 
                 Catch ex As Exception
                     mbOK = False
@@ -406,7 +406,7 @@ Partial Public Class FullScreenNew2
 
                 ' The PNG is written only after the database points at its new name. On any
                 ' failure no file is written, and mySong and the viewer keep the old path.
-                If mbOK AndAlso numRows = 1 Then
+                If mbOK Then
                     ' db updated ok so save file and change screen display settings
                     mycontrol.savePNG(picFolder & "\" & strNewImage)
                     mycontrol.clearImage()
@@ -435,6 +435,12 @@ Partial Public Class FullScreenNew2
         End Using
 
         Return mbOK
+        Finally
+            ' The separate control's image is released when the burned image was not saved.
+            If Not mbOK Then
+                mycontrol.clearImage()
+            End If
+        End Try
     End Function
 
     Private Sub tsBurn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsBurnAnnot.Click
@@ -481,7 +487,7 @@ Partial Public Class FullScreenNew2
 
             End If
         Catch ex As Exception
-
+            AFmodule.ShowMessageBox(ex.Message, LanguageStrings.getAnnotMessage("Failed to burn annotation"), "OK", "")
         End Try
     End Sub
 
@@ -643,7 +649,7 @@ Partial Public Class FullScreenNew2
         If Not m_closed Then
             If Not picviewer.AnnoteEditing And Not mbEscaping Then
                 If Not scFS.Panel2Collapsed Then
-                    If Windows.Forms.Cursor.Position.X > scFS.SplitterDistance Then
+                    If scFS.PointToClient(Windows.Forms.Cursor.Position).X > scFS.SplitterDistance Then
 
 
                         ' Only the image display (intCurDisplay 1) toggles the navigation bar.
