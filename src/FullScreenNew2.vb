@@ -101,8 +101,8 @@ Partial Public Class FullScreenNew2
     ''' the disable call must be passed back to the revert call on the same thread. Redirection
     ''' should be reverted before other file work on that thread.
     ''' </summary>
-    Private Declare Function Wow64DisableWow64FsRedirection Lib "kernel32" (ByRef oldvalue As Long) As Boolean
-    Private Declare Function Wow64RevertWow64FsRedirection Lib "kernel32" (ByVal oldvalue As Long) As Boolean
+    Private Declare Function Wow64DisableWow64FsRedirection Lib "kernel32" (ByRef oldvalue As IntPtr) As Boolean
+    Private Declare Function Wow64RevertWow64FsRedirection Lib "kernel32" (ByVal oldvalue As IntPtr) As Boolean
 
     Private mbMusicDisplayed As Boolean
 #Region "Music controls"
