@@ -60,8 +60,10 @@ Module GdViewerEx
             ' Lets pending drawing messages run before the viewer is cleared and freed.
             Application.DoEvents()
             pic.Clear()
-            pic.Dispose()
         Catch
+        Finally
+            pic.Dispose()
+            RTBprinter.Dispose()
         End Try
     End Sub
 
