@@ -416,8 +416,9 @@ Public Class ImportChordsPDF2
         End If
         Me.Cursor = Cursors.WaitCursor
         Using gdpOCR As New GdPicture14.GdPictureOCR
+            Dim doc As Ocr.Document = Nothing
             Try
-                Dim doc As New Ocr.Document(gdpOCR)
+                doc = New Ocr.Document(gdpOCR)
 
                 Try
                     doc.ImageId = InputPDF.RenderPageToGdPictureImageEx(resOCR)
@@ -453,9 +454,12 @@ Public Class ImportChordsPDF2
                     result = doc.OCRResult
 
                 End If
-                doc.Close()
             Catch ex As Exception
-
+                gMsgResult = ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
+            Finally
+                If doc IsNot Nothing Then
+                    doc.Close()
+                End If
             End Try
 
         End Using
