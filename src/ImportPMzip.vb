@@ -117,20 +117,26 @@ Public Class ImportPMzip
             ' Only an archive different from the last loaded one rebuilds the lists. Choosing the
             ' same path again returns to the song lists with the earlier selection kept.
             If lblImportFolder.Text <> importXML.backupZipFolder Then
-                lblImportFolder.Text = importXML.backupZipFolder 'store name of last successfully imported folder
+                lblImportFolder.Text = ""
+                dv = Nothing
                 Application.DoEvents()
 
                 Call fillimportSongs()
 
-                dv.Sort = "DefaultTitle"
+                If dv IsNot Nothing Then
+                    lblImportFolder.Text = importXML.backupZipFolder 'store name of last successfully imported folder
+                    dv.Sort = "DefaultTitle"
 
-                Call btnscolour(btnRecent, False)
-                Call btnscolour(btnTitle, True)
+                    Call btnscolour(btnRecent, False)
+                    Call btnscolour(btnTitle, True)
+                End If
 
             End If
 
-            Panel1.Visible = False
-            Panel2.Visible = True
+            If dv IsNot Nothing Then
+                Panel1.Visible = False
+                Panel2.Visible = True
+            End If
 
         End If
 
@@ -229,6 +235,9 @@ Public Class ImportPMzip
             dtallsongs = dv.ToTable
 
         Catch ex As Exception
+            dv = Nothing
+            Me.Cursor = Cursors.Default
+            gMsgResult = ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
         End Try
 
     End Sub
@@ -318,11 +327,18 @@ Public Class ImportPMzip
             For vi = colDelList.Count To 1 Step -1
                 dv.Delete(CInt(colDelList(vi).ToString))
             Next vi
+            colDelList = Nothing
 
             lbr = Nothing
             lbExport.ClearSelected()
 
         Catch ex As Exception
+            ' Songs already copied to the import list before the error leave the archive list too.
+            If colDelList IsNot Nothing Then
+                For vi = colDelList.Count To 1 Step -1
+                    dv.Delete(CInt(colDelList(vi).ToString))
+                Next vi
+            End If
             Me.Cursor = Cursors.Default
             Dim strMsg As String = ex.Message
             gMsgResult = ShowMessageBox(strMsg, LanguageStrings.getLangMessage("Error"), "OK", "")
@@ -502,6 +518,7 @@ Public Class ImportPMzip
         Application.DoEvents()
 
         Dim lbt As ListBox
+        Dim colMoved As New Microsoft.VisualBasic.Collection
 
         Try
             lbt = lbTitles
@@ -554,6 +571,7 @@ Public Class ImportPMzip
                 dr("MaintDate") = moveSong.ModifyDate
 
                 dtImport.Rows.Add(dr)
+                colMoved.Add(drv.Row)
             Next
             ' Cleared only after the loop, because lbTitles.Items enumerates dtExport through dv.
             dtExport.Clear()
@@ -561,6 +579,10 @@ Public Class ImportPMzip
             lbExport.ClearSelected()
 
         Catch ex As Exception
+            ' Songs already copied to the import list before the error leave the archive list too.
+            For Each drMoved As DataRow In colMoved
+                dtExport.Rows.Remove(drMoved)
+            Next
             Me.Cursor = Cursors.Default
             Dim strMsg As String = ex.Message
             gMsgResult = ShowMessageBox(strMsg, LanguageStrings.getLangMessage("Error"), "OK", "")
@@ -748,9 +770,9 @@ Public Class ImportPMzip
                 Try
                     'set dataview's folder and display
                     importXML.backupZipFolder = openFileDlg.FileName
-                    ' The comparison is case-sensitive, so only a lower-case .pmz5 extension sets
+                    ' The comparison ignores case, so a .pmz5 extension in any case sets
                     ' boolPM5zip. Anything else is treated as a pmz4 archive.
-                    If My.Computer.FileSystem.GetFileInfo(importXML.backupZipFolder).Extension = ".pmz5" Then
+                    If String.Equals(My.Computer.FileSystem.GetFileInfo(importXML.backupZipFolder).Extension, ".pmz5", StringComparison.OrdinalIgnoreCase) Then
                         importXML.boolPM5zip = True
                     Else
                         importXML.boolPM5zip = False
@@ -952,14 +974,14 @@ Public Class ImportPMzip
     Private Sub btnOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOptions.Click
         'change options
 
-        Dim frmOpt As overwriteOptions
-        frmOpt = New overwriteOptions
-        frmOpt.TopMost = True
-        frmOpt.Owner = Me
+        Using frmOpt As New overwriteOptions
+            frmOpt.TopMost = True
+            frmOpt.Owner = Me
 
-        ' Nothing is read back here after the dialog closes. intOptions and the label change only
-        ' through the public intOptions field and changeoptions.
-        frmOpt.ShowDialog()
+            ' Nothing is read back here after the dialog closes. intOptions and the label change only
+            ' through the public intOptions field and changeoptions.
+            frmOpt.ShowDialog()
+        End Using
 
     End Sub
 
