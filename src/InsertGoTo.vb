@@ -213,6 +213,10 @@ Public Class InsertGoTo
         pbwidth = gdV.Width / 2
         pbheight = gdV.Height
         Me.gdV.Clear()
+        If curBitMap IsNot Nothing Then
+            curBitMap.Dispose()
+            curBitMap = Nothing
+        End If
         Try
             objBitmap = New Bitmap(gdV.Width, pbheight, PixelFormat)
             objGraphics = Graphics.FromImage(objBitmap)
@@ -225,11 +229,13 @@ Public Class InsertGoTo
             ' raises it again, when the size grows.
             Do While Not objSize.Width <= (Me.pbwidth - 2)
                 maxfsize -= 1
+                objFont.Dispose()
                 objFont = New Font(Me.fFamily, maxfsize, fstyle, GraphicsUnit.World)
                 objSize = objGraphics.MeasureString(curText, objFont, LayoutSizeF, StringFormat)
             Loop
             Do While Not objSize.Height <= (Me.pbheight - 2)
                 maxfsize -= 1
+                objFont.Dispose()
                 objFont = New Font(Me.fFamily, maxfsize, fstyle, GraphicsUnit.World)
                 objSize = objGraphics.MeasureString(curText, objFont, LayoutSizeF, StringFormat)
             Loop
@@ -246,19 +252,24 @@ Public Class InsertGoTo
             Y = CInt((Me.pbheight - objSize.Height) \ 2 + 2)
             objGraphics.DrawImage(My.Resources.gotopage, New Rectangle(5, (5), pbwidth - 10, pbheight - 10))
             X = CInt(Me.pbwidth + (Me.pbwidth - objSize.Width) \ 2)
+            objFont.Dispose()
             objFont = New Font(Me.fFamily, maxfsize, fstyle, GraphicsUnit.World)
 
             objGraphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
             objGraphics.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
             objGraphics.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
-            objGraphics.DrawString(curText, objFont, New SolidBrush(CurrentUser.DropAnnotColor), X, Y)
+            Using brush1 As New SolidBrush(CurrentUser.DropAnnotColor)
+                objGraphics.DrawString(curText, objFont, brush1, X, Y)
+            End Using
+            objFont.Dispose()
 
 
             Dim pen1 As New Pen(CurrentUser.DropAnnotColor, 2)
 
             ' Subtracting 1 keeps the 2 px border inside the bitmap's last row and column.
             objGraphics.DrawRectangle(pen1, 0, 0, 2 * pbwidth - 1, pbheight - 1)
+            pen1.Dispose()
             gdV.DisplayFromBitmap(objBitmap)
             objGraphics.Dispose()
 
@@ -297,8 +308,13 @@ Public Class InsertGoTo
     Private Sub cbFont_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbFont.SelectedIndexChanged
 
         If mbfirst Then
-            fFamily = New FontFamily(cbFont.SelectedItem.ToString)
-            DrawOnPicture()
+            Dim newFamily As New FontFamily(cbFont.SelectedItem.ToString)
+            If Not newFamily.IsStyleAvailable(fstyle) Then
+                ShowMessageBox(getLangMessage("The selected font has no regular style and cannot be used for page numbers."), getLangMessage("Error"), "OK", "")
+                Return
+            End If
+            fFamily = newFamily
+            If curBitMap IsNot Nothing Then curBitMap = DrawOnPicture() Else DrawOnPicture()
             CurrentUser.GotoPageFont = fFamily
             CurrentUser.savePageNoFont()
         End If
