@@ -233,11 +233,16 @@ Public Class InsertMark
         Me.pbwidth = gdV.Width
         Me.pbheight = gdV.Height
         Me.gdV.Clear()
+        If curBitMap IsNot Nothing Then
+            curBitMap.Dispose()
+            curBitMap = Nothing
+        End If
+        Dim g As Graphics = Nothing
 
         Try
 
             Dim bmp As New Bitmap(pbwidth, pbheight, PixelFormat)
-            Dim g As Graphics = Graphics.FromImage(bmp)
+            g = Graphics.FromImage(bmp)
             ' World units make the font size count in bitmap pixels, the same units as the fit
             ' checks.
             Dim fnt As New Font(fFamily.Name, Me.maxfsize, fstyle, GraphicsUnit.World)
@@ -246,11 +251,13 @@ Public Class InsertMark
             ' spare on each side. Width is fitted first, then height.
             While layoutSF.Width > pbwidth - 2
                 Me.maxfsize -= 1
+                fnt.Dispose()
                 fnt = New Font(fFamily, Me.maxfsize, fstyle, GraphicsUnit.World)
                 layoutSF = g.MeasureString(curText, fnt, Me.LayoutSizeF, Me.StringFormat)
             End While
             While layoutSF.Height > pbheight - 2
                 Me.maxfsize -= 1
+                fnt.Dispose()
                 fnt = New Font(fFamily, Me.maxfsize, fstyle, GraphicsUnit.World)
                 layoutSF = g.MeasureString(curText, fnt, Me.LayoutSizeF, Me.StringFormat)
             End While
@@ -270,18 +277,23 @@ Public Class InsertMark
             ' Integer division centres the text, and Y is moved down 2 pixels.
             X = (pbwidth - layoutSF.Width) \ 2
             Y = 2 + (pbheight - layoutSF.Height) \ 2
+            fnt.Dispose()
             fnt = New Font(fFamily, maxfsize, fstyle, GraphicsUnit.World)
 
             g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
             g.TextRenderingHint = Drawing.Text.TextRenderingHint.ClearTypeGridFit
             g.CompositingQuality = Drawing.Drawing2D.CompositingQuality.HighQuality
 
-            g.DrawString(curText, fnt, New SolidBrush(CurrentUser.DropAnnotColor), X, Y)
+            Using textBrush As New SolidBrush(CurrentUser.DropAnnotColor)
+                g.DrawString(curText, fnt, textBrush, X, Y)
+            End Using
+            fnt.Dispose()
 
             Dim rectBorderPen As New Pen(CurrentUser.DropAnnotColor, 2)
 
             ' The border is inset by one pixel so it stays inside the bitmap.
             g.DrawRectangle(rectBorderPen, 0, 0, pbwidth - 1, pbheight - 1)
+            rectBorderPen.Dispose()
 
             gdV.Left = (Panel3.Width - gdV.Width) / 2
             gdV.Top = (Panel3.Height - gdV.Height) / 2
@@ -298,6 +310,7 @@ Public Class InsertMark
 
         Catch ex As Exception
             ' Any failure while drawing leaves curBitMap as Nothing.
+            If g IsNot Nothing Then g.Dispose()
             Return Nothing
         End Try
 
@@ -353,6 +366,13 @@ Public Class InsertMark
     End Sub
 
     Private Sub drawCells()
+        While flpChords.Controls.Count > 0
+            Dim oldCtl As Control = flpChords.Controls(0)
+            Dim oldFont As Font = oldCtl.Font
+            Dim ownFont As Boolean = oldFont IsNot flpChords.Font
+            oldCtl.Dispose()
+            If ownFont Then oldFont.Dispose()
+        End While
         flpChords.Controls.Clear()
 
         Select Case CurrentUser.MarkNo
@@ -418,7 +438,12 @@ Public Class InsertMark
     'Change symbol Font
     Private Sub cbFont_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbFont.SelectedIndexChanged
         If mbfirst Then
-            fFamily = New FontFamily(Me.cbFont.SelectedItem.ToString)
+            Dim newFamily As New FontFamily(Me.cbFont.SelectedItem.ToString)
+            If Not newFamily.IsStyleAvailable(FontStyle.Regular) Then
+                ShowMessageBox(getLangMessage("The selected font has no regular style and cannot be used for marks."), getLangMessage("Error"), "OK", "")
+                Return
+            End If
+            fFamily = newFamily
             ' The lists are rebuilt so the labels show the new font.
             drawCells()
             CurrentUser.MarkFont = fFamily
