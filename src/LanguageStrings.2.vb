@@ -732,7 +732,7 @@ Partial Module LanguageStrings
                     Case "French"
                         Return "Récupération espace requis ..."
                     Case "German"
-                        Return "Speicherplatz freimachen erforderlich ..."
+                        Return "Benötigter Speicherplatz wird ermittelt ..."
                 End Select
             Case "Warning: all current connections will be released. Make sure all other users are aware of this. Continue?"
                 Select Case AFmodule.CurrentUser.UserLanguage
