@@ -179,7 +179,13 @@ Partial Module LanguageStrings
             Case "Select Library", "No library selected to delete!", "No library selected."
                 Select Case CurrentUser.UserLanguage
                     Case "French"
-                        getLangLibMsg = "Choisir la bibliothèque '"
+                        If strText = "No library selected to delete!" Then
+                            getLangLibMsg = "Aucune bibliothèque sélectionnée à supprimer !"
+                        ElseIf strText = "No library selected." Then
+                            getLangLibMsg = "Aucune bibliothèque sélectionnée."
+                        Else
+                            getLangLibMsg = "Choisir la bibliothèque '"
+                        End If
                     Case Else
                         getLangLibMsg = strText
                 End Select
@@ -409,7 +415,7 @@ Partial Module LanguageStrings
                     Case "French"
                         getLangBox = "Cacher l'historique"
                     Case "German"
-                        getLangBox = "Log hide"
+                        getLangBox = "Log ausblenden"
                     Case Else
                         getLangBox = strText
                 End Select
