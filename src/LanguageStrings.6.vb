@@ -229,7 +229,7 @@ Partial Module LanguageStrings
                     Case "French"
                         Return "Incapable d'enregistrer les annotations"
                     Case "German"
-                        Return "Konnte Anmerkungen nicht löschen"
+                        Return "Konnte Anmerkungen nicht speichern"
                 End Select
 
             Case "Annotations not saved"
