@@ -75,7 +75,7 @@ Public Class LoginForm1
         ' Owner is read here, so it must be set when the dialog is shown. The dialog is centred
         ' only if it fits the owner in both directions.
         If Me.Width < Owner.Width And Me.Height < Owner.Height Then
-            Me.Location = New Point((Owner.Width - Me.Width) \ 2, (Owner.Height - Me.Height) \ 2)
+            Me.Location = New Point(Owner.Left + (Owner.Width - Me.Width) \ 2, Owner.Top + (Owner.Height - Me.Height) \ 2)
         Else
             Me.WindowState = FormWindowState.Maximized
             Me.AutoScroll = True
