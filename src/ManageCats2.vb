@@ -103,8 +103,8 @@ Public Class ManageCats2
                     Dim searchText As String = Replace(tbSearch.Text, "'", "''")
                     dv.RowFilter = "Title like '%" & searchText & "%' or author like '%" & searchText & "%' or topiclist like '%" & searchText & "%' or  lyricstext like '%" & searchText & "%' or cclinumber like '%" & searchText & "%' or songnumber like '%" & searchText & "%'"
                 End If
-            Catch
-
+            Catch ex As Exception
+                ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
             End Try
             conn.Close()
         End Using
@@ -167,6 +167,8 @@ Public Class ManageCats2
                         dbCmd.CommandText = "Update songs set TopicList = '" & Replace(cbCat.Text, "'", "''") & "', Maintdate = GETDATE() where TopicList = '' and songs.songid in(" & s & ")"
                         dbCmd.ExecuteNonQuery()
                     Catch ex As Exception
+                        curSongs = New Microsoft.VisualBasic.Collection
+                        ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
                     End Try
                     conn.Close()
                 End Using
@@ -190,6 +192,7 @@ Public Class ManageCats2
             lbCatSongs.ValueMember = "SongID"
             lbCatSongs.SelectedItems.Clear()
         Catch ex As Exception
+            ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
         End Try
     End Sub
     Private Sub cbCat_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbCat.SelectedIndexChanged
@@ -246,12 +249,9 @@ Public Class ManageCats2
                 End If
                 Dim curSong As Song = curSongs.Item(intSong.ToString)
                 If Not curSong.TopicStr = "" Then
-                    ' The name is removed together with its separator where possible: ", name"
-                    ' first, then ",name", then the bare name. Example: "Hymns, Easter" becomes
-                    ' "Hymns" after removing Easter.
-                    curSong.TopicStr = Replace(curSong.TopicStr, ", " & cbCat.Text, "")
-                    curSong.TopicStr = Replace(curSong.TopicStr, "," & cbCat.Text, "")
-                    curSong.TopicStr = Replace(curSong.TopicStr, cbCat.Text, "")
+                    ' The name is removed as a whole entry with its separator. Example: "Hymns,
+                    ' Easter" becomes "Hymns" after removing Easter.
+                    curSong.TopicStr = removeTopicName(curSong.TopicStr, cbCat.Text)
                 End If
                 Dim thisTopic As New Topic
                 thisTopic.TopicDesc = cbCat.Text
@@ -273,18 +273,23 @@ Public Class ManageCats2
                         ' TopicList is rewritten only when at least one link row was actually
                         ' deleted.
                         If dbCmd.ExecuteNonQuery() <> 0 Then
-                            ' Each of the three replaces strips one form of the name from the
-                            ' stored list, matching how addtoCat joins names with ", ". Example:
-                            ' "Hymns, Easter" becomes "Hymns".
-                            .CommandText = "Update songs set TopicList = replace(TopicList,'," & Replace(cbCat.Text, "'", "''") & "',''), Maintdate = GETDATE() where TopicList <> '' and songs.songid in(" & s & ")"
-                            .ExecuteNonQuery()
-                            .CommandText = "Update songs set TopicList = replace(TopicList,', " & Replace(cbCat.Text, "'", "''") & "',''), Maintdate = GETDATE() where TopicList <> '' and songs.songid in(" & s & ")"
-                            .ExecuteNonQuery()
-                            .CommandText = "Update songs set TopicList = replace(TopicList,'" & Replace(cbCat.Text, "'", "''") & "',''), Maintdate = GETDATE() where TopicList <> '' and songs.songid in(" & s & ")"
-                            .ExecuteNonQuery()
+                            ' Each song's stored list loses the name as a whole entry, matching how
+                            ' addtoCat joins names with ", ". Example: "Hymns, Easter" becomes "Hymns".
+                            For Each songID As String In s.Split(","c)
+                                .Parameters.Clear()
+                                .Parameters.AddWithValue("@SongID", CInt(songID))
+                                .CommandText = "select TopicList from songs where TopicList <> '' and SongID = @SongID"
+                                Dim topicList As Object = .ExecuteScalar()
+                                If topicList IsNot Nothing Then
+                                    .Parameters.AddWithValue("@TopicList", removeTopicName(CStr(topicList), cbCat.Text))
+                                    .CommandText = "Update songs set TopicList = @TopicList, Maintdate = GETDATE() where SongID = @SongID"
+                                    .ExecuteNonQuery()
+                                End If
+                            Next
                         End If
                     End With
                 Catch ex As Exception
+                    ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
                 End Try
                 conn.Close()
             End Using
@@ -297,12 +302,25 @@ Public Class ManageCats2
         End Try
         Me.Cursor = Cursors.Default
     End Sub
+    ''' <summary>
+    ''' Removes topicName from a list joined with ", " only where it is a whole entry, so a name
+    ''' that is part of another name, or that holds a comma, is matched right. Example: removing
+    ''' "Hymns" from "Hymns, Hymns Old" gives "Hymns Old".
+    ''' </summary>
+    Private Function removeTopicName(ByVal topicList As String, ByVal topicName As String) As String
+        Dim s As String = Replace(", " & topicList & ", ", ", " & topicName & ", ", ", ")
+        Return Mid(s, 3, Math.Max(s.Length - 4, 0))
+    End Function
     Private Sub tbSearch_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tbSearch.KeyPress
         ' And binds before Or, so Enter (Cr) applies the filter even when the box is empty; the
         ' non-empty check applies only to Lf.
         If e.KeyChar = ControlChars.Cr Or e.KeyChar = ControlChars.Lf And tbSearch.Text <> "" Then
             Dim searchText As String = Replace(tbSearch.Text, "'", "''")
-            dv.RowFilter = "Title like '%" & searchText & "%' or author like '%" & searchText & "%' or topiclist like '%" & searchText & "%' or  lyricstext like '%" & searchText & "%' or cclinumber like '%" & searchText & "%' or songnumber like '%" & searchText & "%'"
+            Try
+                dv.RowFilter = "Title like '%" & searchText & "%' or author like '%" & searchText & "%' or topiclist like '%" & searchText & "%' or  lyricstext like '%" & searchText & "%' or cclinumber like '%" & searchText & "%' or songnumber like '%" & searchText & "%'"
+            Catch ex As Exception
+                ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
+            End Try
             e.Handled = True
         End If
     End Sub
@@ -384,7 +402,7 @@ Public Class ManageCats2
                         TopicsTableAdapter.Insert(s)
                         TopicsTableAdapter.Fill(VeldaRaDataSet.Topics)
                         Dim ind As Integer = TopicsBindingSource.Find("Topic", s)
-                        If ind > 0 Then
+                        If ind >= 0 Then
                             TopicsBindingSource.Position = ind
                         End If
                         gIndexViewed = False
@@ -433,6 +451,7 @@ Public Class ManageCats2
                             dbCmd.ExecuteNonQuery()
                             curSongs = New Microsoft.VisualBasic.Collection
                         Catch ex As Exception
+                            ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
                         End Try
                     End If
                     conn.Close()
@@ -477,6 +496,8 @@ Public Class ManageCats2
                 fillSongs()
             End If
         Catch ex As Exception
+            VeldaRaDataSet.Topics.RejectChanges()
+            ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
         End Try
     End Sub
 
