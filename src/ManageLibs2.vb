@@ -123,7 +123,7 @@ Public Class ManageLibs2
                        "songnumber like '%" & strSearch & "%'"
                 End If
             Catch ex As Exception
-
+                ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
             End Try
             VDBCon.Close()
         End Using
@@ -191,7 +191,7 @@ Public Class ManageLibs2
                             VDBCmd.CommandText = "Update Songs set maintdate = GETDATE() where songID in(" & strSelIDs & ")"
                             VDBCmd.ExecuteNonQuery()
                         Catch ex As Exception
-
+                            ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
                         End Try
                         VDBCon.Close()
                     End Using
@@ -391,7 +391,7 @@ Public Class ManageLibs2
                         VDBCmd.CommandText = "Update Songs set maintdate = GETDATE() where songID in(" & stRemSongs & ")"
                         VDBCmd.ExecuteNonQuery()
                     Catch ex As Exception
-
+                        ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
                     End Try
                     VDBCon.Close()
                 End Using
@@ -419,12 +419,16 @@ Public Class ManageLibs2
         If e.KeyChar = ChrW(Keys.Enter) Or e.KeyChar = ControlChars.Lf And Not (tbSearch.Text = "") Then
             'change DataView
             Dim strSearch As String = Replace(tbSearch.Text, "'", "''")
-            dv.RowFilter = "Title like '%" & strSearch & "%' or " &
-                "author like '%" & strSearch & "%' or " &
-            "topiclist like '%" & strSearch & "%' or " &
-             " lyricstext like '%" & strSearch & "%' or " &
-               "cclinumber like '%" & strSearch & "%' or " &
-               "songnumber like '%" & strSearch & "%'"
+            Try
+                dv.RowFilter = "Title like '%" & strSearch & "%' or " &
+                    "author like '%" & strSearch & "%' or " &
+                "topiclist like '%" & strSearch & "%' or " &
+                 " lyricstext like '%" & strSearch & "%' or " &
+                   "cclinumber like '%" & strSearch & "%' or " &
+                   "songnumber like '%" & strSearch & "%'"
+            Catch ex As Exception
+                ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
+            End Try
             e.Handled = True
         End If
 
@@ -558,6 +562,11 @@ Public Class ManageLibs2
                 VDBCmd.CommandType = CommandType.Text
                 Select Case intUpdatetype
                     Case 0
+                        ' The songs are stamped before their rows go, while the subquery still finds them.
+                        VDBCmd.CommandText = "Update Songs set maintdate = GETDATE() where songID in(select songid from SongBook where BookName = @BookName)"
+                        VDBCmd.Parameters.AddWithValue("@BookName", strlib)
+                        VDBCmd.ExecuteNonQuery()
+                        VDBCmd.Parameters.Clear()
                         'delete all topics with this category
                         VDBCmd.CommandText = "Delete from SongBook where BookName = '" & Replace(strlib, "'", "''") & "'"
                         VDBCmd.ExecuteNonQuery()
@@ -620,6 +629,7 @@ Public Class ManageLibs2
                 Try
                     If Not updateLibSongs(strLibName, selLib, 1) Then
                         ShowMessageBox("Unable to rename library!", LanguageStrings.getLangMessage("Error"), "OK", "")
+                        mbfirst = False
                         Exit Sub
                     End If
                 Catch errex As Exception
