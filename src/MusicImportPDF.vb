@@ -324,6 +324,7 @@ End Sub
             Catch
             End Try
         End If
+        pPreview.Dispose()
     End Sub
 
     Private Sub tsbFirst_Click(sender As Object, e As EventArgs)
@@ -361,7 +362,7 @@ End Sub
     Private Sub tsbSelAll_Click(sender As Object, e As EventArgs) Handles tsbSelAll.Click
        
         If lvPage.Items.Count = 0 Then Exit Sub
-        If lvPage.SelectedItems.Count = lvPage.Items.Count Then Exit Sub
+        If lvPage.CheckedItems.Count = lvPage.Items.Count Then Exit Sub
         Dim i As Integer
         Try
             pChanged = True
@@ -494,11 +495,13 @@ End Sub
                     Application.DoEvents()
                 End If
                 Try
-                    g.SaveAsPNG(nImage, picFolder & "\" & fNamePartFull & ".png")
+                    If g.SaveAsPNG(nImage, picFolder & "\" & fNamePartFull & ".png") <> GdPictureStatus.OK Then Throw New IOException(getAnnotMessage("Save failed") & ": " & picFolder & "\" & fNamePartFull & ".png")
                     pimages.Add(fNamePartFull & ".png")
                     ' Numbering continues after the intStartPageNo pages the song already has.
                     lbImages.Items.Add(getLangMessage("Page ") & (pimages.Count + Me.intStartPageNo).ToString & " (" & getLangMessage("PDF Page ") & (i + 1).ToString & ")")
                 Catch ex As Exception
+                    ' The outer Catch reports it once and stops; the other pages would fail too.
+                    Throw
                 End Try
                 ' Forces a new name to be found for the next page.
                 f = True
