@@ -107,8 +107,9 @@ Public Class NewAuthor
     End Sub
 
     Private Sub brnNewAuthor_Click(sender As Object, e As EventArgs) Handles brnNewAuthor.Click
-        Dim newauth As New AddAuthor
-        newauth.ShowDialog()
+        Using newauth As New AddAuthor
+            newauth.ShowDialog()
+        End Using
     End Sub
 
 End Class
