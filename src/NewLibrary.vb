@@ -81,7 +81,7 @@ Public Class NewLibrary
                             Dim newrowposition As Integer
                             newrowposition = SongBookBindingSource.Find("BookName", libraryName)
                             ' Find returns -1 when the name is not found.
-                            If newrowposition > 0 Then
+                            If newrowposition >= 0 Then
                                 SongBookBindingSource.Position = newrowposition
                             End If
 
