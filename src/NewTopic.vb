@@ -84,7 +84,7 @@ Public Class NewTopic
                         ' Refill so the new row is in the list before it is searched for.
                         Me.TopicsTableAdapter.Fill(Me.VeldaRaDataSet.Topics)
                         intpos = Me.TopicsBindingSource.Find("Topic", tname)
-                        If intpos > 0 Then
+                        If intpos >= 0 Then
                             Me.TopicsBindingSource.Position = intpos
                         End If
                         gIndexViewed = False
