@@ -84,17 +84,18 @@ Partial Public Class PMBoxIntegrationAF
         Application.DoEvents()
     End Sub
     Private Sub Login()
-        Dim frm As New LoginForm1
-        frm.Owner = Me
-        frm.ShowDialog()
-        ' Any result other than OK, including closing the dialog, leaves the web controls
-        ' disabled.
-        If frm.DialogResult = Windows.Forms.DialogResult.OK Then
-            Application.DoEvents()
-            Call loggedIn()
-        Else
-            Call enableWebctls(False)
-        End If
+        Using frm As New LoginForm1
+            frm.Owner = Me
+            frm.ShowDialog()
+            ' Any result other than OK, including closing the dialog, leaves the web controls
+            ' disabled.
+            If frm.DialogResult = Windows.Forms.DialogResult.OK Then
+                Application.DoEvents()
+                Call loggedIn()
+            Else
+                Call enableWebctls(False)
+            End If
+        End Using
     End Sub
     Public Sub loggedIn()
         Me.lblStorage.Text = ""
@@ -160,9 +161,8 @@ Partial Public Class PMBoxIntegrationAF
         Me.Cursor = Cursors.WaitCursor
         Try
             dsLocal = New System.Data.DataSet
-            ' Database errors such as an exclusive lock are swallowed here, which leaves dsLocal
-            ' with no tables. Tables(0) at the binding below then throws, and the outer catch
-            ' shows that message.
+            ' Database errors such as an exclusive lock are passed on to the outer catch, which
+            ' shows their message.
             Try
                 Using cn As New VistaDBConnection(AFmodule.dbConnections.curConString)
                     cn.Open()
@@ -173,6 +173,7 @@ Partial Public Class PMBoxIntegrationAF
                     cn.Close()
                 End Using
             Catch ex As Exception 'EXCLUSIVE LOCK...
+                Throw
             End Try
 
             With dgvLocal 'Local PC
@@ -392,7 +393,7 @@ Partial Public Class PMBoxIntegrationAF
         If BackgroundWorker1.CancellationPending Then
             strRTBmessage = "Upload cancelled"
             AddtoMessage()
-            GoBackgroundWorker(False)
+            Me.BeginInvoke(New MethodInvoker(Sub() GoBackgroundWorker(False)))
             Exit Sub
         End If
         ' drv must be the playlist row to upload, with PLID in cell 0 and the name in cell 1.
@@ -434,14 +435,13 @@ Partial Public Class PMBoxIntegrationAF
                 End If
                 ' A playlist with no entries is not sent to the service.
                 If dsPL.Tables("PLDetails").Rows.Count = 0 Then
-                    mbUploaded = False
                     strRTBmessage = "Empty playlist " & ptitle & " not uploaded."
                 Else
                     Dim result As String = PMService.InsertPlaylist(gUserID, dsPL, "YOUR_SERVICE_KEY", My.Computer.Name)
                     strRTBmessage = result.ToString
+                    mbUploaded = True
                 End If
                 Me.BackgroundWorker1.ReportProgress(intPerc)
-                mbUploaded = True
             Catch ex As Exception
                 strRTBmessage = LanguageStrings.getLangWebMsg("Error encountered - check your internet connection")
                 Me.BackgroundWorker1.ReportProgress(intPerc)
@@ -458,8 +458,7 @@ Partial Public Class PMBoxIntegrationAF
         Me.Cursor = Cursors.WaitCursor
         Try
             Dim ds As DataSet = New DataSet()
-            ' Errors are swallowed here as in fillLocal. An empty ds makes Tables(0) throw, and
-            ' the outer catch reports it.
+            ' Errors are passed on to the outer catch as in fillLocal, and it reports them.
             Try
                 Using cn As New VistaDBConnection(AFmodule.dbConnections.curConString)
                     cn.Open()
@@ -469,6 +468,7 @@ Partial Public Class PMBoxIntegrationAF
                     cn.Close()
                 End Using
             Catch ex As Exception
+                Throw
             End Try
 
             With dgvLocalPL
