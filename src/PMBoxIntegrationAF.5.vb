@@ -19,7 +19,7 @@ Partial Public Class PMBoxIntegrationAF
         Dim mycommand As VistaDBCommand
         Dim mytransaction As VistaDBTransaction
 
-        ' Reset here so that a failure to open the connection, which the outer Catch swallows,
+        ' Reset here so that a failure to open the connection, which the outer Catch handles,
         ' still returns False.
         mbSuccess = False
         newID = 0
@@ -118,9 +118,12 @@ Partial Public Class PMBoxIntegrationAF
                                 newID = mycommand.Parameters("@Identity").Value
                                 errmessage = "Inserted song"
                             End If
+                        Else
+                            mbSuccess = False
+                            errmessage = "Song Failed - no song row written"
                         End If
 
-                        If irows >= 1 Then
+                        If mbSuccess Then
                             ' now go on and add the Titles
 
                             errmessage = VistaDBConn.UpdateTitles(mycommand, newID, ds)
@@ -205,7 +208,7 @@ Partial Public Class PMBoxIntegrationAF
                         End If
                     Else
                         mbSuccess = False
-                        errmessage = "Cannot set parameters"
+                        If Not BackgroundWorker1.CancellationPending Then errmessage = "Cannot set parameters"
                     End If
 
                     ' This is the only commit. A failed step or a pending cancellation rolls back
@@ -221,7 +224,9 @@ Partial Public Class PMBoxIntegrationAF
                     errmessage = "Song Failed - " & ex.Message
                     mytransaction.Rollback()
                 End Try
-            Catch
+            Catch ex As Exception
+                mbSuccess = False
+                errmessage = "Song Failed - " & ex.Message
             End Try
 
             myconnection.Close()
@@ -518,12 +523,12 @@ Partial Public Class PMBoxIntegrationAF
                 ppsboth = dr("ppsBoth")
                 ' When all three page counts arrive as zero they are unpacked from ImgToPage. For
                 ' example, 20305 gives ppsBoth 2, ppsChords 3 and ppsMusic 5, and 120305 gives the
-                ' same values because the 100000 digit is dropped. A value of 100 or less gives
-                ' ppsChords 1 and ppsMusic equal to the value. Exactly 10000 is not above 10000,
-                ' so ppsBoth becomes 0 and ppsChords becomes 100.
+                ' same values because the 100000 digit is dropped. A value below 100 gives
+                ' ppsChords 1 and ppsMusic equal to the value; exactly 100 gives ppsChords 1 and
+                ' ppsMusic 0, and exactly 10000 gives ppsBoth 1.
                 If ppsChords = 0 And ppsMusic = 0 And ppsboth = 0 Then
                     iImg = dr("ImgToPage")
-                    If iImg > 10000 Then
+                    If iImg >= 10000 Then
                         If iImg >= 100000 Then
                             ppsboth = iImg \ 10000 - 10
                             iImg -= 100000 + 10000 * ppsboth
@@ -534,7 +539,7 @@ Partial Public Class PMBoxIntegrationAF
                     Else
                         ppsboth = 0
                     End If
-                    If iImg > 100 Then
+                    If iImg >= 100 Then
                         ppsChords = iImg \ 100
                         iImg -= 100 * ppsChords
                     Else
@@ -545,6 +550,7 @@ Partial Public Class PMBoxIntegrationAF
                 .Parameters("@ppsBoth").Value = ppsboth
                 .Parameters("@ppsChords").Value = ppsChords
                 .Parameters("@ppsMusic").Value = ppsMusic
+                If dr("SBsong") AndAlso CurrentUser.DisplayMode = 1 And ppsMusic > 0 Then .Parameters("@DefaultDisplay").Value = 1
 
                 If dr.IsNull("musicKey") Then
                     ' Falls back to SongKey. The value is kept in curMusicKey for the later
