@@ -78,7 +78,7 @@ Partial Public Class PMBoxIntegrationAF
         If BackgroundWorker1.CancellationPending Then
             strRTBmessage = "Download cancelled"
             AddtoMessage()
-            GoBackgroundWorker(False)
+            Me.BeginInvoke(New MethodInvoker(Sub() GoBackgroundWorker(False)))
             Exit Sub
         End If
         ' Selected rows that are not visible are skipped, but progress is still reported.
@@ -103,7 +103,12 @@ Partial Public Class PMBoxIntegrationAF
         ' which value is checked for duplicates.
         strGUID = drv.Cells(2).Value
         strErrmsg = ""
-        Dim fileSongDate As Date = DuplicateDate(strGUID)
+        Dim fileSongDate As Date
+        Try
+            fileSongDate = DuplicateDate(strGUID)
+        Catch ex As Exception
+            strErrmsg = strSongTitle + ": " + ex.Message
+        End Try
         mbEdit = False
 
         ' DuplicateDate gives the default Date when the GUID is not in the local library, so only
@@ -186,6 +191,7 @@ Partial Public Class PMBoxIntegrationAF
                             strImgPath = dr.Item("ImgAnnotation")
                             If Not strImgPath = String.Empty Then mbImgDownloaded = DownloadFile("Annotations\" + strImgPath)
                         End If
+                        If mbImgDownloaded = False Then Exit For
                     Next
                 End If
             Catch ex As Exception
@@ -261,7 +267,7 @@ Partial Public Class PMBoxIntegrationAF
         If BackgroundWorker1.CancellationPending Then
             strRTBmessage = "Download cancelled"
             AddtoMessage()
-            GoBackgroundWorker(False)
+            Me.BeginInvoke(New MethodInvoker(Sub() GoBackgroundWorker(False)))
             Exit Sub
         End If
         thisPLID = drv.Cells(0).Value
@@ -376,7 +382,9 @@ Partial Public Class PMBoxIntegrationAF
                     errmessage = "Playlist insert failed - " + ex.Message
                     tran.Rollback()
                 End Try
-            Catch
+            Catch ex As Exception
+                mbSuccess = False
+                errmessage = "Playlist insert failed - " + ex.Message
             End Try
             cnInsert.Close()
         End Using
@@ -428,9 +436,18 @@ Partial Public Class PMBoxIntegrationAF
                 If Not My.Computer.FileSystem.FileExists(picFolder + "\" + strPath) Then
                     Dim fs As FileStream = New FileStream(picFolder + "\" + strPath, FileMode.Create)
                     Dim memstr As MemoryStream = New MemoryStream(buffer)
-                    memstr.WriteTo(fs)
-                    memstr.Close()
-                    fs.Close()
+                    Try
+                        memstr.WriteTo(fs)
+                        memstr.Close()
+                        fs.Close()
+                    Catch
+                        Try
+                            fs.Dispose()
+                        Catch
+                        End Try
+                        File.Delete(picFolder + "\" + strPath)
+                        Throw
+                    End Try
                     fs.Dispose()
                     Return True
                 End If
@@ -456,7 +473,7 @@ Partial Public Class PMBoxIntegrationAF
             strRTBmessage = "Delete stopped"
             AddtoMessage()
             BackgroundWorker1.ReportProgress(intPerc)
-            GoBackgroundWorker(False)
+            Me.BeginInvoke(New MethodInvoker(Sub() GoBackgroundWorker(False)))
             Exit Sub
         End If
         thisPLID = drv.Cells(0).Value
@@ -479,7 +496,7 @@ Partial Public Class PMBoxIntegrationAF
         If BackgroundWorker1.CancellationPending Then
             strRTBmessage = "Delete stopped"
             BackgroundWorker1.ReportProgress(intPerc)
-            GoBackgroundWorker(False)
+            Me.BeginInvoke(New MethodInvoker(Sub() GoBackgroundWorker(False)))
             Exit Sub
         End If
         Dim strGUID As String = drv.Cells("songGUID").Value.ToString.Trim
