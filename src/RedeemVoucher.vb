@@ -371,7 +371,7 @@ Public Class RedeemVoucher
         If BackgroundWorker1.CancellationPending Then
             strRTBmessage = LanguageStrings.getLangString("Download cancelled")
             AddtoMessage()
-            GoBackgroundWorker(False)
+            Me.BeginInvoke(New MethodInvoker(Sub() GoBackgroundWorker(False)))
             Exit Sub
         Else
             thisSongID = drv("SongID")
@@ -381,11 +381,15 @@ Public Class RedeemVoucher
 
             songGUID = drv("SongGUID")
             retVal = ""
-            If DuplicateSong(songGUID) > 0 Then
-                mbEdit = True
-            Else
-                mbEdit = False
-            End If
+            Try
+                If DuplicateSong(songGUID) > 0 Then
+                    mbEdit = True
+                Else
+                    mbEdit = False
+                End If
+            Catch ex As Exception
+                retVal = songTitle & ": " & ex.Message
+            End Try
             ' thisSongID must be positive for the song to be downloaded.
             If retVal = "" And thisSongID > 0 Then
                 strRTBmessage = LanguageStrings.getLangString("Downloading") & " " & songTitle
@@ -434,6 +438,7 @@ Public Class RedeemVoucher
                                 imgPath = imgRow("ImgAnnotation")
                                 If Not imgPath = String.Empty Then
                                     mbImgDownloaded = DownloadFile("Annotations\" & imgPath)
+                                    If Not mbImgDownloaded Then Exit For
                                 End If
                             End If
                         Next
@@ -601,8 +606,7 @@ Public Class RedeemVoucher
                             rowcount = CommandVistaDB.ExecuteNonQuery
                         End If
                         ' For an update, rowcount is replaced below by the total number of child
-                        ' rows deleted. The Update* steps after it run only when that total is at
-                        ' least 1.
+                        ' rows deleted.
                         If rowcount = 1 Then
                             If mbEdit Then
                                 songID = dupSongID
@@ -634,11 +638,14 @@ Public Class RedeemVoucher
                                 songID = CommandVistaDB.Parameters("@Identity").Value
                                 errmessage = "Inserted song"
                             End If
+                        Else
+                            mbSuccess = False
+                            errmessage = "Song Failed"
                         End If
                         ' Each Update* call returns an empty string on success. Any other text
                         ' stops the remaining steps, causes a rollback and becomes the report line
                         ' built from errmessage in DownloadSongs.
-                        If rowcount >= 1 Then
+                        If mbSuccess Then
                             errmessage = VistaDBConn.UpdateTitles(CommandVistaDB, songID, ds)
                             If errmessage <> "" Then
                                 mbSuccess = False
@@ -695,7 +702,7 @@ Public Class RedeemVoucher
                         End If
                     Else
                         mbSuccess = False
-                        errmessage = "Cannot set parameters"
+                        If Not BackgroundWorker1.CancellationPending Then errmessage = "Cannot set parameters"
                     End If
                     ' Commit happens only when every step succeeded. All other paths, including
                     ' cancellation, roll back the song and all of its child rows together.
@@ -712,7 +719,7 @@ Public Class RedeemVoucher
                 End Try
 
             Catch ex As Exception
-
+                errmessage = "Song Failed - " & ex.Message
             End Try
 
             vdb5Conn.Close()
@@ -803,9 +810,18 @@ Public Class RedeemVoucher
                 Dim mystrm As FileStream = New FileStream(picFolder & "\" & strPath, System.IO.FileMode.Create)
                 Dim memstream As MemoryStream = New MemoryStream(mybuf)
 
-                memstream.WriteTo(mystrm)
-                memstream.Close()
-                mystrm.Close()
+                Try
+                    memstream.WriteTo(mystrm)
+                    memstream.Close()
+                    mystrm.Close()
+                Catch
+                    Try
+                        mystrm.Dispose()
+                    Catch
+                    End Try
+                    File.Delete(picFolder & "\" & strPath)
+                    Throw
+                End Try
                 mystrm.Dispose()
                 Return True
             Else
@@ -1002,11 +1018,11 @@ Public Class RedeemVoucher
                 ' ImgToPage packs three page counts when ppsChords, ppsMusic and ppsBoth all
                 ' arrive as zero. For example, 120305 gives ppsBoth 120305\10000-10 = 2 and leaves
                 ' 305, then ppsChords 3 and ppsMusic 5. 20305 gives the same 2, 3 and 5 without
-                ' the 100000 offset. A value of 10000 or less sets ppsBoth to 0, and a remainder
-                ' of 100 or less sets ppsChords to 1 and passes the whole remainder to ppsMusic.
+                ' the 100000 offset. A value below 10000 sets ppsBoth to 0, and a remainder below
+                ' 100 sets ppsChords to 1 and passes the whole remainder to ppsMusic.
                 If ppsChords = 0 And ppsMusic = 0 And ppsBoth = 0 Then
                     Dim int6 As Integer = dr("ImgToPage")
-                    If int6 > 10000 Then
+                    If int6 >= 10000 Then
                         If int6 >= 100000 Then
                             ppsBoth = int6 \ 10000 - 10
                             int6 = int6 - 100000 - (10000 * ppsBoth)
@@ -1017,7 +1033,7 @@ Public Class RedeemVoucher
                     Else
                         ppsBoth = 0
                     End If
-                    If int6 > 100 Then
+                    If int6 >= 100 Then
                         ppsChords = int6 \ 100
                         int6 = int6 - (100 * ppsChords)
                     Else
@@ -1028,6 +1044,7 @@ Public Class RedeemVoucher
                 .Parameters("@ppsBoth").Value = ppsBoth
                 .Parameters("@ppsChords").Value = ppsChords
                 .Parameters("@ppsMusic").Value = ppsMusic
+                If CurrentUser.DisplayMode = 1 And ppsMusic > 0 Then .Parameters("@DefaultDisplay").Value = 1
                 ' The music key falls back to SongKey when absent. The value is kept in
                 ' curMusicKey for UpdateImages as well as bound here.
                 If dr.IsNull("musicKey") Then
