@@ -92,7 +92,7 @@ Public Class Register
             ctl = tbPassword1
             strErrMessage = "Password must be at least 7 characters"
             Return False
-        ElseIf Trim(tbPassword1.Text) <> Trim(tbPassword2.Text) Then
+        ElseIf tbPassword1.Text <> tbPassword2.Text Then
             ctl = tbPassword2
             strErrMessage = "Passwords do not match!"
             Return False
