@@ -107,11 +107,14 @@ Public Class Restorenew
 
                 Application.DoEvents()
                 Try
-                    ' An error while copying the pictures does not stop the restore, which still
-                    ' reports that it finished.
-                    Call CopyButtonClicked(sender, e, pstr & "\Pics", picFolder, tspbar)
-                Catch
-
+                    ' An error while copying the pictures is shown to the user but does not stop
+                    ' the restore of the database. A backup of a library without pictures has no
+                    ' Pics folder.
+                    If My.Computer.FileSystem.DirectoryExists(pstr & "\Pics") Then
+                        Call CopyButtonClicked(sender, e, pstr & "\Pics", picFolder, tspbar)
+                    End If
+                Catch ex As Exception
+                    ShowMessageBox(ex.Message & vbCrLf & "The sheet music could not be restored.", "Warning", "OK", "")
                 End Try
                 Me.Cursor = Cursors.Default
                 lblwait.Visible = False
