@@ -260,6 +260,7 @@ Public Class Scanning
         End Try
         tsUndo.Enabled = False
         tsRedo.Enabled = False
+        nUndoIDX = -1
     End Sub
 
 
@@ -306,7 +307,7 @@ Public Class Scanning
     ''' saves an undo state and records the adjustment for replay.
     ''' </summary>
     Private Sub btnApply_Click(sender As Object, e As EventArgs) Handles btnApply.Click
-        If editCtl.ctl_CurrentImage <> 0 Then
+        If editCtl.ctl_CurrentImage <> 0 AndAlso editCtl.ctl_CurrentImage <> ImageID AndAlso Array.IndexOf(arImagesUndo, editCtl.ctl_CurrentImage) < 0 Then
             picViewer.ReleaseGdPictureImage(editCtl.ctl_CurrentImage)
         End If
         ' The main viewer gets its own clone, so releasing the popup copy later cannot affect it.
@@ -334,6 +335,7 @@ Public Class Scanning
 
     Private Sub tsbCancel_Click(sender As Object, e As EventArgs) Handles tsbCancel.Click
         If (clonedImageID <> 0) Then oGdPictureImaging.ReleaseGdPictureImage(clonedImageID)
+        clonedImageID = 0
         pImageCtl.clearImage()
         resetEffects()
         pccAdjust.HidePopup()
@@ -537,7 +539,7 @@ Public Class Scanning
             Next
         Else
             ' After an undo, a new edit discards the states that Redo could have returned to.
-            For i As Integer = nUndoIDX + 1 To UNDO_LEVEL - 1
+            For i As Integer = nUndoIDX To UNDO_LEVEL - 1
                 If arImagesUndo(i) <> 0 Then
                     oGdPictureImaging.ReleaseGdPictureImage(arImagesUndo(i))
                     arImagesUndo(i) = 0
@@ -636,8 +638,8 @@ Public Class Scanning
                 If mbSel Then
                     oGdPictureImaging.Crop(lngID, rl, rt, rw, rh)
                 End If
-                ' The name is stamped to the second. "hh" is the 12-hour clock.
-                editImagePath = "PM5_scan_" & Format(Now, "yyMMdd_hh_mm_ss") & ".png"
+                ' The name is stamped to the millisecond. "HH" is the 24-hour clock.
+                editImagePath = "PM5_scan_" & Format(Now, "yyMMdd_HH_mm_ss_fff") & ".png"
                 oGdPictureImaging.SaveAsPNG(lngID, picFolder & "\" & editImagePath)
                 pimages.Add(editImagePath)
                 ' Page numbers continue from intStartPageNo. For example, with intStartPageNo = 4
@@ -702,6 +704,7 @@ Public Class Scanning
             changerbs()
             DisplayTwainDevices()
             If (tsTwain.Items.Count > curTwainIndex) Then tsTwain.SelectedIndex = curTwainIndex
+            btnScan.Enabled = (tsTwain.SelectedIndex >= 0)
         End If
 
     End Sub
@@ -712,6 +715,7 @@ Public Class Scanning
             changerbs()
             DisplayWIADevices()
             If (tsTwain.Items.Count > curWIAIndex) Then tsTwain.SelectedIndex = curWIAIndex
+            btnScan.Enabled = (tsTwain.SelectedIndex >= 0)
         End If
 
     End Sub
@@ -873,9 +877,9 @@ Public Class Scanning
                 oGdPictureImaging.TwainSetResolution(200)
             End If
 
-            ' Select 24 bpp 
+            ' Select 8 bpp grey, the grayscale the WIA scan asks for too
             oGdPictureImaging.TwainSetPixelType(TwainPixelType.TWPT_GRAY)
-            oGdPictureImaging.TwainSetBitDepth(24)
+            oGdPictureImaging.TwainSetBitDepth(8)
 
             'Acquiring image from scanner
             'Me.Handle defines the Form that owns the Twain acquisition dialog.
@@ -943,8 +947,10 @@ Public Class Scanning
 
             If (IsNumeric(tsDPI.Text)) Then
                 oGdPictureImaging.WiaSetHorizontalResolution(CInt(tsDPI.Text))
+                oGdPictureImaging.WiaSetVerticalResolution(CInt(tsDPI.Text))
             Else
                 oGdPictureImaging.WiaSetHorizontalResolution(200)
+                oGdPictureImaging.WiaSetVerticalResolution(200)
             End If
 
 
@@ -1104,6 +1110,7 @@ Public Class Scanning
             End Try
 
         End If
+        dlg.Dispose()
     End Sub
 
     ''' <summary>

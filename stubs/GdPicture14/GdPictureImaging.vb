@@ -454,6 +454,11 @@ Namespace GdPicture14
             Return GdPictureStatus.OK
         End Function
 
+        Public Function WiaSetVerticalResolution(ByVal dpi As Integer) As GdPictureStatus
+            mScanDpi = dpi
+            Return GdPictureStatus.OK
+        End Function
+
         Public Function WiaSelectFeeder(ByVal useFeeder As Boolean) As GdPictureStatus
             Return GdPictureStatus.OK
         End Function
