@@ -1073,8 +1073,8 @@ Public Class Song
                         Dim cmd As New VistaDBCommand
 
                         curcon.Open()
-                        ' Query errors here are swallowed. The table stays empty and the song
-                        ' shows no links, with no message.
+                        ' Query errors here are shown to the user. The table stays empty and the
+                        ' song shows no links.
                         Try
 
                             cmd.Connection = curcon
@@ -1090,7 +1090,7 @@ Public Class Song
                             dAdapt.Fill(SLdt)
 
                         Catch ex As Exception
-
+                            gMsgResult = ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
                         End Try
 
                         ' Closing before the rows are mapped keeps the connection open only for
