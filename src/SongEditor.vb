@@ -71,6 +71,7 @@ Public Class SongEditor
                 If statusChanged And tsbSave.Enabled() Then
                     If ShowMessageBox(getLangMessage("Do you want to save your changes?"), getLangMessage("VeldaRa - Add/Edit song"), "Yes", "No") = Windows.Forms.DialogResult.OK Then
                         SaveSong()
+                        If Not mbsuccess Then e.Cancel = True
                     End If
                 End If
             End If
@@ -148,6 +149,7 @@ Public Class SongEditor
 
                 pnlLibraries = New EditLibraries(mbEdit, maintSong)
                 pnlLibraries.LoadSettings()
+                AddHandler pnlLibraries.Ontagchanged, AddressOf EnableSave
             Catch ex As Exception
                 ShowMessageBox("Error loading Library settings", getLangMessage("Error"), "OK", "")
             End Try
@@ -546,6 +548,8 @@ Public Class SongEditor
             If pnlChords Is Nothing Then
                 pnlChords = New EditChords2(mbEdit, maintSong)
                 AddHandler pnlChords.Ontagchanged, AddressOf EnableSave
+                AddHandler pnlChords.btnmajor.Click, AddressOf majorKeyChanged
+                AddHandler pnlChords.btnminor.Click, AddressOf minorKeyChanged
                 pnlChords.LoadSettings()
 
             End If
@@ -929,7 +933,8 @@ Public Class SongEditor
                     End Try
                 End With
             Catch ex As Exception
-
+                mbsuccess = False
+                ShowMessageBox(ex.Message, getLangMessage("Error"), "OK", "")
             End Try
         End Using
         ' The in-memory song is updated only after a commit, so a rolled-back save leaves
