@@ -79,9 +79,12 @@ Public Class TextToPictureBox
 
         ' An empty text box gives elen = -1, so Lines(elen) throws and the empty Catch ends the
         ' calculation.
+        Dim progbmp As Bitmap = Nothing
+        Dim progbar As Graphics = Nothing
         Try
             ' This bitmap only supplies a Graphics to measure with. Nothing is drawn on it.
-            Dim progbar As Graphics = Graphics.FromImage(New Bitmap(pbwidth, pbheight, PixelFormat))
+            progbmp = New Bitmap(pbwidth, pbheight, PixelFormat)
+            progbar = Graphics.FromImage(progbmp)
             Dim sft As Integer
             sta = 0
             Do While l <> 0
@@ -105,14 +108,17 @@ Public Class TextToPictureBox
                 ' Width is fitted first, then height, and both only lower MaxSize.
                 Do While fsize.Width > (pbwidth - 2) + BorderSize
                     MaxSize -= 1
+                    sizinf.Dispose()
                     sizinf = New System.Drawing.Font(ffam, MaxSize, fstyle, GraphicsUnit.World)
                     fsize = progbar.MeasureString(Text, sizinf, LayoutSizeF, StringFormat)
                 Loop
                 Do While fsize.Height > (pbheight - 2) + BorderSize
                     MaxSize -= 1
+                    sizinf.Dispose()
                     sizinf = New System.Drawing.Font(ffam, MaxSize, fstyle, GraphicsUnit.World)
                     fsize = progbar.MeasureString(Text, sizinf, LayoutSizeF, StringFormat)
                 Loop
+                sizinf.Dispose()
                 ' MaxSize carries over from page to page and never rises. For example, starting at
                 ' 36 with pages that need 30, 24 and 28, it ends at 24.
                 If MaxSize < lastmaxsize Then
@@ -120,13 +126,15 @@ Public Class TextToPictureBox
                 Else
                     MaxSize = lastmaxsize
                 End If
-                sta = elen + 1
+                sta = elen + 2
 
             Loop
 
-            progbar.Dispose()
         Catch
 
+        Finally
+            If progbar IsNot Nothing Then progbar.Dispose()
+            If progbmp IsNot Nothing Then progbmp.Dispose()
         End Try
     End Sub
 
@@ -139,6 +147,8 @@ Public Class TextToPictureBox
         Dim elen As Integer
         Dim l As Integer = 1
         sta = 0
+        Dim graph2 As Graphics = Nothing
+        Dim sizinf As System.Drawing.Font = Nothing
         ' Any failure leaves the viewer showing its previous image.
         Try
             For i As Integer = 1 To PageNo
@@ -157,7 +167,6 @@ Public Class TextToPictureBox
                     End If
                 End If
             Next
-            Dim sizinf As System.Drawing.Font
             rtfbox.SelectionStart = rtfbox.GetFirstCharIndexFromLine(sta)
             Dim sft = rtfbox.GetFirstCharIndexFromLine(elen) + rtfbox.Lines(elen).Length
             rtfbox.SelectionLength = sft - rtfbox.SelectionStart
@@ -167,7 +176,7 @@ Public Class TextToPictureBox
             Dim userbitmap As New Bitmap(PictureBox.Width - 2, PictureBox.Height - 2, PixelFormat)
             PictureBox.ZoomMode = ViewerZoomMode.ZoomModeFitToViewer
             PictureBox.IgnoreDocumentResolution = True
-            Dim graph2 As Graphics = Graphics.FromImage(userbitmap)
+            graph2 = Graphics.FromImage(userbitmap)
             graph2.Clear(bgColor)
             sizinf = New System.Drawing.Font(ffam, MaxSize, fstyle, GraphicsUnit.World)
             Dim csize As SizeF = graph2.MeasureString(Text, sizinf, LayoutSizeF, StringFormat)
@@ -202,11 +211,11 @@ Public Class TextToPictureBox
                 ' Nothing for mixed fonts, and the line is then drawn in the plain style.
                 rtfbox.SelectionStart = rtfbox.GetFirstCharIndexFromLine(l)
                 rtfbox.SelectionLength = rtfbox.Lines(l).Length
+                sizinf.Dispose()
                 If Not (rtfbox.SelectionFont Is Nothing) Then
                     If rtfbox.SelectionFont.Italic Then
-                        ' Adding 2 adds FontStyle.Italic only when fstyle does not already include
-                        ' it.
-                        sizinf = New System.Drawing.Font(ffam, MaxSize, fstyle + 2, GraphicsUnit.World)
+                        ' FontStyle.Italic is combined with the user's style.
+                        sizinf = New System.Drawing.Font(ffam, MaxSize, fstyle Or FontStyle.Italic, GraphicsUnit.World)
                     Else
                         sizinf = New System.Drawing.Font(ffam, MaxSize, fstyle, GraphicsUnit.World)
                     End If
@@ -215,14 +224,18 @@ Public Class TextToPictureBox
                 End If
                 ' Lines are drawn left-aligned from X without StringFormat, so the centring used
                 ' when measuring does not apply here.
-                graph2.DrawString(rtfbox.Lines(l), sizinf, New SolidBrush(foreColor), X, Y)
+                Using textBrush As New SolidBrush(foreColor)
+                    graph2.DrawString(rtfbox.Lines(l), sizinf, textBrush, X, Y)
+                End Using
                 Y = CInt(Y + linesCount)
             Next
 
             PictureBox.DisplayFromBitmap(userbitmap)
-            graph2.Dispose()
         Catch
 
+        Finally
+            If sizinf IsNot Nothing Then sizinf.Dispose()
+            If graph2 IsNot Nothing Then graph2.Dispose()
         End Try
     End Sub
 
