@@ -25,15 +25,22 @@ Public Class UpdateApp
         Dim totalBytes As Double = Double.Parse(e.TotalBytesToReceive.ToString)
         Dim percentage As Double = bytesIn / totalBytes * 100
         lblstatus.Text = Format((bytesIn / 1024 / 1024), "0.000") & "Mb of " & Format((totalBytes / 1024 / 1024), "0.000") & "Mb"
-        ProgressBar1.Value = Integer.Parse(Math.Truncate(percentage).ToString())
+        If totalBytes > 0 Then
+            ProgressBar1.Value = Integer.Parse(Math.Truncate(percentage).ToString())
+        End If
     End Sub
 
     Private Sub client_DownloadCompleted(sender As Object, e As AsyncCompletedEventArgs)
-        If e.Cancelled = True Then
+        If e.Cancelled = True OrElse e.Error IsNot Nothing Then
             If My.Computer.FileSystem.FileExists(strDownloadFile) = True Then
                 My.Computer.FileSystem.DeleteFile(strDownloadFile)
             End If
-            updateStatus(getLangString("Download cancelled"))
+            If e.Error IsNot Nothing AndAlso Not e.Cancelled Then
+                updateStatus(e.Error.Message)
+            Else
+                updateStatus(getLangString("Download cancelled"))
+            End If
+            Cancel_Button.Text = getLangString("Close")
             btnStartDownload.Text = getLangString("Download")
             btnStartDownload.Enabled = True
             ProgressBar1.Visible = False
