@@ -708,7 +708,6 @@ Public Class UserDetails
             'check if current version is higher than stored version number in registry
             If Registry.GetValue(userAppSetting, "AppVersion", My.Application.Info.Version.ToString) Is Nothing Then
                 'set app version initially
-                Registry.CurrentUser.CreateSubKey("AppVersion")
                 Registry.SetValue(userAppSetting, "AppVersion", My.Application.Info.Version.ToString)
             ElseIf Registry.GetValue(userAppSetting, "AppVersion", My.Application.Info.Version.ToString) <> My.Application.Info.Version.ToString Then
                 pAppVersion = True
@@ -839,13 +838,21 @@ Public Class UserDetails
             End If
 
             'get the drawmark/hightlight colour fonts
-            pMarkFont = New FontFamily(Registry.GetValue(userAppSetting, "MarkFont", "Arial").ToString)
+            Try
+                pMarkFont = New FontFamily(Registry.GetValue(userAppSetting, "MarkFont", "Arial").ToString)
+            Catch ex As ArgumentException
+                pMarkFont = FontFamily.GenericSansSerif
+            End Try
             If Registry.GetValue(userAppSetting, "PageNoFont", "Arial") Is Nothing Then
                 Registry.CurrentUser.CreateSubKey("PageNoFont")
                 Registry.SetValue(userAppSetting, "PageNoFont", "Arial")
             End If
 
-            pPageNoFont = New FontFamily(Registry.GetValue(userAppSetting, "PageNoFont", "Arial").ToString)
+            Try
+                pPageNoFont = New FontFamily(Registry.GetValue(userAppSetting, "PageNoFont", "Arial").ToString)
+            Catch ex As ArgumentException
+                pPageNoFont = FontFamily.GenericSansSerif
+            End Try
 
             If Registry.GetValue(userAppSetting, "Chordsize", "10") Is Nothing Then
                 Registry.CurrentUser.CreateSubKey("Chordsize")
@@ -1212,7 +1219,6 @@ Public Class UserDetails
             pDisplayMode = CInt(Registry.GetValue(userAppSetting, "displaymode", "3"))
             If Registry.GetValue(userAppSetting, "fonttype", "") Is Nothing Or Registry.GetValue(userAppSetting, "fonttype", "") = "" Then
 
-                Registry.CurrentUser.CreateSubKey("fonttype")
                 Registry.SetValue(userAppSetting, "fonttype", "regular")
 
 
@@ -1245,7 +1251,6 @@ Public Class UserDetails
 
             If Registry.GetValue(userAppSetting, "ColThreshold", "90") Is Nothing Or Registry.GetValue(userAppSetting, "ColThreshold", "") = "" Then
 
-                Registry.CurrentUser.CreateSubKey("ColThreshold")
                 Registry.SetValue(userAppSetting, "ColThreshold", "90")
 
             End If
