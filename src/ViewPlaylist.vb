@@ -14,8 +14,8 @@ Public Class ViewPlaylist
             Dim ds As New DataSet
             ' Rows come back sorted by posn so the list shows the playlist's set order.
             Dim sql As String = "select songid, title, posn from PlaylistDetails" & " where PLID = " & plid & " order by posn"
-            ' If loading fails, ds holds no table, so ds.Tables(0) below throws and the outer
-            ' handler shows the error.
+            ' If loading fails, the error is passed on and the outer
+            ' handler shows it.
             Try
                 Using cn As New VistaDBConnection(AFmodule.dbConnections.curConString)
                     cn.Open()
@@ -24,6 +24,7 @@ Public Class ViewPlaylist
                     cn.Close()
                 End Using
             Catch ex As Exception
+                Throw
             End Try
             With lbSongs
                 .DataSource = ds.Tables(0)
