@@ -90,7 +90,7 @@ Module VistaDBConn
     ''' </summary>
     Public Sub doPackdb()
         Dim backupfolder As String = dbConnections.curDataPath & "\backups"
-        Dim dbpath As String = dbConnections.curDataPath & "\PM5jubaldb.vdb5"
+        Dim dbpath As String = dbConnections.curDBase
         Dim strBackup As String
         gbPacked = False
         Try
@@ -108,9 +108,11 @@ Module VistaDBConn
             ' names.
             strBackup = backupfolder & "\PM5Backup" & Format(Date.Today, "dd_MM_yyyy") & " " & Replace(TimeString(), ":", "_")
             ' The copy is made before the pack, so a backup exists before the file is rewritten.
-            My.Computer.FileSystem.CopyFile(dbConnections.curDataPath & "\PM5jubaldb.vdb5", strBackup & "\PM5jubaldb.vdb5")
+            My.Computer.FileSystem.CopyFile(dbpath, strBackup & "\PM5jubaldb.vdb5")
             Try
-                VistaDBEngine.Connections.OpenDDA.PackDatabase(dbpath, Nothing, False, AddressOf OnPackInfo)
+                Using dda As IVistaDBDDA = VistaDBEngine.Connections.OpenDDA()
+                    dda.PackDatabase(dbpath, Nothing, False, AddressOf OnPackInfo)
+                End Using
                 ' setLastPackDate stamps LastBackup too, because the copy above was made in the
                 ' same run.
                 Call setLastPackDate()
@@ -146,7 +148,7 @@ Module VistaDBConn
             If .ShowDialog = DialogResult.OK Then
                 Try
                     backupfolder = fbrowse.SelectedPath & "\PM5Backup" & Format(Date.Today, "dd_MM_yyyy") & " " & Replace(TimeString(), ":", "_")
-                    My.Computer.FileSystem.CopyFile(dbConnections.curDataPath & "\PM5jubaldb.vdb5", backupfolder & "\PM5jubaldb.vdb5", FileIO.UIOption.AllDialogs)
+                    My.Computer.FileSystem.CopyFile(dbConnections.curDBase, backupfolder & "\PM5jubaldb.vdb5", FileIO.UIOption.AllDialogs)
                     setLastBackupDate()
 
                 Catch ex As Exception
@@ -320,9 +322,12 @@ Module VistaDBConn
             For i = numDispSongs To 1 Step -1
                 numStatsSongs = curStatsSongs.Count
                 For j = 1 To numStatsSongs
-                    ' A song counts as already recorded only when both SongID and UsageType match.
+                    ' A song counts as already recorded only when SongID matches and UsageType
+                    ' matches, or the stored usage is 3 and the shown usage is 0 or 1.
                     If DirectCast(curDisplayedSongs.Item(i), Song).SongID = DirectCast(curStatsSongs(j), Song).SongID And _
-                       DirectCast(curDisplayedSongs.Item(i), Song).UsageType = DirectCast(curStatsSongs(j), Song).UsageType Then
+                       (DirectCast(curDisplayedSongs.Item(i), Song).UsageType = DirectCast(curStatsSongs(j), Song).UsageType Or _
+                        (DirectCast(curStatsSongs(j), Song).UsageType = 3 And _
+                         (DirectCast(curDisplayedSongs.Item(i), Song).UsageType = 0 Or DirectCast(curDisplayedSongs.Item(i), Song).UsageType = 1))) Then
                         curDisplayedSongs.Remove(i)
                         Exit For
                     End If
@@ -1279,7 +1284,7 @@ Module VistaDBConn
                         ' last two digits hold music. A value of 100000 or more carries an extra
                         ' leading 1, which is dropped here. Example: 30205 gives ppsBoth 3,
                         ' ppsChords 2 and ppsMusic 5, and 130205 gives the same three values.
-                        If imgToPage > 10000 Then
+                        If imgToPage >= 10000 Then
                             If imgToPage >= 100000 Then
                                 ppsBoth = (imgToPage \ 10000) - 10
                                 imgToPage = imgToPage - 100000 - (10000 * ppsBoth)
@@ -1288,11 +1293,11 @@ Module VistaDBConn
                                 imgToPage = imgToPage - (10000 * ppsBoth)
                             End If
                         Else
-                            ' At or below 10000 there is no digit for both, so ppsBoth is stored
+                            ' Below 10000 there is no digit for both, so ppsBoth is stored
                             ' as 0.
                             ppsBoth = 0
                         End If
-                        If imgToPage > 100 Then
+                        If imgToPage >= 100 Then
                             ppsChords = imgToPage \ 100
                             imgToPage = imgToPage - (100 * ppsChords)
                         Else
@@ -1392,7 +1397,9 @@ Module VistaDBConn
         My.Computer.FileSystem.CopyFile(strcon, strcopyName, True)
         Try
             Try
-                VistaDBEngine.Connections.OpenDDA.PackDatabase(strcopyName, Nothing, False, Nothing)
+                Using dda As IVistaDBDDA = VistaDBEngine.Connections.OpenDDA()
+                    dda.PackDatabase(strcopyName, Nothing, False, Nothing)
+                End Using
                 My.Computer.FileSystem.RenameFile(strcopyName, strNewName)
                 PackDB4db = strcopyPath & "\" & strNewName
                 Exit Function
