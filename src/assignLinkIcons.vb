@@ -117,7 +117,7 @@ Public Class assignLinkIcons
 
       Dim DT As New DataTable
       With dbConnections
-        ' Any database error is swallowed, leaving DT empty and the list blank.
+        ' Any database error is reported, leaving DT empty and the list blank.
         Using conn = New VistaDBConnection(.curConString)
           Dim comm As New VistaDBCommand
           conn.Open()
@@ -142,12 +142,13 @@ Public Class assignLinkIcons
             Dim da As New VistaDBDataAdapter(comm)
             da.Fill(DT)
           Catch ex As Exception
+            ShowMessageBox(ex.Message, "Error", "OK", "")
           End Try
           conn.Close()
         End Using
       End With
       ' A duplicate iconID or a null LinkIcon makes Add or the Byte() cast throw. The outer Catch
-      ' then silently stops loading the remaining rows.
+      ' then reports the error and stops loading the remaining rows.
       curIcons = New Collection
       For Each dr As DataRow In DT.Rows
         curIcon = New LinkIcon
@@ -164,7 +165,8 @@ Public Class assignLinkIcons
         addImageToList(al)
       Next
     Catch ex As Exception
-      'ignore error - probly no rows
+      'report the error - the remaining rows are not loaded
+      ShowMessageBox(ex.Message, "Error", "OK", "")
     End Try
     If lvIcons.Items.Count > 0 Then
       secondpass = True
@@ -178,6 +180,7 @@ Public Class assignLinkIcons
   Private Sub addImageToList(ByVal img_buffer() As Byte)
     Dim mstream = New MemoryStream(img_buffer, True)
     mstream.Write(img_buffer, 0, img_buffer.Length)
+    mstream.Position = 0
     imgList.Images.Add(curIcon.iconID.ToString, New Bitmap(mstream))
     mstream.Close()
     Dim lvItem As New ListViewItem
@@ -235,6 +238,7 @@ Public Class assignLinkIcons
   Private Sub displayInViewer(ByVal arbyte() As Byte)
     Dim mstream = New MemoryStream(arbyte, True)
     mstream.Write(arbyte, 0, arbyte.Length)
+    mstream.Position = 0
     picViewer.DisplayFromBitmap(New Bitmap(mstream))
     arbyte = Nothing
   End Sub
@@ -255,7 +259,9 @@ Public Class assignLinkIcons
     If AddLinkIcon.DialogResult = DialogResult.OK Then
       fillIconList()
       ' fillIconList rebuilds every item, so the selection has to be set again after the reload.
-      lvIcons.Items(lvIcons.Items.Count - 1).Selected = True
+      If lvIcons.Items.Count > 0 Then
+        lvIcons.Items(lvIcons.Items.Count - 1).Selected = True
+      End If
     End If
   End Sub
   Private Sub tsbEdit_Click(sender As Object, e As EventArgs)
