@@ -6,8 +6,9 @@ Module callhelp
         Dim strmsg As String = getLangWebMsg("We have a series of video tutorials online plus help on many topics")
         Dim strlink As String = getLangWebMsg("Visit our support centre")
 
-        Dim frmHelp As New QuickHelp(strmsg, "", strlink, "https://support.example/hc/en-gb/sections/115000187105-VeldaRa-Accessible-Format-AF-", False)
-        frmHelp.ShowDialog()
+        Using frmHelp As New QuickHelp(strmsg, "", strlink, "https://support.example/hc/en-gb/sections/115000187105-VeldaRa-Accessible-Format-AF-", False)
+            frmHelp.ShowDialog()
+        End Using
     End Sub
 
     ''' <summary>
@@ -15,8 +16,9 @@ Module callhelp
     ''' </summary>
     Sub specialhelp(strtext As String, strrtf As String, strlinktext As String, strlinkurl As String, bVal As Boolean)
         Try
-            Dim frmHelp As New QuickHelp(strtext, strrtf, strlinktext, strlinkurl, bVal)
-            frmHelp.ShowDialog()
+            Using frmHelp As New QuickHelp(strtext, strrtf, strlinktext, strlinkurl, bVal)
+                frmHelp.ShowDialog()
+            End Using
         Catch ex As Exception
         End Try
     End Sub
