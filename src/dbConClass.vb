@@ -316,7 +316,7 @@ Public Class dbConClass
 
                         ' do massive backup
                         Dim strBackupPath As String = pcurPath & "\backups"
-                        Dim strBackupFile As String = pcurPath & "\PM5jubaldb.vdb5"
+                        Dim strBackupFile As String = pcurPath & "\" & pcurdBaseName
                         Try
                             If My.Computer.FileSystem.DirectoryExists(strBackupPath) = False Then
                                 My.Computer.FileSystem.CreateDirectory(strBackupPath)
@@ -326,7 +326,7 @@ Public Class dbConClass
                             Dim strbackupfilename As String = strBackupPath & "\PM5Backup_preparts_" & Format(Date.Today, "dd_MM_yyyy") & " " & Replace(TimeString, ":", "_")
                             ' AllDialogs lets the user see and cancel the copy. Any failure here
                             ' is swallowed, so the upgrade goes on without a backup.
-                            My.Computer.FileSystem.CopyFile(pcurPath & "\PM5jubaldb.vdb5", strbackupfilename & "\PM5jubaldb.vdb5", Microsoft.VisualBasic.FileIO.UIOption.AllDialogs)
+                            My.Computer.FileSystem.CopyFile(strBackupFile, strbackupfilename & "\PM5jubaldb.vdb5", Microsoft.VisualBasic.FileIO.UIOption.AllDialogs)
                         Catch ex As Exception
 
                         End Try
@@ -590,6 +590,8 @@ Public Class dbConClass
 
         Catch ex As Exception
             tablecreated = False
+        Finally
+            objDDA.Dispose()
         End Try
     End Function
 

@@ -22,6 +22,7 @@ Namespace VistaDB.DDA
     Public Delegate Sub OperationCallbackDelegate(operationCallbackDelegate As IVistaDBOperationCallbackStatus)
 
     Public Interface IVistaDBDDA
+        Inherits IDisposable
         Function OpenDatabase(fileName As String, mode As VistaDBDatabaseOpenMode, encryptionPhrase As String) As IVistaDBDatabase
         Sub PackDatabase(fileName As String, encryptionPhrase As String, backup As Boolean, operationCallback As OperationCallbackDelegate)
     End Interface
@@ -61,6 +62,9 @@ Namespace VistaDB.DDA
 
     Friend Class Dda
         Implements IVistaDBDDA
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
 
         Public Function OpenDatabase(fileName As String, mode As VistaDBDatabaseOpenMode, encryptionPhrase As String) As IVistaDBDatabase Implements IVistaDBDDA.OpenDatabase
             Dim cs As String = "Data Source=" & fileName
