@@ -164,8 +164,8 @@ Public Class editDetails
 
                 cmd.CommandType = CommandType.Text
                 ' Single quotes are doubled to stay inside the SQL literals. Notes are trimmed and
-                ' cut to 500 characters after doubling, so each quote counts as two.
-                cmd.CommandText = "Update songs set maintdate = GETDATE(), Tempo = " & CInt(tbTempo.Text) & ", melody = '" & Replace(tbMelody.Text, "'", "''") & "', Notes = '" & Mid(Replace(Trim(rtbNotes.Text), "'", "''"), 1, 500) & "', audiopath = '" & Replace(pAudioPath, "'", "''") & "' where songID = " & mySong.SongID
+                ' cut to 500 characters before doubling.
+                cmd.CommandText = "Update songs set maintdate = GETDATE(), Tempo = " & CInt(tbTempo.Text) & ", melody = '" & Replace(tbMelody.Text, "'", "''") & "', Notes = '" & Replace(Mid(Trim(rtbNotes.Text), 1, 500), "'", "''") & "', audiopath = '" & Replace(pAudioPath, "'", "''") & "' where songID = " & mySong.SongID
 
                 ' Exactly one row must match songID. Zero rows means the song was not found.
                 If cmd.ExecuteNonQuery <> 1 Then
@@ -210,8 +210,8 @@ Public Class editDetails
             If Not .Created Then
                 .Owner = Me.FindForm
                 .lblTempo.Text = tbTempo.Text
-                .Show()
                 .StartPosition = FormStartPosition.CenterScreen
+                .Show()
 
                 ' Gives focus back to the panel so the user can keep editing.
                 Me.Focus()
@@ -230,11 +230,12 @@ Public Class editDetails
     Private Sub pbRecord_Click(sender As Object, e As EventArgs)
         HidePopupWindows()
 
-        Dim setTemp As New SetTempo
-        setTemp.ShowDialog()
-        If setTemp.DialogResult = DialogResult.OK Then
-            tbTempo.Text = gdefTempo
-        End If
+        Using setTemp As New SetTempo
+            setTemp.ShowDialog()
+            If setTemp.DialogResult = DialogResult.OK Then
+                tbTempo.Text = gdefTempo
+            End If
+        End Using
     End Sub
 
     Private Sub tbTempo_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tbTempo.KeyPress
@@ -293,7 +294,7 @@ Public Class editDetails
         End If
         OpenFileDialog1 = Nothing
 
-        If lblAudio.Text <> mySong.AudioPath Then
+        If pAudioPath <> mySong.AudioPath Then
             mbChanged = True
             Tag = "changed"
         End If
@@ -308,6 +309,7 @@ Public Class editDetails
                     Dim MediaDialog As New MediaDialog(New Song With {.AudioPath = pAudioPath})
                     MediaDialog.ShowDialog()
                 Catch ex As Exception
+                    Throw
                 End Try
             Else
                 ShowMessageBox(LanguageStrings.getLangMessage("VeldaRa cannot find the file ") & pAudioPath & vbNewLine & LanguageStrings.getLangMessage("The file may have been moved or deleted"), LanguageStrings.getLangMessage("File not found"), "OK", "")
