@@ -410,6 +410,7 @@ Public Class imagectl
         Try
             If p_CurrentImage <> 0 Then
                 oGdPictureImaging.ReleaseGdPictureImage(p_CurrentImage)
+                p_CurrentImage = 0
             End If
         Catch ex As Exception
 
@@ -700,6 +701,7 @@ Public Class imagectl
 
         Try
             If p_CurrentImage <> 0 Then oGdPictureImaging.ReleaseGdPictureImage(p_CurrentImage)
+            p_CurrentImage = 0
         Catch ex As Exception
 
         End Try
@@ -746,6 +748,7 @@ Public Class imagectl
 
                 End If
                 oGdPictureImaging.ReleaseGdPictureImage(p_CurrentImage)
+                p_CurrentImage = 0
             End If
         Catch ex As Exception
 
@@ -823,6 +826,7 @@ Public Class imagectl
 
 
                 oGdPictureImaging.ReleaseGdPictureImage(p_CurrentImage)
+                p_CurrentImage = 0
             End If
         Catch ex As Exception
 
