@@ -124,6 +124,7 @@ Module mdlBox
         Dim bln As Boolean = False
         Dim str As String = dtg1.Rows(dtg1index).Cells(ColumnName).Value.ToString.Trim
         Dim img1, img2, img3, img4, img5, img6, img7 As Image
+        Dim matched As Integer = -1
 
         ' Every image is scaled to 32x32. The abort callback is a required argument, and noImage
         ' always returns False.
@@ -149,6 +150,7 @@ Module mdlBox
 
             For i = 0 To dtg2.RowCount - 1
                 If dtg2.Rows(i).Cells(ColumnName).Value.ToString.Trim = str Then
+                    matched = i
                     If dtg2.Rows(i).Cells("MaintDate").Value Is DBNull.Value Then
                         If dtg1.Rows(dtg1index).Cells("MaintDate").Value Is DBNull.Value Then
                             dtg2.Rows(i).Cells("Image").Value = img4
@@ -202,6 +204,14 @@ Module mdlBox
             If Not bln Then
                 dtg1.Rows(dtg1index).Cells("Image").Value = img7
             End If
+
+            ' Images not placed in a cell are released here.
+            For Each img As Image In New Image() {img1, img2, img3, img4, img5, img6, img7}
+                If img IsNot dtg1.Rows(dtg1index).Cells("Image").Value AndAlso
+                   (matched < 0 OrElse img IsNot dtg2.Rows(matched).Cells("Image").Value) Then
+                    img.Dispose()
+                End If
+            Next
 
         Catch ex As Exception
 
