@@ -66,7 +66,7 @@ Public Class myPreferences
         If selectedTab IsNot Nothing Then
             If mActivePanel IsNot Nothing Then
                 mActivePanel.Hide()
-                Me.Controls.Remove(mActivePanel)
+                Me.SplitContainer1.Panel2.Controls.Remove(mActivePanel)
             End If
 
             selectedTab.Show()
