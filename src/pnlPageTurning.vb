@@ -68,7 +68,8 @@ Public Class pnlPageTurning
                 txtDelay.Text = Format(CurrentUser.minDelay / 1000, "0.000")
             Else
                 ' Seconds to milliseconds, e.g. 1.25 gives 1250.
-                Dim i As Integer = CInt(CDbl(txtDelay.Text) * 1000)
+                Dim d As Double = CDbl(txtDelay.Text) * 1000
+                Dim i As Integer = If(d < 5000, CInt(d), 5000)
                 If CurrentUser.minDelay <> i Then
                     ' Delays of 5000 ms or more are not stored.
                     If i < 5000 Then CurrentUser.minDelay = i
