@@ -94,6 +94,7 @@ Module zipFunctions
                 End Try
             End Try
 
+            Try
             For Each part As PackagePart In zip.GetParts
 
                 Dim partfileuri As String = part.Uri.OriginalString.Substring(1)
@@ -101,7 +102,7 @@ Module zipFunctions
                 ' Skips the package core-properties part (.psmdcp) and the "_rels" relationship
                 ' parts, which System.IO.Packaging writes for itself.
                 If Path.GetExtension(partfileuri) <> ".psmdcp" Then
-                    If partfileuri.IndexOf("_rels") > -1 Then
+                    If PackUriHelper.IsRelationshipPartUri(part.Uri) Then
                     Else
 
                         If Not IsInsideFolder(strExtractFolder, partfileuri) Then
@@ -120,18 +121,27 @@ Module zipFunctions
                         Else
                             strRelPath = ""
                         End If
-                        Dim data As IO.Stream = part.GetStream()
+                        Dim bites() As Byte
+                        Using data As IO.Stream = part.GetStream()
 
                         ' A zero-length part gives an empty array and an empty file.
-                        Dim bites(data.Length - 1) As Byte
-                        data.Read(bites, 0, bites.Length)
+                        ReDim bites(CInt(data.Length) - 1)
+                        Dim intRead As Integer = 0
+                        Do While intRead < bites.Length
+                            Dim intCount As Integer = data.Read(bites, intRead, bites.Length - intRead)
+                            If intCount = 0 Then Exit Do
+                            intRead += intCount
+                        Loop
+                        End Using
 
                         IO.File.WriteAllBytes(strExtractFolder & "\" & partfileuri, bites)
 
                     End If
                 End If
             Next part
-            zip.Close()
+            Finally
+                zip.Close()
+            End Try
         Catch
 
         End Try
