@@ -172,6 +172,7 @@ Public Class EditLinks
         result = New MemoryStream(img_buffer, True)
         'Assign the image to the Memory stream
         result.Write(img_buffer, 0, img_buffer.Length)
+        result.Position = 0
         'covert the memory stream to a Bitmap object
         ctlMain.imgList.Images.Add(curIcon.LinkID.ToString(), New Bitmap(result))
         result.Close()
