@@ -84,7 +84,7 @@ Partial Public Class PMBoxIntegrationAF
         If BackgroundWorker1.CancellationPending Then
             strRTBmessage = "Upload cancelled"
             AddtoMessage()
-            GoBackgroundWorker(False)
+            Me.BeginInvoke(New MethodInvoker(Sub() GoBackgroundWorker(False)))
             Exit Sub
         End If
 
