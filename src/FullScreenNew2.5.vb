@@ -18,13 +18,14 @@ Partial Public Class FullScreenNew2
                 Dim iWidth, iHeight, curX, curY As Integer
                 iWidth = scFS.Panel1.Width
                 iHeight = scFS.Panel1.Height
-                curX = Cursor.Position.X
-                curY = Cursor.Position.Y
+                Dim pt As Point = scFS.Panel1.PointToClient(Cursor.Position)
+                curX = pt.X
+                curY = pt.Y
                 Dim ek As KeyEventArgs
 
-                ' The corner checks use screen cursor coordinates and run before the mbaction
-                ' test. Because of this, Escape and the playlist corner still work on the click
-                ' that mbaction would otherwise swallow.
+                ' The corner checks use the cursor in the viewing panel's coordinates and run before
+                ' the mbaction test. Because of this, Escape and the playlist corner still work on
+                ' the click that mbaction would otherwise swallow.
                 If curX < iWidth * 0.15 And curY < iHeight * 0.15 Then
                     mbaction = False
                     ek = New KeyEventArgs(Keys.Escape)
@@ -297,12 +298,14 @@ Partial Public Class FullScreenNew2
         frmC.BackColor = Color.Black
         ' The canvas is modal, so performance view input waits until the canvas is closed.
         frmC.ShowDialog()
+        frmC.Dispose()
     End Sub
 
     Private Sub WhiteScreen()
         Dim frmC As New frmCanvas
         frmC.BackColor = Color.White
         frmC.ShowDialog()
+        frmC.Dispose()
     End Sub
 
     Private Sub mnuWhite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmWhite.Click
@@ -556,7 +559,7 @@ Partial Public Class FullScreenNew2
                         ' The file name is the page number plus a timestamp, for example page 3
                         ' gives "chord_3_" followed by the time and ".xmp". This keeps each save's
                         ' file distinct from the one it replaces.
-                        sFileAnnot = "chord_" & picviewer.songPageNo & "_" & Format(Now, "yyMMdd_hh_mm_ss") & ".xmp"
+                        sFileAnnot = "chord_" & picviewer.songPageNo & "_" & Format(Now, "yyMMdd_HH_mm_ss") & ".xmp"
                         ' With no earlier file, a stale row for this page is deleted first so that
                         ' the insert leaves exactly one row. A failure of that delete is ignored.
                         If picviewer.AnnotPath = "" Then
@@ -574,7 +577,7 @@ Partial Public Class FullScreenNew2
                     If thispicviewer.GetAnnotationCount = 0 Then
                         sFileAnnot = ""
                     Else
-                        sFileAnnot = "music_" & picviewer.songPageNo & "_" & Format(Now, "yyMMdd_hh_mm_ss") & ".xmp"
+                        sFileAnnot = "music_" & picviewer.songPageNo & "_" & Format(Now, "yyMMdd_HH_mm_ss") & ".xmp"
                     End If
                     vdbCmd.CommandText = "Update SongImages set imgAnnotation = '" & sFileAnnot & "', JumpMark = '" & Replace(strjumpmark, "'", "''") & "', JumpMarkType = " & intMarkType & " where SongID = " & mySong.SongID & " and imgPath = '" & Replace(picviewer.ImagePath, "'", "''") & "' and posn = " & picviewer.songPageNo
                 End If
