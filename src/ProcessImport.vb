@@ -314,9 +314,7 @@ Public Class ProcessImport
                                             .Transaction = songTrans
                                             ' All child rows of the existing song are cleared
                                             ' inside the same transaction. The Update calls below
-                                            ' can then write them again without doubling up. The
-                                            ' count returned here, not the song update count,
-                                            ' decides whether the children are written.
+                                            ' can then write them again without doubling up.
                                             .CommandText = "Delete from AuthorLink where SongID = " & dupSongID & "; Delete from BibleLink where SongID = " & dupSongID & "; Delete from TopicLink where SongID = " & dupSongID & "; Delete from SongImages where SongID = " & dupSongID & "; Delete from SongChordAnnots where SongID = " & dupSongID & "; Delete from SongBook where SongID = " & dupSongID & "; Delete from SongLinks where songID = " & dupSongID & "; Delete from SongChordLines where songID = " & dupSongID & "; Delete from SongTitles where SongID = " & dupSongID & ";"
                                             intUpdateResult = .ExecuteNonQuery
 
@@ -327,8 +325,11 @@ Public Class ProcessImport
                                         intNewKey = CInt(songCmd.Parameters.Item("@Identity").Value)
                                         Me.errmessage = "Inserted song"
                                     End If
+                                Else
+                                    mbSuccess = False
+                                    errmessage = "Song Failed - no song row written"
                                 End If
-                                If intUpdateResult >= 1 Then     'insert titles, images. annots etc
+                                If mbSuccess Then     'insert titles, images. annots etc
                                     errmessage = VistaDBConn.UpdateTitles(songCmd, intNewKey, ds)
                                     If errmessage <> "" Then
                                         mbSuccess = False
@@ -423,7 +424,8 @@ Public Class ProcessImport
                     errmessage = "Song Failed - " & ex.Message
                     songTrans.Rollback()
                 End Try
-            Catch
+            Catch ex As Exception
+                errmessage = "Song Failed - " & ex.Message
             End Try
             conlocal.Close()
         End Using
@@ -910,6 +912,7 @@ Public Class ProcessImport
                                         End If
                                     End If
                                 End If
+                                If Not .mbImgDownloaded Then Exit For
                             Next
                         End If
                     End If
