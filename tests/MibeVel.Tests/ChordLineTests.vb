@@ -26,4 +26,11 @@ Public Class ChordLineTests
         key.TransValue = 2
         Assert.Equal("D   A/C#  Bm7   Gmaj7", TransposedChordLine("C   G/B   Am7   Fmaj7", key, 0))
     End Sub
+
+    <Fact>
+    Public Sub GermanKeyNamesTakeTheirItalianNames()
+        Dim key As New SongKey(2)
+        Assert.Equal("Si", key.validKey("H"))
+        Assert.Equal("Sib", key.validKey("Bb"))
+    End Sub
 End Class

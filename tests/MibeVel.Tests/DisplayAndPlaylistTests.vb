@@ -417,4 +417,20 @@ Public Class DisplayAndPlaylistTests
             Return CInt(cmd.ExecuteScalar())
         End Using
     End Function
+    ''' <summary>
+    ''' A song shown with music and chords and then with music alone in one session is counted
+    ''' once for each.
+    ''' </summary>
+    <Fact>
+    Public Sub UsageShownAgainIsNotCountedTwice()
+        Dim id = MakeSong("Stat twice " & Guid.NewGuid.ToString("N"), "stats")
+        OnUI(Sub()
+                 For Each usage In {3, CInt(UsageType.image)}
+                     curDisplayedSongs = New Collection
+                     curDisplayedSongs.Add(New Song With {.SongID = id, .UsageType = usage})
+                     VistaDBConn.AddToStats()
+                 Next
+             End Sub)
+        Assert.Equal(2, Count("SELECT COUNT(*) FROM [Statistics] WHERE SongID = @a", id))
+    End Sub
 End Class

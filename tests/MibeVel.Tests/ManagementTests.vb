@@ -319,6 +319,22 @@ Public Class ManagementTests
                      Next
                      Assert.Empty(ans.Messages)
                  End Using
+                 ' Imported again, overwriting, over a copy that has lost its titles, pages and
+                 ' annotations: the update writes them back.
+                 Sql("Delete from SongTitles where SongID = @p0; Delete from SongImages where SongID = @p0; Delete from SongChordAnnots where SongID = @p0; Delete from SongBook where SongID = @p0; Delete from AuthorLink where SongID = @p0; Delete from TopicLink where SongID = @p0; Delete from BibleLink where SongID = @p0; Delete from SongLinks where SongID = @p0; Delete from SongChordLines where SongID = @p0",
+                     Sql("Select SongID from Songs where DefaultTitle = @p0", titles(1)))
+                 Using ans As New Answers(pmz)
+                     WhenShown(Of ImportPMzip)(Sub(f)
+                                                   f.btnBrowse.PerformClick()
+                                                   f.btnNext.PerformClick()
+                                                   f.intOptions = 2
+                                                   f.btnAll.PerformClick()
+                                                   f.btnImport.PerformClick()
+                                                   If f.Visible Then f.Close()
+                                               End Sub)
+                     Click(Mgmt.btnImport)
+                     Assert.Contains("Song updated: " & titles(1), ans.Logs(0))
+                 End Using
                  Dim after = titles.Select(AddressOf Describe).ToList()
                  Using ans As New Answers(home)
                      Click(Mgmt.btnChangeData)
@@ -350,6 +366,49 @@ Public Class ManagementTests
                  Assert.False(onList)
                  Assert.Null(frmImp)
              End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' An archive whose second song (by title) has no CreateDate: Add with both selected and All
+    ''' each move the first and leave the second, on one list only.
+    ''' </summary>
+    <Fact>
+    Public Sub SongWithoutCreateDateStaysInTheArchiveList()
+        Started()
+        OnUI(Sub()
+                 Dim folder = NewFolder(), xml = Path.Combine(folder, "Songs.xml")
+                 File.WriteAllText(xml, "<NewDataSet><Table><SongID>1</SongID><DefaultTitle>A</DefaultTitle><FirstLine>a</FirstLine><Author>a</Author><CreateDate>2020-01-02T00:00:00</CreateDate></Table>" &
+                                        "<Table><SongID>2</SongID><DefaultTitle>B</DefaultTitle><FirstLine>b</FirstLine><Author>b</Author></Table></NewDataSet>")
+                 zipFunctions.curZipFile = Path.Combine(folder, "undated.pmz5")
+                 zipFunctions.AddFileToZip(xml, "", "/data")
+                 Dim counts As New List(Of Integer)
+                 Using ans As New Answers(zipFunctions.curZipFile)
+                     WhenShown(Of ImportPMzip)(Sub(f)
+                                                   f.btnBrowse.PerformClick()
+                                                   f.btnNext.PerformClick()
+                                                   f.lbTitles.SelectedIndices.Add(0)
+                                                   f.lbTitles.SelectedIndices.Add(1)
+                                                   f.btnAdd.PerformClick()
+                                                   counts.AddRange({f.lbTitles.Items.Count, f.lbExport.Items.Count})
+                                                   f.btnClear.PerformClick()
+                                                   f.btnAll.PerformClick()
+                                                   counts.AddRange({f.lbTitles.Items.Count, f.lbExport.Items.Count})
+                                                   f.Close()
+                                               End Sub)
+                     Click(Mgmt.btnImport)
+                 End Using
+                 Assert.Equal({1, 1, 1, 1}, counts)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ArchiveFileWithRelsInItsNameIsExtracted()
+        Dim folder = NewFolder(), pic = Path.Combine(folder, "Choir_rels.png")
+        File.WriteAllBytes(pic, {1, 2, 3})
+        zipFunctions.curZipFile = Path.Combine(folder, "rels.pmz5")
+        zipFunctions.AddFileToZip(pic, "", "/Pics")
+        zipFunctions.LoadArchive(zipFunctions.curZipFile, folder & "/out")
+        Assert.Equal(New Byte() {1, 2, 3}, File.ReadAllBytes(folder & "/out/Pics/Choir_rels.png"))
     End Sub
 
     ''' <summary>
@@ -435,6 +494,73 @@ Public Class ManagementTests
                  End Using
                  Assert.True(gbPacked)
                  Assert.Equal(copies + 1, Directory.GetDirectories(backups).Length)
+             End Sub)
+    End Sub
+    ''' <summary>
+    ''' A song leaving a category keeps its other categories' names whole in its topic list, also
+    ''' where the category left is the first one and a part of another name.
+    ''' </summary>
+    <Fact>
+    Public Sub SongLeavingACategoryKeepsItsOtherNames()
+        Started()
+        OnUI(Sub()
+                 Dim id = MakeSong("Two cats " & U()), name = "Hymns " & U()
+                 Dim ids As New List(Of Integer)
+                 For Each n In {name, name & " Old"}
+                     ids.Add(CInt(Sql("Insert into Topics(Topic) values(@p0); SELECT @@IDENTITY;", n)))
+                     Sql("Insert into TopicLink(TopicID, SongID) values(@p0, @p1)", ids.Last(), id)
+                 Next
+                 Sql("Update Songs set TopicList = @p0 where SongID = @p1", name & ", " & name & " Old", id)
+                 Using ans As New Answers()
+                     Dim frm = Open(Of ManageCats2)(Mgmt.btnCategories)
+                     frm.cbCat.SelectedValue = ids(0)
+                     Pick(frm.lbCatSongs, id)
+                     frm.btnMinus.PerformClick()
+                     frm.Close()
+                 End Using
+                 Assert.Equal(name & " Old", Sql("Select TopicList from Songs where SongID = @p0", id))
+             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A search for text with a wildcard in the middle, entered in the categories' and the
+    ''' libraries' song lists, gives a message and leaves the screen open.
+    ''' </summary>
+    <Fact>
+    Public Sub SearchForAWildcardGivesAMessage()
+        Started()
+        OnUI(Sub()
+                 MakeSong("Wild " & U())
+                 Using ans As New Answers()
+                     Dim cats = Open(Of ManageCats2)(Mgmt.btnCategories)
+                     cats.tbSearch.Text = "a*b"
+                     GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cats.tbSearch, {New KeyPressEventArgs(ControlChars.Cr)})
+                     cats.Close()
+                     Dim libs = Open(Of ManageLibs2)(Mgmt.btnLibraries)
+                     libs.tbSearch.Text = "a*b"
+                     GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(libs.tbSearch, {New KeyPressEventArgs(ControlChars.Cr)})
+                     libs.Close()
+                     Assert.Equal(2, ans.Messages.Where(Function(m) m.Contains("a*b")).Count())
+                 End Using
+             End Sub)
+    End Sub
+
+    ''' <summary>Deleting a library stamps its songs as changed.</summary>
+    <Fact>
+    Public Sub DeletedLibraryStampsItsSongs()
+        Started()
+        OnUI(Sub()
+                 Dim id = MakeSong("Lib gone " & U()), name = "Gone " & U()
+                 Sql("Insert into SongBook(SongID, SongNo, BookName) values(0, '', @p0); Insert into SongBook(SongID, SongNo, BookName) values(@p1, '', @p0)", name, id)
+                 Sql("Update Songs set MaintDate = @p0 where SongID = @p1", New Date(2001, 1, 1), id)
+                 Using ans As New Answers()
+                     Dim frm = Open(Of ManageLibs2)(Mgmt.btnLibraries)
+                     frm.cbLibrary.Text = name
+                     frm.btnDel.PerformClick()
+                     frm.Close()
+                 End Using
+                 Assert.Equal(0L, Count("SongBook where BookName = @p0", name))
+                 Assert.True(CDate(Sql("Select MaintDate from Songs where SongID = @p0", id)) > Date.Today.AddDays(-1))
              End Sub)
     End Sub
 End Class

@@ -51,6 +51,12 @@ Public Class OnlineTests
             lg.btnRegister.PerformClick()
             Dim reg = rv.pnlContainer.Controls.OfType(Of Register).First()
             FillRegister(reg, user)
+            ' A confirmation that differs by a trailing space is refused.
+            reg.tbPassword2.Text = reg.tbPassword1.Text & " "
+            PressOK()
+            reg.btnRegister.PerformClick()
+            Assert.Equal("Passwords do not match!", lastMessage)
+            reg.tbPassword2.Text = reg.tbPassword1.Text
             PressOK()
             reg.btnRegister.PerformClick()
             ok = lastMessage
@@ -168,6 +174,15 @@ Public Class OnlineTests
                 SelectRow(box.dgvBoxPL, "PLName", plName)
                 downPL = RunOp(box.btnDownload)
                 Assert.NotNull(FindRow(box.dgvLocalPL, "PLName", plName))
+                ' Downloaded again, overwriting, over a copy that has lost its page: the page comes back.
+                Dim localID = Sql("Select SongID from Songs where songGUID = @p0", songGuid)
+                Sql("Delete from SongImages where SongID = @p0; Delete from SongTitles where SongID = @p0; Delete from SongChordAnnots where SongID = @p0; Delete from SongBook where SongID = @p0; Delete from AuthorLink where SongID = @p0; Delete from TopicLink where SongID = @p0; Delete from BibleLink where SongID = @p0; Delete from SongLinks where SongID = @p0; Delete from SongChordLines where SongID = @p0", localID)
+                box.intOptions = 2
+                box.tcBox.SelectedIndex = 0
+                SelectRow(box.dgvPMBox, "DefaultTitle", title)
+                Assert.Contains("Song updated: " & title, RunOp(box.btnDownload))
+                Assert.Equal(1L, CLng(Sql("Select count(*) from SongImages where SongID = @p0", localID)))
+                box.tcBox.SelectedIndex = 1
                 SelectRow(box.dgvBoxPL, "PLName", plName)
                 delPL = RunOp(box.btnDeleteRow, True)
                 Assert.Null(FindRow(box.dgvBoxPL, "PLName", plName))

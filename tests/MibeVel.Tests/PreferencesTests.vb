@@ -140,6 +140,8 @@ Public Class PreferencesTests
             Sub()
                 Prefs(False, "Page turning", Sub(p As pnlPageTurning)
                                                  p.btnScroll.PerformClick()
+                                                 ' Too long a delay is not kept, and does not stop the panel.
+                                                 p.txtDelay.Text = "3000000"
                                                  p.txtDelay.Text = "1.250"
                                                  p.cbLines.SelectedItem = "30"
                                              End Sub)

@@ -65,6 +65,88 @@ Public Class SheetMusicTests
     End Sub
 
     <Fact>
+    Public Sub EditImageUndoesTheFirstEdit()
+        Using img As New Bitmap(EditedPage(300, 200, Sub(g) g.FillRectangle(Brushes.Black, 0, 0, 100, 200),
+                                           Sub(f)
+                                               f.tsRotate.PerformClick()
+                                               f.tsUndo.PerformClick()
+                                           End Sub))
+            Assert.Equal(300, img.Width)
+            Assert.Equal(200, img.Height)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditImageUndoAfterBrighteningAnUndoneStepShowsThePageAgain()
+        Using img As New Bitmap(EditedPage(300, 200, Sub(g) g.FillRectangle(Brushes.Black, 0, 0, 100, 200),
+                                           Sub(f)
+                                               f.tsRotate.PerformClick()
+                                               f.tsUndo.PerformClick()
+                                               f.tsAdjust.PerformClick()
+                                               f.tbBrightness.Value = 50
+                                               GetType(TrackBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.tbBrightness, {EventArgs.Empty})
+                                               f.btnApply.PerformClick()
+                                               f.tsUndo.PerformClick()
+                                           End Sub))
+            ' The undone-to page, unrotated and unbrightened.
+            Assert.Equal(300, img.Width)
+            Assert.Equal(Color.Black.ToArgb(), img.GetPixel(10, 100).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditImageThatCannotSaveSaysSoAndKeepsThePage()
+        Started()
+        Dim src = "PM5_test_" & Guid.NewGuid().ToString("N") & ".png"
+        Dim folder = picFolder
+        Dim told = False
+        Dim result As DialogResult
+        OnUI(Sub()
+                 Using bmp As New Bitmap(300, 200)
+                     bmp.Save(PicFile(src), Imaging.ImageFormat.Png)
+                 End Using
+                 editImagePath = src
+                 Dim edit As New EditImage
+                 WhenShown(Of EditImage)(Sub(f)
+                                             f.tsRotate.PerformClick()
+                                             ' The picture folder can't be written to when the page is saved.
+                                             picFolder = folder & "\missing_" & Guid.NewGuid().ToString("N")
+                                             WhenShown(Of frmMessageBox)(Sub(m)
+                                                                             told = True
+                                                                             m.OK_Button.PerformClick()
+                                                                         End Sub)
+                                             f.tsUpdatePage.PerformClick()
+                                             picFolder = folder
+                                             If Not f.IsDisposed AndAlso f.Visible Then f.tsCancel.PerformClick()
+                                         End Sub)
+                 result = edit.ShowDialog()
+             End Sub)
+        picFolder = folder
+        Assert.True(told)
+        Assert.Equal(DialogResult.Cancel, result)
+        Assert.Equal(src, editImagePath)
+    End Sub
+
+    <Fact>
+    Public Sub ScanningAgainLeavesNothingToUndo()
+        Dim undoAfterRescan As Boolean = True
+        Dim songID = EditNewSong("Rescanned " & Guid.NewGuid().ToString("N"), Sub(ed)
+            WhenShown(Of SelectMusicInput)(Sub(si) si.btnScan.PerformClick())
+            WhenShown(Of Scanning)(Sub(f)
+                f.btnScan.PerformClick()
+                f.tsRotate.PerformClick()
+                f.btnScan.PerformClick()
+                undoAfterRescan = f.tsUndo.Enabled
+                f.btnAddPage.PerformClick()
+                f.tsbSave.PerformClick()
+            End Sub)
+            ed.btnMusic.PerformClick()
+        End Sub)
+        Assert.False(undoAfterRescan)
+        Assert.Equal(1, SongPages(songID).Count)
+    End Sub
+
+    <Fact>
     Public Sub AutoDeskewTurnsAPageScannedAskewStraight()
         ' Bars of a page scanned 3 degrees askew.
         Dim askew = Sub(g As Graphics)
@@ -280,6 +362,34 @@ Public Class SheetMusicTests
                  Assert.True(Shows(v, New Rectangle(p(0.4, 0.6), New Size(p(0.2, 0.1))), Function(c) c.R - c.G > 150))
                  fs.Close()
              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BlackPenEllipseOnABlackViewerIsDrawnWhite()
+        Dim songID = SongFromPdf("Black pen " & Guid.NewGuid().ToString("N"))
+        ' The user's black pen, and sheet music shown on a black background.
+        Dim was = {CurrentUser.PenColour, CurrentUser.controlBackColour}
+        Dim wasMusic = CurrentUser.MusicColour
+        CurrentUser.PenColour = Color.Black
+        CurrentUser.controlBackColour = Color.Black
+        CurrentUser.MusicColour = True
+        Try
+            OnUI(Sub()
+                     Dim v = ShowFullScreen(songID)
+                     Dim fs = MibeVel.My.MyProject.Forms.FullScreenNew2
+                     Dim p = Function(x As Double, y As Double) New Point(CInt(v.Width * x), CInt(v.Height * y))
+                     Drag(v, p(0.5, 0.5), p(0.5, 0.5))
+                     fs.tsbEllipse.PerformClick()
+                     Drag(v, p(0.4, 0.6), p(0.6, 0.7))
+                     Dim ellipse = CType(v.GetAnnotationFromIdx(v.GetAnnotationCount() - 1), GdPicture14.Annotations.AnnotationEllipse)
+                     fs.Close()
+                     Assert.Equal(Color.White.ToArgb(), ellipse.StrokeColor.ToArgb())
+                 End Sub)
+        Finally
+            CurrentUser.PenColour = was(0)
+            CurrentUser.controlBackColour = was(1)
+            CurrentUser.MusicColour = wasMusic
+        End Try
     End Sub
 
     <Fact>

@@ -57,6 +57,98 @@ Public Class SongEditingTests
     End Sub
 
     <Fact>
+    Public Sub ClosingWithAFailedSaveKeepsTheEditorOpen()
+        Dim stillOpen As Boolean
+        OnUI(Sub()
+            WhenShown(Of SongEditor)(Sub(ed)
+                ed.btnChords.PerformClick()
+                ed.pnlChords.rtbSong.Text = Sheet
+                ed.tsbReturn.PerformClick()
+                ' Save the changes? Yes; the save asks for a title and the user cancels it.
+                WhenShown(Of frmMessageBox)(Sub(m)
+                    WhenShown(Of frmMessageBox)(Sub(m2)
+                        WhenShown(Of frmInputBox)(Sub(f) f.cmdCnclBtn.PerformClick())
+                        m2.OK_Button.PerformClick()
+                    End Sub)
+                    m.OK_Button.PerformClick()
+                End Sub)
+                ed.Close()
+                stillOpen = ed.Visible
+                ed.mbSaved = True
+                ed.Close()
+            End Sub)
+            Songs().btnAddsong.PerformClick()
+        End Sub)
+        Assert.True(stillOpen)
+    End Sub
+
+    <Fact>
+    Public Sub NotesCutNextToAQuoteAreSaved()
+        Dim id = NewSong(Unique("Notes"))
+        Dim s = Stored(id)
+        Dim notes = New String("a"c, 499) & "'b"
+        Dim err As String = Nothing
+        OnUI(Sub()
+            Dim pnl As New editDetails(True, s, False)
+            pnl.LoadSettings()
+            pnl.rtbNotes.Text = notes
+            Using con As New VistaDB.Provider.VistaDBConnection(dbConnections.curConString)
+                con.Open()
+                pnl.Save(con.CreateCommand())
+            End Using
+            err = pnl.errormessage
+        End Sub)
+        Assert.Equal("", err)
+        Assert.Equal(notes.Substring(0, 500), Sql("Select Notes from Songs where SongID = @p0", id).ToString)
+    End Sub
+
+    <Fact>
+    Public Sub RemovingTheLastBibleReferenceClearsTheSongsText()
+        Dim id = NewSong(Unique("Bible"))
+        Sql("Insert into BibleLink values(1, @p0, '1', '1-3', 1, 3); Update Songs set Bibleref = 'Genesis 1:1-3' where SongID = @p0", id)
+        Dim s = Stored(id)
+        OnUI(Sub()
+            Dim pnl As New EditBibleRefs(True, s)
+            pnl.LoadSettings()
+            Descendants(pnl).OfType(Of ListBox).Single().SelectedIndex = 0
+            pnl.RemoveFromList()
+            pnl.IsValid()
+            Using con As New VistaDB.Provider.VistaDBConnection(dbConnections.curConString)
+                con.Open()
+                pnl.Save(con.CreateCommand())
+            End Using
+        End Sub)
+        Assert.Equal(0, CInt(Sql("Select count(*) from BibleLink where SongID = @p0", id)))
+        Assert.Equal("", Sql("Select Bibleref from Songs where SongID = @p0", id).ToString)
+    End Sub
+
+    <Fact>
+    Public Sub SearchResultPickedAfterARefreshIsTheSongFound()
+        Dim other = Unique("Aa search")
+        NewSong(other)
+        Dim title = Unique("Zz search")
+        NewSong(title)
+        Dim shown As String = ""
+        OnUI(Sub()
+            Dim all = Pick(other)
+            all.btnSearch.PerformClick()
+            all.tbSearch.Text = title
+            ' The list reloads, as after a library change or an import; then the result is picked.
+            all.RefreshData()
+            all.lbSearch.ClearSelected()
+            all.lblTitle.Text = ""
+            all.lbSearch.SelectedIndex = 0
+            Dim until = Date.Now.AddSeconds(20)
+            While all.lblTitle.Text = "" And Date.Now < until
+                Application.DoEvents()
+            End While
+            shown = all.lblTitle.Text
+            all.btnTitles.PerformClick()
+        End Sub)
+        Assert.Equal(title, shown)
+    End Sub
+
+    <Fact>
     Public Sub TitlesCopyrightAndCCLINumberAreSaved()
         Dim title = Unique("Titles")
         Dim second = Unique("Second")
