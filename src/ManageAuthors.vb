@@ -100,7 +100,7 @@ Public Class ManageAuthors
         ' Find returns -1 when the ID is not in the refilled table, and the position is then left
         ' where Fill put it.
         rowpos = AllAuthorsBindingSource.Find("AuthorID", thisAuthorID)
-        If rowpos > 0 Then AllAuthorsBindingSource.Position = rowpos
+        If rowpos >= 0 Then AllAuthorsBindingSource.Position = rowpos
     End Sub
     Private Sub ManageAuthors_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         tslDesc.Text = "Manage Authors/Composers"
