@@ -702,10 +702,11 @@ Partial Public Class PMBoxIntegrationAF
 
     Private Sub btnOptions_Click(sender As Object, e As EventArgs) Handles btnOptions.Click
         ' Owner and TopMost keep the options dialog above this form while it is open.
-        Dim overOpts As New overwriteOptions
-        overOpts.TopMost = True
-        overOpts.Owner = Me
-        overOpts.ShowDialog()
+        Using overOpts As New overwriteOptions
+            overOpts.TopMost = True
+            overOpts.Owner = Me
+            overOpts.ShowDialog()
+        End Using
     End Sub
 
     Public Sub changeoptions()

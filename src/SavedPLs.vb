@@ -136,18 +136,19 @@ Public Class SavedPLs
         fD.Description = "Destination Folder"
         If fD.ShowDialog = DialogResult.OK Then
             Dim strName As String = "PMzip_Export" & Format(Date.Today, "dd_MM_yyyy") & " " & Replace(TimeString, ":", "_")
-            Dim frmExport As New ExportPLsongs
-            frmExport.PLID = CInt(lbPL.SelectedValue)
-            frmExport.backupXML = New xmlIO
-            With frmExport.backupXML
-                .backupFolder = IO.Path.GetTempPath & strName
-                If My.Computer.FileSystem.DirectoryExists(.backupFolder) Then
-                    My.Computer.FileSystem.DeleteDirectory(.backupFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
-                End If
-                .backupZipFolder = fD.SelectedPath & "\" & strName & ".pmz5"
-                zipFunctions.curZipFile = .backupZipFolder
-            End With
-            frmExport.ShowDialog()
+            Using frmExport As New ExportPLsongs
+                frmExport.PLID = CInt(lbPL.SelectedValue)
+                frmExport.backupXML = New xmlIO
+                With frmExport.backupXML
+                    .backupFolder = IO.Path.GetTempPath & strName
+                    If My.Computer.FileSystem.DirectoryExists(.backupFolder) Then
+                        My.Computer.FileSystem.DeleteDirectory(.backupFolder, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                    End If
+                    .backupZipFolder = fD.SelectedPath & "\" & strName & ".pmz5"
+                    zipFunctions.curZipFile = .backupZipFolder
+                End With
+                frmExport.ShowDialog()
+            End Using
         End If
     End Sub
 End Class
