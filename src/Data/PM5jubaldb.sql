@@ -82,7 +82,7 @@ CREATE TABLE SongImages (            -- positional 8 values in proc AddSongImage
 CREATE INDEX ix_PartID ON SongImages(PartID);            -- dbConClass.vb:402
 CREATE INDEX ix_SongImages_SongID ON SongImages(SongID);
 
-CREATE TABLE SongChordAnnots (       -- positional 3 values VistaDBConn.vb:1577, FullScreenNew2.5.vb:568
+CREATE TABLE SongChordAnnots (       -- positional 3 values VistaDBConn.vb:1577, FullScreenNew2.ScreenMenuAndAnnotationSaving.vb:568
   SongID         INT NOT NULL,                           -- VistaDBConn.vb:1577
   pageNo         INT,                                    -- Song.vb:863 (GetInt32(0) via proc getChordAnnots)
   pageAnnotation NVARCHAR(50) COLLATE NOCASE             -- Song.vb:863 (GetString(1)); xmlIO.vb:1986 size 50
@@ -209,7 +209,7 @@ CREATE TABLE PlaylistDetails (       -- SavedPLs.vb:102 deletes only the Playlis
   keyFlat        BIT,                                    -- Playlist.vb:106 (AllSongs.vb:757)
   Title          NVARCHAR(50) COLLATE NOCASE,            -- Playlist.vb:106 (AllSongs.vb:741)
   TransVal       INT,                                    -- Playlist.vb:106 (AllSongs.vb:753)
-  CapoKey        NVARCHAR(50) COLLATE NOCASE,            -- Playlist.vb:106 (PMBoxIntegrationAF.3.vb:421 tests IS NULL)
+  CapoKey        NVARCHAR(50) COLLATE NOCASE,            -- Playlist.vb:106 (PMBoxIntegrationAF.LoadAndGrids.vb:421 tests IS NULL)
   DisplayCapo    BIT,                                    -- Playlist.vb:106 (AllSongs.vb:755)
   TopicList      NVARCHAR(500) COLLATE NOCASE,           -- Playlist.vb:107
   Bibleref       NTEXT COLLATE NOCASE,                   -- Playlist.vb:107
