@@ -655,7 +655,7 @@ Module VistaDBConn
     Public Sub ConcatStringtopics()
         Using vConnection As New VistaDBConnection(dbConnections.curConString)
             Dim vcmd As New VistaDBCommand
-            Dim vcmdRrite As New VistaDBCommand
+            Dim vcmdWrite As New VistaDBCommand
             Dim Songid As Integer
             vConnection.Open()
             vcmd.Connection = vConnection
@@ -663,8 +663,8 @@ Module VistaDBConn
             ' The join returns a song once per topic link, so the same song is rebuilt and
             ' rewritten that many times.
             vcmd.CommandText = "select Songs.SongID from songs inner join topiclink on Songs.SongID = TopicLink.SongID where (TopicList is null or TopicList = '')"
-            vcmdRrite.Connection = vConnection
-            vcmdRrite.CommandType = CommandType.Text
+            vcmdWrite.Connection = vConnection
+            vcmdWrite.CommandType = CommandType.Text
             Dim strtopics As String
             Dim reader1 As VistaDBDataReader
             Dim reader2 As VistaDBDataReader
@@ -673,8 +673,8 @@ Module VistaDBConn
                 reader1 = vcmd.ExecuteReader()
                 Do While reader1.Read()
                     Songid = reader1.GetInt32(0)
-                    vcmdRrite.CommandText = "Select topic from topics inner join topiclink on topiclink.topicid = topics.topicid and topiclink.songid = " & Songid & " order by topic"
-                    reader2 = vcmdRrite.ExecuteReader()
+                    vcmdWrite.CommandText = "Select topic from topics inner join topiclink on topiclink.topicid = topics.topicid and topiclink.songid = " & Songid & " order by topic"
+                    reader2 = vcmdWrite.ExecuteReader()
                     i = 1
                     strtopics = ""
                     Do While reader2.Read()
@@ -687,8 +687,8 @@ Module VistaDBConn
                     Loop
                     reader2.Close()
                     If strtopics <> "" Then
-                        vcmdRrite.CommandText = "Update songs set TopicList = '" & Replace(strtopics, "'", "''") & "' where songid = " & Songid
-                        vcmdRrite.ExecuteNonQuery()
+                        vcmdWrite.CommandText = "Update songs set TopicList = '" & Replace(strtopics, "'", "''") & "' where songid = " & Songid
+                        vcmdWrite.ExecuteNonQuery()
                     End If
                 Loop
                 reader1.Close()
@@ -705,14 +705,14 @@ Module VistaDBConn
     Public Sub ConcatStringAuthors()
         Using vConnection As New VistaDBConnection(dbConnections.curConString)
             Dim vcmd As New VistaDBCommand
-            Dim vcmdRrite As New VistaDBCommand
+            Dim vcmdWrite As New VistaDBCommand
             Dim Songid As Integer
             vConnection.Open()
             vcmd.Connection = vConnection
             vcmd.CommandType = CommandType.Text
             vcmd.CommandText = "select Songs.SongID from songs inner join AuthorLink on Songs.SongID = AuthorLink.SongID where (songs.Author is null or songs.Author = '')"
-            vcmdRrite.Connection = vConnection
-            vcmdRrite.CommandType = CommandType.Text
+            vcmdWrite.Connection = vConnection
+            vcmdWrite.CommandType = CommandType.Text
             Dim strauths As String
             Dim reader1 As VistaDBDataReader
             Dim reader2 As VistaDBDataReader
@@ -723,8 +723,8 @@ Module VistaDBConn
                 reader1 = vcmd.ExecuteReader()
                 Do While reader1.Read()
                     Songid = reader1.GetInt32(0)
-                    vcmdRrite.CommandText = "Select Forename, Surname from Author inner join Authorlink on Authorlink.Authorid = Author.Authorid and Authorlink.songid = " & Songid & " order by surname, forename"
-                    reader2 = vcmdRrite.ExecuteReader()
+                    vcmdWrite.CommandText = "Select Forename, Surname from Author inner join Authorlink on Authorlink.Authorid = Author.Authorid and Authorlink.songid = " & Songid & " order by surname, forename"
+                    reader2 = vcmdWrite.ExecuteReader()
                     i = 1
                     strauths = ""
                     Do While reader2.Read()
@@ -750,8 +750,8 @@ Module VistaDBConn
                         If intComma > 0 Then
                             strauths = Left(strauths, intComma - 1) & " and " & Mid(strauths, intComma + 2)
                         End If
-                        vcmdRrite.CommandText = "Update songs set Author = '" & Replace(strauths, "'", "''") & "' where songid = " & Songid
-                        vcmdRrite.ExecuteNonQuery()
+                        vcmdWrite.CommandText = "Update songs set Author = '" & Replace(strauths, "'", "''") & "' where songid = " & Songid
+                        vcmdWrite.ExecuteNonQuery()
                     End If
                 Loop
                 reader1.Close()
