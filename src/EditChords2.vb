@@ -741,8 +741,8 @@ Public Class EditChords2
         'swaps sharps/flats and if minor goes from #'s after minor/major root keys, and the reverse
         Dim chk As Integer
         Dim strchord As String = ""
-        Dim intselphord As Integer = cbKeys.SelectedIndex
-        Dim intseltphord As Integer = chgKey.SelectedIndex
+        Dim intselKey As Integer = cbKeys.SelectedIndex
+        Dim intselChgKey As Integer = chgKey.SelectedIndex
         Dim blnSet As Boolean = False
         With curKey
             If .keyFlat <> pFlat Then
@@ -864,8 +864,8 @@ Public Class EditChords2
                 For chk = 1 To Me.cbBass.Items.Count - 1
                     cbBass.Items(chk) = .RootKeys.Item(chk).ToString
                 Next
-                cbKeys.SelectedIndex = intselphord
-                chgKey.SelectedIndex = intseltphord
+                cbKeys.SelectedIndex = intselKey
+                chgKey.SelectedIndex = intselChgKey
             Catch
 
             End Try
