@@ -78,8 +78,7 @@ Public Class EditBibleRefs
     End Sub
     Public Property errormessage() As String Implements iSongEditorPanel.errormessage
         Get
-            Dim strReturn As String = pErrmsg
-            Return strReturn
+            Return pErrmsg
         End Get
         Set(ByVal errmsg As String)
             pErrmsg = errmsg
@@ -140,8 +139,7 @@ Public Class EditBibleRefs
     End Sub
     Public Property mySong() As Song Implements iSongEditorPanel.mySong
         Get
-            Dim strReturn As Song = pmySong
-            Return strReturn
+            Return pmySong
         End Get
         Set(ByVal mSng As Song)
             pmySong = mSng

@@ -117,8 +117,7 @@ Public Class dbConClass
 
     Public Property curDBaseName() As String
         Get
-            Dim strtemp As String = pcurdBaseName
-            Return strtemp
+            Return pcurdBaseName
         End Get
         Set(ByVal value As String)
             pcurdBaseName = value
@@ -127,8 +126,7 @@ Public Class dbConClass
 
     Public Property curDBase() As String
         Get
-            Dim strtemp As String = pcurdBase
-            Return strtemp
+            Return pcurdBase
         End Get
         Set(ByVal value As String)
             ' set also points to path and constring
@@ -145,8 +143,7 @@ Public Class dbConClass
 
     Public Property curConString() As String
         Get
-            Dim strtemp As String = pconstring
-            Return strtemp
+            Return pconstring
         End Get
         Set(ByVal value As String)
             pconstring = value
@@ -155,8 +152,7 @@ Public Class dbConClass
 
     Public Property curDataPath() As String
         Get
-            Dim strtemp As String = pcurPath
-            Return strtemp
+            Return pcurPath
         End Get
         Set(ByVal value As String)
             pcurPath = value
