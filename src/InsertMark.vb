@@ -386,8 +386,7 @@ Public Class InsertMark
                 Next
             Case 1
                 For Each TheLetter As Char In "ABCDEFGHIJKLMNOPQRSTUVWXYZ".ToCharArray
-                    Dim stringCodeHuman As String = CType(TheLetter, String)
-                    Dim lbl = addNewText(stringCodeHuman.ToString, ToolTip1)
+                    Dim lbl = addNewText(CType(TheLetter, String), ToolTip1)
                     AddHandler lbl.Click, AddressOf ClickHandlerText
                 Next
             Case 2

@@ -1106,8 +1106,7 @@ Public Class Song
 
                         ' A null icon, flag or ID makes these casts throw. The outer catch then
                         ' shows the error and keeps the links added so far.
-                        Dim imageData As Byte() = CType(row("LinkIcon"), Byte())
-                        myLink.al = imageData
+                        myLink.al = CType(row("LinkIcon"), Byte())
                         ' The icon ID is read by column position, unlike the other fields. It
                         ' depends on the column order getSongLinks returns.
                         myLink.iconID = CInt(row(2))

@@ -1175,7 +1175,7 @@ Public Class UserDetails
                 Registry.SetValue(userAppSetting, "fontInd", "4")
             End If
             pFontInd = CInt(Registry.GetValue(userAppSetting, "fontInd", "4"))
-            pEuroInd = CInt(0)
+            pEuroInd = 0
 
             If Registry.GetValue(userAppSetting, "nsize", "10") Is Nothing Then
                 Registry.CurrentUser.CreateSubKey("nsize")

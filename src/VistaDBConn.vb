@@ -836,8 +836,7 @@ Module VistaDBConn
                         .Eurokey = CType(row("Language").ToString, Integer)
                         .sLanguage = CType(row("Language").ToString, Integer)
                         .SongID = intSongID
-                        Dim sGserv As New SongKey(CType(row("Language").ToString, Integer))
-                        .SongKey = sGserv
+                        .SongKey = New SongKey(CType(row("Language").ToString, Integer))
                         .SongKey.CurrentKey = .SongKey.validKey(Trim(row("SongKey").ToString))
                         .SongKey.Minor = CType(row("Minor"), Boolean)
                         .SongKey.OriginalEnharmonic = .SongKey.validKey(Trim(row("SongKey").ToString))
@@ -865,8 +864,7 @@ Module VistaDBConn
                         .SongKey.keyFlat = .SongKey.originalkeyFlat
                         .SongKey.chgFlat(.SongKey.CurrentKey)
                         .SongKey.TransValue = 0
-                        Dim capoGserv As New SongKey(CType(row("Language").ToString, Integer))
-                        .CapoKey = capoGserv
+                        .CapoKey = New SongKey(CType(row("Language").ToString, Integer))
                         .CapoKey.Minor = CType(row("Minor"), Boolean)
                         .CapoKey.CurrentKey = .SongKey.CurrentKey
                         ' The capo key starts from the song's current key and transposes to the

@@ -93,8 +93,7 @@ Module mdlBox
                 For i = 0 To RowIndex
                     If dtg.Rows(i).Visible Then
                         If dtg.Rows(i).Cells(ColumnName).Value.ToString.Trim.ToLower.Contains(ValueToSearchLen) Then
-                            Dim r As DataGridViewCell = dtg.Rows(i).Cells(ColumnName)
-                            dtg.CurrentCell = r
+                            dtg.CurrentCell = dtg.Rows(i).Cells(ColumnName)
                             SearchFound = True
                         End If
                         If SearchFound Then
