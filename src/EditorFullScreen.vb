@@ -676,7 +676,7 @@ Redraw:
                                     pImageCtl.setWidthbyChords()
                                 End If
                                 tpb.DrawOnPicture(intImg + j, CurrentUser.userRTFColour.Textcol, CurrentUser.userRTFColour.ChordCol)
-                                pImageCtl.dispType = 0
+                                pImageCtl.dispType = DisplayType.Chords
                                 pImageCtl.songPageNo = intImg + j
                                 'Load Annotations
                                 pImageCtl.AnnotLoaded = False
@@ -704,7 +704,7 @@ Redraw:
                                     pImageCtl.setWidthbyChords()
                                 End If
                                 tpb.DrawOnPicture(intImg, CurrentUser.userRTFColour.Textcol, CurrentUser.userRTFColour.ChordCol)
-                                pImageCtl.dispType = 0
+                                pImageCtl.dispType = DisplayType.Chords
                                 pImageCtl.songPageNo = intImg
                                 'Load Annotations
                                 pImageCtl.AnnotLoaded = False

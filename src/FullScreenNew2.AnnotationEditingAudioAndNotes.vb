@@ -449,7 +449,7 @@ Partial Public Class FullScreenNew2
 
         Try
             ' Chord sheets (dispType 0) are refused before any prompt or file work.
-            If picviewer.dispType = 0 Then
+            If picviewer.dispType = DisplayType.Chords Then
 
                 AFmodule.ShowMessageBox(LanguageStrings.getAnnotMessage("Cannot burn annotations to chord sheets!") & vbNewLine & LanguageStrings.getAnnotMessage("You can only burn to 'Sheet Music'") & vbNewLine & vbNewLine & LanguageStrings.getAnnotMessage("Create your chords as sheet music images if you wish to burn annotations, or use Performance Notes"), LanguageStrings.getAnnotMessage("Cannot burn to chords"), "OK", "")
                 Exit Sub

@@ -13,7 +13,7 @@ Partial Public Class FullScreenNew2
     Private Sub updateSongAnnots()
         Try
             With picviewer
-                If .dispType = 0 Then
+                If .dispType = DisplayType.Chords Then
                     ' Collection.Add throws on a duplicate key, so any existing entry for this
                     ' page is removed first; a missing key is ignored.
                     Try
@@ -587,7 +587,7 @@ Partial Public Class FullScreenNew2
     Private Sub getHeightWidth()
         ' Chord pages use the viewer's own resolution. Image pages use the image's resolution,
         ' scaled in fit-to-viewer mode by how much the page was shrunk or enlarged to fit.
-        If picviewer.dispType = 0 Then
+        If picviewer.dispType = DisplayType.Chords Then
             gInchH = gPixelH / thispicviewer.VerticalResolution()
             gInchW = gPixelW / thispicviewer.HorizontalResolution
         Else

@@ -332,7 +332,7 @@ Partial Public Class FullScreenNew2
         End With
         thispicviewer = picviewer.mypb
         ' Chord sheets (dispType 0) cannot use the burn-in or page-jump tools.
-        If pimagectl.dispType = 0 Then
+        If pimagectl.dispType = DisplayType.Chords Then
             tsBurnAnnot.Enabled = False
             tsPageJump.Enabled = False
         Else
@@ -551,7 +551,7 @@ Partial Public Class FullScreenNew2
             vdbCmd.Connection = vdbConn
             vdbCmd.CommandType = CommandType.Text
             Try
-                If picviewer.dispType = 0 Then 'update songannots table
+                If picviewer.dispType = DisplayType.Chords Then 'update songannots table
                     If thispicviewer.GetAnnotationCount = 0 Then
                         sFileAnnot = ""
                         vdbCmd.CommandText = "Delete from SongChordAnnots where SongID = " & mySong.SongID & " and pageno = " & picviewer.songPageNo

@@ -531,7 +531,7 @@ Partial Public Class FullScreenNew2
                 pImageCtl.intExtraWidth = 0
                 ' i is always 0 here, so the drawn page is intImg itself.
                 tpb.DrawOnPicture(intImg + i, CurrentUser.userRTFColour.Textcol, CurrentUser.userRTFColour.ChordCol)
-                pImageCtl.dispType = 0
+                pImageCtl.dispType = DisplayType.Chords
                 pImageCtl.songPageNo = intImg + i
                 pImageCtl.AnnotLoaded = False
                 pImageCtl.AnnotPath = ""
