@@ -213,10 +213,6 @@ Public Class InsertGoTo
         pbwidth = gdV.Width / 2
         pbheight = gdV.Height
         Me.gdV.Clear()
-        If curBitMap IsNot Nothing Then
-            curBitMap.Dispose()
-            curBitMap = Nothing
-        End If
         Try
             objBitmap = New Bitmap(gdV.Width, pbheight, PixelFormat)
             objGraphics = Graphics.FromImage(objBitmap)
@@ -314,7 +310,7 @@ Public Class InsertGoTo
                 Return
             End If
             fFamily = newFamily
-            If curBitMap IsNot Nothing Then curBitMap = DrawOnPicture() Else DrawOnPicture()
+            DrawOnPicture()
             CurrentUser.GotoPageFont = fFamily
             CurrentUser.savePageNoFont()
         End If

@@ -494,15 +494,11 @@ End Sub
                     g.Crop(nImage, CInt(rl * xRatio), CInt(rt * yRatio), CInt(rw * xRatio), CInt(rh * yRatio))
                     Application.DoEvents()
                 End If
-                Try
-                    If g.SaveAsPNG(nImage, picFolder & "\" & fNamePartFull & ".png") <> GdPictureStatus.OK Then Throw New IOException(getAnnotMessage("Save failed") & ": " & picFolder & "\" & fNamePartFull & ".png")
-                    pimages.Add(fNamePartFull & ".png")
-                    ' Numbering continues after the intStartPageNo pages the song already has.
-                    lbImages.Items.Add(getLangMessage("Page ") & (pimages.Count + Me.intStartPageNo).ToString & " (" & getLangMessage("PDF Page ") & (i + 1).ToString & ")")
-                Catch ex As Exception
-                    ' The outer Catch reports it once and stops; the other pages would fail too.
-                    Throw
-                End Try
+                ' A failed save goes to the outer Catch, which reports it once and stops.
+                If g.SaveAsPNG(nImage, picFolder & "\" & fNamePartFull & ".png") <> GdPictureStatus.OK Then Throw New IOException(getAnnotMessage("Save failed") & ": " & picFolder & "\" & fNamePartFull & ".png")
+                pimages.Add(fNamePartFull & ".png")
+                ' Numbering continues after the intStartPageNo pages the song already has.
+                lbImages.Items.Add(getLangMessage("Page ") & (pimages.Count + Me.intStartPageNo).ToString & " (" & getLangMessage("PDF Page ") & (i + 1).ToString & ")")
                 ' Forces a new name to be found for the next page.
                 f = True
                 If nImage <> 0 Then

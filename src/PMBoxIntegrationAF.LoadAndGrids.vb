@@ -163,18 +163,14 @@ Partial Public Class PMBoxIntegrationAF
             dsLocal = New System.Data.DataSet
             ' Database errors such as an exclusive lock are passed on to the outer catch, which
             ' shows their message.
-            Try
-                Using cn As New VistaDBConnection(AFmodule.dbConnections.curConString)
-                    cn.Open()
-                    ' A null MaintDate falls back to CreateDate, so Modified shows the creation
-                    ' date for songs never edited.
-                    Dim dataAdapter = New VistaDBDataAdapter("Select SongID, defaultTitle, songGUID, CreateDate, CASE WHEN MaintDate is null then CreateDate ELSE MaintDate END as MaintDate, Author, disableupload from Songs order by DefaultTitle", cn)
-                    dataAdapter.Fill(dsLocal)
-                    cn.Close()
-                End Using
-            Catch ex As Exception 'EXCLUSIVE LOCK...
-                Throw
-            End Try
+            Using cn As New VistaDBConnection(AFmodule.dbConnections.curConString)
+                cn.Open()
+                ' A null MaintDate falls back to CreateDate, so Modified shows the creation
+                ' date for songs never edited.
+                Dim dataAdapter = New VistaDBDataAdapter("Select SongID, defaultTitle, songGUID, CreateDate, CASE WHEN MaintDate is null then CreateDate ELSE MaintDate END as MaintDate, Author, disableupload from Songs order by DefaultTitle", cn)
+                dataAdapter.Fill(dsLocal)
+                cn.Close()
+            End Using
 
             With dgvLocal 'Local PC
                 ' Columns are cleared before rebinding so the hand-added Image column is not added
@@ -459,17 +455,13 @@ Partial Public Class PMBoxIntegrationAF
         Try
             Dim ds As DataSet = New DataSet()
             ' Errors are passed on to the outer catch as in fillLocal, and it reports them.
-            Try
-                Using cn As New VistaDBConnection(AFmodule.dbConnections.curConString)
-                    cn.Open()
-                    ' Newest playlists are listed first.
-                    Dim dataAdapter = New VistaDBDataAdapter("Select PLID, PLName, CreateDate, CASE WHEN MaintDate is null then CreateDate ELSE MaintDate END as MaintDate from Playlists order by CreateDate Desc", cn)
-                    dataAdapter.Fill(ds)
-                    cn.Close()
-                End Using
-            Catch ex As Exception
-                Throw
-            End Try
+            Using cn As New VistaDBConnection(AFmodule.dbConnections.curConString)
+                cn.Open()
+                ' Newest playlists are listed first.
+                Dim dataAdapter = New VistaDBDataAdapter("Select PLID, PLName, CreateDate, CASE WHEN MaintDate is null then CreateDate ELSE MaintDate END as MaintDate from Playlists order by CreateDate Desc", cn)
+                dataAdapter.Fill(ds)
+                cn.Close()
+            End Using
 
             With dgvLocalPL
 

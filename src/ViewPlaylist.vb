@@ -16,16 +16,12 @@ Public Class ViewPlaylist
             Dim sql As String = "select songid, title, posn from PlaylistDetails" & " where PLID = " & plid & " order by posn"
             ' If loading fails, the error is passed on and the outer
             ' handler shows it.
-            Try
-                Using cn As New VistaDBConnection(AFmodule.dbConnections.curConString)
-                    cn.Open()
-                    Dim da As New VistaDBDataAdapter(sql, cn)
-                    da.Fill(ds)
-                    cn.Close()
-                End Using
-            Catch ex As Exception
-                Throw
-            End Try
+            Using cn As New VistaDBConnection(AFmodule.dbConnections.curConString)
+                cn.Open()
+                Dim da As New VistaDBDataAdapter(sql, cn)
+                da.Fill(ds)
+                cn.Close()
+            End Using
             With lbSongs
                 .DataSource = ds.Tables(0)
                 .DisplayMember = "Title"

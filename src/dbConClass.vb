@@ -312,7 +312,7 @@ Public Class dbConClass
 
                         ' do massive backup
                         Dim strBackupPath As String = pcurPath & "\backups"
-                        Dim strBackupFile As String = pcurPath & "\" & pcurdBaseName
+                        Dim strBackupFile As String = pcurdBase
                         Try
                             If My.Computer.FileSystem.DirectoryExists(strBackupPath) = False Then
                                 My.Computer.FileSystem.CreateDirectory(strBackupPath)

@@ -305,12 +305,8 @@ Public Class editDetails
         If pAudioPath = "" Then Exit Sub
         Try
             If My.Computer.FileSystem.FileExists(pAudioPath) Then
-                Try
-                    Dim MediaDialog As New MediaDialog(New Song With {.AudioPath = pAudioPath})
-                    MediaDialog.ShowDialog()
-                Catch ex As Exception
-                    Throw
-                End Try
+                Dim MediaDialog As New MediaDialog(New Song With {.AudioPath = pAudioPath})
+                MediaDialog.ShowDialog()
             Else
                 ShowMessageBox(LanguageStrings.getLangMessage("VeldaRa cannot find the file ") & pAudioPath & vbNewLine & LanguageStrings.getLangMessage("The file may have been moved or deleted"), LanguageStrings.getLangMessage("File not found"), "OK", "")
             End If
