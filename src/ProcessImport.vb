@@ -654,7 +654,7 @@ Public Class ProcessImport
                     End If
                     If VistaDBConn.columnexists("LyricsText", dr) Then
                         If dr.IsNull("LyricsText") = True Then
-                            .Parameters.Item("@LyricsText").Value = ConvertRtfToText(CStr(dr.Item("LyricsFile")))
+                            .Parameters.Item("@LyricsText").Value = ConvertRtfToText(dr.Item("LyricsFile").ToString)
                         Else
                             .Parameters.Item("@LyricsText").Value = dr.Item("LyricsText")
                         End If
@@ -688,7 +688,7 @@ Public Class ProcessImport
                     ' Sources that are not fromvdb5 get text fields derived from the RTF, the
                     ' current user's language and a horizontal display.
                     .Parameters.Item("@ChordSheet").Value = thissimText
-                    .Parameters.Item("@LyricsText").Value = ConvertRtfToText(CStr(dr.Item("LyricsFile")))
+                    .Parameters.Item("@LyricsText").Value = ConvertRtfToText(dr.Item("LyricsFile").ToString)
                     .Parameters.Item("@CCLINumber").Value = ""
                     .Parameters.Item("@Language").Value = CurrentUser.EuroInd
                     .Parameters.Item("@DisplayHorizontal").Value = 1
@@ -810,7 +810,7 @@ Public Class ProcessImport
             End If
             .thisSongID = CInt(.drv.Item("SongID")) 'get song to download
             DefTitle = .drv("DefaultTitle").ToString
-            dbdate = CDate(.drv("MaintDate"))
+            dbdate = CDate(If(IsDBNull(.drv("MaintDate")), .drv("CreateDate"), .drv("MaintDate")))
             .dtCreateDate = CDate(.drv("CreateDate"))
             .strRTBmessage = "Checking for duplicates: " & DefTitle
             .AddtoMessage()
@@ -1181,6 +1181,9 @@ Public Class ProcessImport
         If Me.mbCancelled Then
             lblOperation.Text = LanguageStrings.getLangMessage("Import was stopped")
             ShowMessageBox(LanguageStrings.getLangMessage("Import was stopped"), LanguageStrings.getLangMessage("Import was stopped"), "OK", "")
+        ElseIf e.Error IsNot Nothing Then
+            lblOperation.Text = e.Error.Message
+            ShowMessageBox(e.Error.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
         Else
             mbCancelled = False
             Me.strMessage = ""

@@ -422,13 +422,15 @@ Public Class ManagementTests
                  Dim oldDb = Path.Combine(folder, "PMLjubaldb.vdb4")
                  Directory.CreateDirectory(Path.Combine(folder, "Pics"))
                  File.Copy(AppDomain.CurrentDomain.BaseDirectory & "PM5jubaldb.vdb5", oldDb, True)
-                 Dim title = "Old " & U()
+                 Dim title = "Old " & U(), bare = "Old bare " & U()
                  Dim curDb = dbConnections.curDBase, pics = picFolder, before As String
                  Try
                      dbConnections.curDBase = oldDb
                      picFolder = Path.Combine(folder, "Pics")
                      MakeSong(title)
                      before = Describe(title)
+                     ' A song never edited there has neither lyrics file nor maintenance date.
+                     Sql("Update Songs set LyricsFile = NULL, MaintDate = NULL where SongID = @p0", MakeSong(bare))
                  Finally
                      dbConnections.curDBase = curDb
                      picFolder = pics
@@ -440,6 +442,7 @@ Public Class ManagementTests
                      frmImp.ShowDialog()
                      Directory.Delete(folder, True)
                      Assert.Contains("Song added: " & title, ans.Logs.Single())
+                     Assert.Contains("Song added: " & bare, ans.Logs.Single())
                  End Using
                  Assert.Equal(before, Describe(title))
              End Sub)
