@@ -81,9 +81,12 @@ Public Class ManageCats2
             conn.Open()
             Try
                 ' The left list holds only songs that are not linked to the current topic, so a
-                ' song never appears in both lists.
-                Dim s As String = "SELECT SongID, DefaultTitle as title, author, topiclist, lyricstext, cclinumber, songnumber FROM Songs where Songs.songid not in(select SongID from TopicLink where TopicID = " & thisTopicID & ") order by DefaultTitle"
+                ' song never appears in both lists. A chosen library keeps only its own songs.
+                Dim strLib As String = ""
+                If thisLibrary <> "" And thisLibrary <> LanguageStrings.getLangString("All Songs") Then strLib = " and Songs.songid in(select SongID from SongBook where BookName = @BookName)"
+                Dim s As String = "SELECT SongID, DefaultTitle as title, author, topiclist, lyricstext, cclinumber, songnumber FROM Songs where Songs.songid not in(select SongID from TopicLink where TopicID = " & thisTopicID & ")" & strLib & " order by DefaultTitle"
                 da = New VistaDBDataAdapter(s, conn)
+                If strLib <> "" Then da.SelectCommand.Parameters.Add("@BookName", VistaDB.VistaDBType.NVarChar).Value = thisLibrary
                 dsSongs = New DataSet
                 da.Fill(dsSongs, "Songs")
                 dtSongs = New Data.DataTable

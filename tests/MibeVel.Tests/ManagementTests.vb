@@ -219,8 +219,18 @@ Public Class ManagementTests
         OnUI(Sub()
                  Dim id = MakeSong("Cat song " & U())
                  Dim name = "Cat " & U()
+                 Dim other = MakeSong("Cat other " & U()), libName = "CatLib " & U()
+                 Sql("Insert into SongBook(SongID, SongNo, BookName) values(@p0, '', @p1)", id, libName)
+                 setLibraries()
                  Using ans As New Answers(name)
                      Dim frm = Open(Of ManageCats2)(Mgmt.btnCategories)
+                     ' A library picked in the list leaves only its songs to choose from.
+                     Dim listed = Function() frm.lbSongs.Items.Cast(Of DataRowView).Select(Function(r) CInt(r("SongID"))).ToList()
+                     frm.cbLibrary.SelectedItem = libName
+                     Assert.Contains(id, listed())
+                     Assert.DoesNotContain(other, listed())
+                     frm.cbLibrary.SelectedIndex = 0
+                     Assert.Contains(other, listed())
                      frm.btnNew.PerformClick()
                      Dim topicID = CInt(Sql("Select TopicID from Topics where Topic = @p0", name))
                      frm.cbCat.SelectedValue = topicID
