@@ -51,7 +51,9 @@ Partial Module filecopyAPI
         For Each file In folder.GetFiles()
             Dim targetPath As String = file.FullName
             Dim destFile As String = destinationFolder & "\" & file.Name
-            CopyFileEx(targetPath, destFile, _copyProgressRoutine, 0, 0, 0)
+            If CopyFileEx(targetPath, destFile, _copyProgressRoutine, 0, 0, 0) = 0 Then
+                Throw New System.IO.IOException("Could not copy " & targetPath)
+            End If
             ' Added only after the file finishes, so callbacks for the next file count on top of
             ' it.
             _totalBytesCopied += file.Length
@@ -72,7 +74,8 @@ Partial Module filecopyAPI
                                   ByVal hDestinationFile As Integer, ByVal lpData As Integer) As Integer
         ' totalBytesTransferred counts only the current file, so the bytes of finished files are
         ' added. For example, 300 bytes done plus 200 of the current file out of 1000 gives 50.
-        pbar.Value = Convert.ToInt32(CDbl(_totalBytesCopied + totalBytesTransferred) / _totalFileSize * 100)
+        ' Empty files alone give no total, and the bar is left as it is.
+        If _totalFileSize > 0 Then pbar.Value = Convert.ToInt32(CDbl(_totalBytesCopied + totalBytesTransferred) / _totalFileSize * 100)
         ' The copy runs on the UI thread, so this lets the bar repaint between callbacks.
         Application.DoEvents()
     End Function

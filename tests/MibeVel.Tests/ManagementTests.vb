@@ -491,6 +491,19 @@ Public Class ManagementTests
                  Assert.True(home.Visible)
                  Assert.Equal(before, Describe(title))
                  Assert.Null(Sql("Select SongID from Songs where DefaultTitle = @p0", later))
+                 ' Pictures that are all empty are copied, up to one that can't be written, which is reported.
+                 Dim second = NewFolder(), inner = "s" & U()
+                 File.Copy(Path.Combine(backup, "PM5jubaldb.vdb5"), Path.Combine(second, "PM5jubaldb.vdb5"))
+                 Directory.CreateDirectory(Path.Combine(second, "Pics", inner))
+                 File.WriteAllText(Path.Combine(second, "Pics", inner & ".png"), "")
+                 File.WriteAllText(Path.Combine(second, "Pics", inner, "blocked.png"), "")
+                 Directory.CreateDirectory(Unix(picFolder & "\" & inner & "\blocked.png"))
+                 Using ans As New Answers(second)
+                     Dim frm = Open(Of Restorenew)(Mgmt.btnRestore)
+                     frm.btnBackup.PerformClick()
+                     Assert.Contains(ans.Messages, Function(m) m.Contains("blocked.png") AndAlso m.Contains("could not be restored"))
+                 End Using
+                 Assert.True(File.Exists(Unix(picFolder & "\" & inner & ".png")))
              End Sub)
     End Sub
 
