@@ -215,8 +215,8 @@ Partial Public Class FullScreenNew2
         End Select
         mySong.SongKey.setTransposeKey(newKey)
         transposeText(sint)
-        ' TransValue is reset so that the next step starts from the stored offset, not from a
-        ' running total.
+        ' TransValue is reset. In a playlist the next step starts from the stored offset; outside
+        ' one, the song's TransValue is set to the new total below and the next step adds to it.
         mySong.SongKey.TransValue = 0
 
         If pPlaylist Then
@@ -229,7 +229,7 @@ Partial Public Class FullScreenNew2
             curPLSong.PLDisplayText = rtbhidden.Rtf
             DisplayrtbSong(curPLSong.PLDisplayText)
         Else
-            CType(curSongs(mySong.SongID.ToString), Song).SongKey.TransValue = sint  'changed 9/4/24
+            CType(curSongs(mySong.SongID.ToString), Song).SongKey.TransValue = newKey  'changed 9/4/24
             CType(curSongs(mySong.SongID.ToString), Song).CapoKey.CurrentKey = mySong.SongKey.TransposeKey 'changed 9/4/24
             CType(curSongs(mySong.SongID.ToString), Song).CapoDisplayText = mySong.CapoDisplayText
             mySong.DisplayText = rtbhidden.Rtf

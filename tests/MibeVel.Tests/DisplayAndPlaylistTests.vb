@@ -94,6 +94,8 @@ Public Class DisplayAndPlaylistTests
                  Assert.StartsWith("A       D", fs.rtbhidden.Text)
                  fs.tsmminus.PerformClick()
                  Assert.StartsWith("G#      C#", fs.rtbhidden.Text)
+                 ' The song keeps the running total (+1 +1 -1) that the text shows.
+                 Assert.Equal(1S, fs.mySong.SongKey.TransValue)
                  Key(fs, Keys.Right)
                  Assert.Contains("second", fs.rtbhidden.Text)
                  Key(fs, Keys.Left)
