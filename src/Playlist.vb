@@ -88,13 +88,15 @@ Public Class Playlist
 
     ''' <summary>
     ''' Deletes every stored row for PLID, then inserts one row per song in list order. An empty
-    ''' SongList leaves no rows. An exception at any step is shown to the user and not rethrown.
-    ''' Rows already deleted or inserted before the failure stay as they are.
+    ''' SongList leaves no rows. An exception at any step is shown to the user and not rethrown,
+    ''' and the stored rows are rolled back to what they were.
     ''' </summary>
     Public Sub PLSave()
         Using dbConnectProj As New VistaDBConnection(dbConnections.curConString)
             dbConnectProj.Open()
             Dim cmdinsert As VistaDBCommand = dbConnectProj.CreateCommand
+            Dim plTrans As VistaDBTransaction = dbConnectProj.BeginTransaction()
+            cmdinsert.Transaction = plTrans
             Try
                 'Delete all existing entries first
                 cmdinsert.CommandText = "Delete from PlaylistDetails where PLID = " & PLID
@@ -173,8 +175,10 @@ Public Class Playlist
                 Next
                 ' Reached only when every insert succeeded, so FromDB keeps its old value after a
                 ' failure.
+                plTrans.Commit()
                 pFromdb = True
             Catch E As Exception
+                plTrans.Rollback()
                 gMsgResult = ShowMessageBox(E.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
             End Try
             dbConnectProj.Close()

@@ -31,6 +31,8 @@ Public Class SavedPLs
                 x.Fill(dsPL)
                 conn.Close()
             Catch ex As Exception
+                ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
+                Exit Sub
             End Try
             With lbPL
                 .DataSource = dsPL.Tables(0)

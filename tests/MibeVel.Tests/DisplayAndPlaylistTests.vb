@@ -248,6 +248,21 @@ Public Class DisplayAndPlaylistTests
                  Assert.Equal("capo 2 " & tag, fs.rtbNotes.Text)
                  Key(fs, Keys.Escape)
                  Assert.Equal(1, Count("SELECT COUNT(*) FROM PlaylistDetails WHERE PLID = @a AND Notes = 'capo 2 " & tag & "'", plid))
+                 ' With the library out of reach, the saved list says so.
+                 Dim db = dbConnections.curDBase, said As String = Nothing
+                 dbConnections.curDBase = Path.Combine(Path.GetTempPath(), "gone" & tag, "PM5jubaldb.vdb5")
+                 WhenShown(Of frmMessageBox)(Sub(m)
+                                                 said = m.Text
+                                                 m.OK_Button.PerformClick()
+                                             End Sub)
+                 Try
+                     Using gone As New SavedPLs
+                         gone.loadsettings()
+                     End Using
+                 Finally
+                     dbConnections.curDBase = db
+                 End Try
+                 Assert.Equal("Error", said)
                  pnl = OpenSaved(f, plid)
                  WhenShown(Of frmMessageBox)(Sub(m)
                                                  WhenShown(Of frmMessageBox)(Sub(m2) m2.OK_Button.PerformClick())
