@@ -425,6 +425,8 @@ Module AFmodule
                                         If Mid(newstr, 2, 3) = "sus" Then
                                             'is a suspended chord 
                                             intindent = 4
+                                        Else
+                                            intindent = 2
                                         End If
                                     Else
                                         intindent = 2
@@ -1168,7 +1170,7 @@ Module AFmodule
                                                             chfull += chnext
                                                             j += 1
                                                         End If
-                                                    ElseIf j + 2 < strtext.Length Then
+                                                    ElseIf j + 2 <= strtext.Length Then
                                                         chnext = Mid(strtext, j + 1, 2)
                                                         If chnext = "is" Or chnext = "es" Then
                                                             chfull += chnext
@@ -1178,14 +1180,14 @@ Module AFmodule
                                                 Case 2
                                                     Select Case chfull & chnext
                                                         Case "La", "Si", "Do", "Re", "Ré", "Mi", "Fa"
-                                                            j += 2
+                                                            j += 1
                                                             chfull += chnext
                                                         Case "So"
-                                                            If j + 2 < strtext.Length Then
+                                                            If j + 2 <= strtext.Length Then
                                                                 If Mid(strtext, j, 3) = "Sol" Then
                                                                     continuer = True
                                                                     chfull = "Sol"
-                                                                    j += 3
+                                                                    j += 2
                                                                 End If
                                                             End If
                                                     End Select
@@ -1545,6 +1547,7 @@ Module AFmodule
             Catch ex As Exception
                 End
             End Try
+            Return False
         End If
         dataPath = OtherDefaultDB()
         If dataPath = "" Then

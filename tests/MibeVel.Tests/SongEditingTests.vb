@@ -211,20 +211,28 @@ Public Class SongEditingTests
 
     <Fact>
     Public Sub CapoChordsShowTheShapeToPlayBesideEachChord()
-        Dim s As New Song With {.sLanguage = 0, .fSize = 12}
-        Dim key As New SongKey(0) With {.CurrentKey = "G", .TransposeKey = "F"}
+        Dim txt = CapoSheet(0, "G", "F", "G       D")
+        Assert.StartsWith("G(F)", txt)
+        Assert.Contains("D(C)", txt)
+        Assert.EndsWith("Amazing grace", txt)
+        ' German and French names: As with a longer quality, and slash basses inside and at the end of the line.
+        Assert.StartsWith("Asm7(Fism7) D/Fis(C/E)" & vbLf, CapoSheet(1, "A", "G", "Asm7    D/Fis"))
+        Assert.StartsWith("Do/Mim(La#/Rém) Fa/Sol(Ré#/Fa)" & vbLf, CapoSheet(2, "La", "Sol", "Do/Mim  Fa/Sol"))
+    End Sub
+
+    Private Function CapoSheet(language As Integer, songKey As String, capoKey As String, chords As String) As String
+        Dim s As New Song With {.sLanguage = language, .fSize = 12}
+        Dim key As New SongKey(language) With {.CurrentKey = songKey, .TransposeKey = capoKey}
         Dim txt As String = ""
         OnUI(Sub()
             ' As the full-screen display prepares the capo key before drawing the sheet.
             key.setKeyCol(key.TransposeKey)
-            Dim rtb As New RichTextBoxPrintCtrl With {.WordWrap = False, .Text = "G       D" & vbLf & "Amazing grace"}
+            Dim rtb As New RichTextBoxPrintCtrl With {.WordWrap = False, .Text = chords & vbLf & "Amazing grace"}
             CreateCapoChords(rtb, s, key)
             txt = rtb.Text
         End Sub)
-        Assert.StartsWith("G(F)", txt)
-        Assert.Contains("D(C)", txt)
-        Assert.EndsWith("Amazing grace", txt)
-    End Sub
+        Return txt
+    End Function
 
     <Fact>
     Public Sub LyricsBoldFromChordSheetAndFindAreSaved()
