@@ -134,8 +134,6 @@ Public Class xmlIO
                 Call CreateExternalDatasets(backupFolder & "\data\chordAnnotations.xml", "select * from songChordAnnots " & strFilter, strCon)
                 Call CreateExternalDatasets(backupFolder & "\data\BibleRefs.xml", "select * from BibleLink " & strFilter, strCon)
                 Call CreateExternalDatasets(backupFolder & "\data\SongLibs.xml", "select * from SongBook " & strFilter, strCon)
-
-                pSaveValid = True
             End If
         Catch ex As Exception
             pSaveValid = False
@@ -947,9 +945,9 @@ Public Class xmlIO
                     ' the database's IF EXISTS skips songs whose SongID is not in ImportSongIDs,
                     ' so that table must already hold the chosen IDs.
                     If pboolFilterApplies = False Then
-                        comm = New VistaDBCommand("Insert Into ImportSongs(SongID, Melody, SongKey, Minor, UseImage, SongFile, AudioPath, Notes, FSize, ImgToPage, DefaultTitle, CreateDate, Tempo, Measure, FirstLine, Author, CopyrightInfo, LyricsFile, keyFlat, DefaultDisplay, SongType, CapoKey, DisplayCapo, TopicList, Bibleref, SBSong, MaintDate, SongGUID, publisherID, PMboxID, ChordSheet, LyricsText, CCLINumber, [Language], DisplayHorizontal, ppsBoth, ppsMusic, musicKey) values(@SongID, @Melody, @SongKey, @Minor, @UseImage, @SongFile, @AudioPath, @Notes, @FSize, @ImgToPage, @DefaultTitle, GETDATE(), @Tempo, @Measure, @FirstLine, @Author, @CopyrightInfo, @LyricsFile, @keyFlat, @DefaultDisplay, @SongType, @CapoKey, @DisplayCapo, @TopicList, @Bibleref, @SBSong, @MaintDate, @SongGUID, @publisherID, @PMboxID, @ChordSheet, @LyricsText, @CCLINumber, @Language, @DisplayHorizontal, @ppsBoth, @ppsMusic, @musicKey)", objSQLConn)
+                        comm = New VistaDBCommand("Insert Into ImportSongs(SongID, Melody, SongKey, Minor, UseImage, SongFile, AudioPath, Notes, FSize, ImgToPage, DefaultTitle, CreateDate, Tempo, Measure, FirstLine, Author, CopyrightInfo, LyricsFile, keyFlat, DefaultDisplay, SongType, CapoKey, DisplayCapo, TopicList, Bibleref, SBSong, MaintDate, SongGUID, publisherID, PMboxID, ChordSheet, LyricsText, CCLINumber, [Language], DisplayHorizontal, ppsBoth, ppsChords, ppsMusic, musicKey) values(@SongID, @Melody, @SongKey, @Minor, @UseImage, @SongFile, @AudioPath, @Notes, @FSize, @ImgToPage, @DefaultTitle, GETDATE(), @Tempo, @Measure, @FirstLine, @Author, @CopyrightInfo, @LyricsFile, @keyFlat, @DefaultDisplay, @SongType, @CapoKey, @DisplayCapo, @TopicList, @Bibleref, @SBSong, @MaintDate, @SongGUID, @publisherID, @PMboxID, @ChordSheet, @LyricsText, @CCLINumber, @Language, @DisplayHorizontal, @ppsBoth, @ppsChords, @ppsMusic, @musicKey)", objSQLConn)
                     Else
-                        comm = New VistaDBCommand("IF EXISTS(Select songid from ImportSongIDs where songid = @SongID) Insert Into ImportSongs(SongID, Melody, SongKey, Minor, UseImage, SongFile, AudioPath, Notes, FSize, ImgToPage, DefaultTitle, CreateDate, Tempo, Measure, FirstLine, Author, CopyrightInfo, LyricsFile, keyFlat, DefaultDisplay, SongType, CapoKey, DisplayCapo, TopicList, Bibleref, SBSong, MaintDate, SongGUID, publisherID, PMboxID, ChordSheet, LyricsText, CCLINumber, [Language], DisplayHorizontal, ppsBoth, ppsMusic, musicKey) values(@SongID, @Melody, @SongKey, @Minor, @UseImage, @SongFile, @AudioPath, @Notes, @FSize, @ImgToPage, @DefaultTitle, GETDATE(), @Tempo, @Measure, @FirstLine, @Author, @CopyrightInfo, @LyricsFile, @keyFlat, @DefaultDisplay, @SongType, @CapoKey, @DisplayCapo, @TopicList, @Bibleref, @SBSong, @MaintDate, @SongGUID, @publisherID, @PMboxID, @ChordSheet, @LyricsText, @CCLINumber, @Language, @DisplayHorizontal, @ppsBoth, @ppsMusic, @musicKey)", objSQLConn)
+                        comm = New VistaDBCommand("IF EXISTS(Select songid from ImportSongIDs where songid = @SongID) Insert Into ImportSongs(SongID, Melody, SongKey, Minor, UseImage, SongFile, AudioPath, Notes, FSize, ImgToPage, DefaultTitle, CreateDate, Tempo, Measure, FirstLine, Author, CopyrightInfo, LyricsFile, keyFlat, DefaultDisplay, SongType, CapoKey, DisplayCapo, TopicList, Bibleref, SBSong, MaintDate, SongGUID, publisherID, PMboxID, ChordSheet, LyricsText, CCLINumber, [Language], DisplayHorizontal, ppsBoth, ppsChords, ppsMusic, musicKey) values(@SongID, @Melody, @SongKey, @Minor, @UseImage, @SongFile, @AudioPath, @Notes, @FSize, @ImgToPage, @DefaultTitle, GETDATE(), @Tempo, @Measure, @FirstLine, @Author, @CopyrightInfo, @LyricsFile, @keyFlat, @DefaultDisplay, @SongType, @CapoKey, @DisplayCapo, @TopicList, @Bibleref, @SBSong, @MaintDate, @SongGUID, @publisherID, @PMboxID, @ChordSheet, @LyricsText, @CCLINumber, @Language, @DisplayHorizontal, @ppsBoth, @ppsChords, @ppsMusic, @musicKey)", objSQLConn)
                     End If
 
                     With comm
@@ -982,6 +980,7 @@ Public Class xmlIO
                         .Parameters("@Bibleref").SourceColumn = "Bibleref"
                         .Parameters.Add("@SBSong", VistaDBType.Bit, 1, "SBSong")
                         .Parameters.Add("@MaintDate", VistaDBType.DateTime)
+                        .Parameters("@MaintDate").SourceColumn = "MaintDate"
                         .Parameters.Add("@songGUID", VistaDBType.NVarChar, 50, "songGUID")
                         .Parameters.Add("@publisherID", VistaDBType.Int, 4, "publisherID")
                         .Parameters.Add("@PMboxID", VistaDBType.Int, 4, "PMboxID")
@@ -1099,8 +1098,11 @@ Public Class xmlIO
                         .Parameters.Add("@Posn", VistaDBType.Int, 4, "Posn")
                         .Parameters.Add("@ImgAnnotation", VistaDBType.NVarChar, 100, "ImgAnnotation")
                         .Parameters.Add("@JumpMark", VistaDBType.NVarChar)
+                        .Parameters("@JumpMark").SourceColumn = "JumpMark"
                         .Parameters.Add("@JumpMarkType", VistaDBType.Int)
+                        .Parameters("@JumpMarkType").SourceColumn = "JumpMarkType"
                         .Parameters.Add("@musicKey", VistaDBType.NVarChar)
+                        .Parameters("@musicKey").SourceColumn = "musicKey"
 
                     End With
 
@@ -1872,11 +1874,12 @@ Public Class xmlIO
             objSQLUpdate.CommandType = CommandType.Text
             objSQLUpdate.Connection = objSQLConn
 
-            ' Book names come from the Bible column chosen by ImportSongs.[Language]: 0 uses
-            ' BookDesc and 1 uses BookDescFr. Each reference reads "book chapter", plus ":verses"
-            ' when Verses is not empty, giving e.g. "John 3:16, Psalm 23". Only songs with an
-            ' empty Bibleref are rebuilt, and rows of one song must come back together.
-            objSQLComm.CommandText = "Select ImportSongs.SongID, CASE WHEN ImportSongs.[Language] = 0 THEN Bible.BookDesc WHEN ImportSongs.[Language] = 1 THEN Bible.BookDescFr WHEN ImportSongs.[Language] = 0 THEN Bible.BookDescGer END, ImportBibleLink.Chapter, ImportBibleLink.Verses from ImportSongs inner join ImportBibleLink on ImportSongs.SongID = ImportBibleLink.SongID inner join Bible on ImportBibleLink.BookID = Bible.BookID where (ImportSongs.Bibleref is null or ImportSongs.Bibleref = '')"
+            ' Book names come from the Bible column chosen by ImportSongs.[Language], the song's
+            ' notation: 0 (English) uses BookDesc, 1 (German) BookDescGer and 2 (French)
+            ' BookDescFr. Each reference reads "book chapter", plus ":verses" when Verses is not
+            ' empty, giving e.g. "John 3:16, Psalm 23". Only songs with an empty Bibleref are
+            ' rebuilt, and rows of one song must come back together.
+            objSQLComm.CommandText = "Select ImportSongs.SongID, CASE WHEN ImportSongs.[Language] = 0 THEN Bible.BookDesc WHEN ImportSongs.[Language] = 1 THEN Bible.BookDescGer WHEN ImportSongs.[Language] = 2 THEN Bible.BookDescFr END, ImportBibleLink.Chapter, ImportBibleLink.Verses from ImportSongs inner join ImportBibleLink on ImportSongs.SongID = ImportBibleLink.SongID inner join Bible on ImportBibleLink.BookID = Bible.BookID where (ImportSongs.Bibleref is null or ImportSongs.Bibleref = '')"
             sqlstr = ""
             intSongID = 0
             intCurSongID = 0
@@ -2539,6 +2542,7 @@ Public Class xmlIO
                                 .Parameters("@Bibleref").SourceColumn = "Bibleref"
                                 .Parameters.Add("@SBSong", VistaDBType.Bit, 1, "SBSong")
                                 .Parameters.Add("@MaintDate", VistaDBType.DateTime)
+                                .Parameters("@MaintDate").SourceColumn = "MaintDate"
                                 .Parameters.Add("@songGUID", VistaDBType.NVarChar, 50, "songGUID")
                                 .Parameters.Add("@publisherID", VistaDBType.Int, 4, "publisherID")
                                 .Parameters.Add("@PMboxID", VistaDBType.Int, 4, "PMboxID")
@@ -2590,14 +2594,18 @@ Public Class xmlIO
                     If intRows > 0 Then
                         pSaveValid = True
                         ' One Playlists row is created for each distinct PLName, and details are
-                        ' tied to it by PLName. The name is the only link between a playlist and
-                        ' its details, and the PLID from the file is not used.
+                        ' tied to it by PLName among the playlists created here, so a playlist of
+                        ' the same name already in the database is left alone. The PLID from the
+                        ' file is not used.
+                        objSQLComm.CommandText = "Select max(PLID) from Playlists"
+                        Dim lastPLID As Object = objSQLComm.ExecuteScalar()
                         objSQLComm.CommandText = "INSERT INTO Playlists(PLName, CreateDate, MaintDate) Select DISTINCT PLName, GETDATE(), GETDATE() from ImportPlaylist"
                         intRows = objSQLComm.ExecuteNonQuery()
                         If intRows > 0 Then
                             objSQLComm.CommandText = "INSERT INTO PlaylistDetails(PLID, SongID, SongKey, UseImage, Notes, FSize, ImgtoPage, CreateDate, LyricsFile, DefaultDisplay, SongType, Background, posn, PowerPointPath, SongFile, keyFlat, Title, TransVal, CapoKey, DisplayCapo, TopicList, Bibleref, SBSong, MaintDate, songGUID, publisherID, PMBoxID) " & _
                                     "SELECT distinct Playlists.PLID, SongID, SongKey, UseImage, Notes, FSize, ImgtoPage, GETDATE(), LyricsFile, DefaultDisplay, SongType, Background, posn, PowerPointPath, SongFile, keyFlat, Title, TransVal, CapoKey, DisplayCapo, TopicList, Bibleref, SBSong, ImportPlaylist.MaintDate, songGUID, publisherID, PMboxID FROM ImportPlaylist, Playlists  " & _
-                                    "where Playlists.PLName = ImportPlaylist.PLName"
+                                    "where Playlists.PLName = ImportPlaylist.PLName and Playlists.PLID > @lastPLID"
+                            objSQLComm.Parameters.Add("@lastPLID", VistaDBType.Int).Value = If(IsDBNull(lastPLID), 0, lastPLID)
                             intRows = objSQLComm.ExecuteNonQuery()
                         End If
                         ' pSaveValid becomes False when no playlist or no detail row was inserted.
