@@ -88,7 +88,7 @@ Module zipFunctions
                     zip = Package.Open(curZipFile, FileMode.OpenOrCreate, FileAccess.ReadWrite)
 
                 Catch exx As Exception
-                    zip.Close()
+                    If zip IsNot Nothing Then zip.Close()
                     Return
 
                 End Try
@@ -142,8 +142,8 @@ Module zipFunctions
             Finally
                 zip.Close()
             End Try
-        Catch
-
+        Catch ex As Exception
+            ShowMessageBox(ex.Message, LanguageStrings.getLangMessage("Error"), "OK", "")
         End Try
     End Sub
 
