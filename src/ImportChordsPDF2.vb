@@ -428,7 +428,8 @@ Public Class ImportChordsPDF2
                 gdpOCR.SetImage(doc.ImageId)
                 gdpOCR.ResetSelectedDictionaries()
                 gdpOCR.ResourceFolder = IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "OCR")
-                gdpOCR.AddLanguage(GdPicture14.OCRLanguage.RUSSIAN)
+                ' The dictionary follows the song's notation: 1 German, 2 French, else English.
+                gdpOCR.AddLanguage(If(intLanguage = 1, GdPicture14.OCRLanguage.GERMAN, If(intLanguage = 2, GdPicture14.OCRLanguage.FRENCH, GdPicture14.OCRLanguage.ENGLISH)))
 
                 gdpOCR.Context = OCRcontext
                 gdpOCR.OCRMode = GdPicture14.OCRMode.OCROneLinePerRegion
