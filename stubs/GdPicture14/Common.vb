@@ -102,7 +102,6 @@ Namespace GdPicture14
 
     Public Enum OCRLanguage
         ENGLISH = 0
-        RUSSIAN = 1
         FRENCH = 2
         GERMAN = 3
     End Enum
